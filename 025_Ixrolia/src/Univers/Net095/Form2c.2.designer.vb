@@ -1,0 +1,70 @@
+Namespace Univers.Net095
+Partial Class Form2c
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Button_OK As System.Windows.Forms.Button
+    Friend WithEvents Button_Cancel As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txt_selfil_low_value As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txt_selfil_high_value As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txt_selfil_nr_of_finds As System.Windows.Forms.TextBox
+    Friend WithEvents gb_ct As System.Windows.Forms.GroupBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents labelxx As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents cb_ct9 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct8 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct7 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct6 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct5 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct4 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct3 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct2 As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_ct1 As System.Windows.Forms.CheckBox
+    Friend WithEvents gb_cn As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_cn_select As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_cn_all As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_rw_read_write As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_rw_read_only As System.Windows.Forms.RadioButton
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lb_srch_relation1 As System.Windows.Forms.ListBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txt_srch_string1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txt_srch_string2 As System.Windows.Forms.TextBox
+    Friend WithEvents lb_srch_relation2 As System.Windows.Forms.ListBox
+    Friend WithEvents txt_srch_string3 As System.Windows.Forms.TextBox
+    Friend WithEvents lb_srch_relation3 As System.Windows.Forms.ListBox
+    Friend WithEvents txt_srch_string4 As System.Windows.Forms.TextBox
+    Friend WithEvents lb_srch_relation4 As System.Windows.Forms.ListBox
+    Friend WithEvents txt_srch_string5 As System.Windows.Forms.TextBox
+    Friend WithEvents lb_srch_relation5 As System.Windows.Forms.ListBox
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents gb_srch As System.Windows.Forms.GroupBox
+    Friend WithEvents cbo_selfil_access_key As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_card_type1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_item_nr1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_card_type2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_card_type3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_card_type4 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_card_type5 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_srch_item_nr2 As System.Windows.Forms.ComboBox
+End Class
+End Namespace
