@@ -428,7 +428,7 @@ NextJ:
 			Next J
 		End If
 
-		Randomize(Timer) : Scramble = Int(Rnd() * 256)
+		Randomize(DateAndTime.Timer) : Scramble = Int(Rnd() * 256)
 		Dim codInitial As Object = Initial, codPsWd As Object = PsWd, codRWLvl As Object = RWLvl, codModAcc As Object = ModAcc, codMinPWLen As Object = MinPWLen
 		CodeIt(Scramble, codInitial, codPsWd, codRWLvl, codModAcc, codMinPWLen)
 		Dim SysBufNew As String

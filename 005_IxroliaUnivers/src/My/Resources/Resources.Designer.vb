@@ -45,5 +45,15 @@ Namespace My.Resources
                 resourceCulture = value
             End Set
         End Property
+        
+        '''<summary>
+        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''</summary>
+        Friend ReadOnly Property Univers_Logo_background_228_1012x706() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Univers_Logo_background_228_1012x706", resourceCulture)
+                Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -310,8 +310,7 @@ namespace Ixrolia.Univers
         private bool CallBTRCALL(short Opcode)
         {
             bool Err = false;
-            // Open and close pass no record data, so an empty object and a zero length are sent.
-            object tempSet = VariantType.Null;
+            // Open and close pass no record data, so a null buffer and a zero length are sent.
             short tempLen = 0;
             // Bstat is cleared first, so after an exception it reads 0 and the returned flag is
             // the only sign of failure.
@@ -320,7 +319,7 @@ namespace Ixrolia.Univers
             {
                 // The key is encoded again on each call, so KeyBuf and KeyLen must be set before
                 // this call.
-                Bstat = BTRCALL(Opcode, PosBlock, ref tempSet, ref tempLen, StrToByteArray(KeyBuf), KeyLen, KeyNum);
+                Bstat = BTRCALL(Opcode, PosBlock, IntPtr.Zero, ref tempLen, StrToByteArray(KeyBuf), KeyLen, KeyNum);
             }
             catch (Exception ex)
             {

@@ -1,0 +1,6 @@
+''' <summary>
+''' Help > About.
+''' </summary>
+Public Class AboutBox
+    Inherits Form
+End Class
