@@ -236,9 +236,9 @@ namespace Ixrolia.Univers
         {
             byte[] byteArray;
             {
-                // Code page 0 selects the system's default ANSI code page, matching the Ansi
-                // marshalling of the native call.
-                var encoding = System.Text.Encoding.GetEncoding(0);
+                // Code page 1252, the ANSI code page that VB's Chr and Asc use for the record
+                // bytes; code page 0 is UTF-8 under Mono.
+                var encoding = System.Text.Encoding.GetEncoding(1252);
                 byteArray = encoding.GetBytes(str);
             }
 
@@ -249,7 +249,7 @@ namespace Ixrolia.Univers
         private string ByteArraysToStr(byte[] dBytes)
         {
             {
-                var encoding = System.Text.Encoding.GetEncoding(0);
+                var encoding = System.Text.Encoding.GetEncoding(1252);
                 string decodedString = encoding.GetString(dBytes);
                 return decodedString;
             }
