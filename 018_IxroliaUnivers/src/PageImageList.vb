@@ -85,8 +85,13 @@ Friend Class PageImageList
 
     ' Convert to byte() from Image
     Public Function GetBytes(ByVal img As System.Drawing.Image) As Byte()
-        ' Only Metafile images work here. Any other type makes TryCast return Nothing, and this
-        ' line throws.
+        ' Pages that are not metafiles (UniversPreview records Bitmaps; gdi32 is Windows only) are
+        ' kept as PNG bytes, which GetImage reads back the same way.
+        If Not TypeOf img Is System.Drawing.Imaging.Metafile Then
+            Dim png As New System.IO.MemoryStream
+            img.Save(png, System.Drawing.Imaging.ImageFormat.Png)
+            Return png.ToArray()
+        End If
         Dim hemf As Integer = TryCast(CObj(img), System.Drawing.Imaging.Metafile).GetHenhmetafile().ToInt32()
         ' A first call with size zero returns the byte count needed, which sizes the buffer.
         Dim rtn As Integer = GetEnhMetaFileBits(hemf, 0, Nothing)
