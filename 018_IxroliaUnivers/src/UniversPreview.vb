@@ -171,8 +171,8 @@ Public Class UniversPreview
             Case Else
                 scale = CSng(Math.Min(room.Width / (n * page.Width), room.Height / page.Height))
         End Select
-        Dim w As Integer = Math.Max(1, CInt(page.Width * scale))
-        Dim h As Integer = Math.Max(1, CInt(page.Height * scale))
+        Dim w As Integer = Math.Max(1, CInt(Int(page.Width * scale)))
+        Dim h As Integer = Math.Max(1, CInt(Int(page.Height * scale)))
         Dim bmp As New Bitmap(n * (w + gap) + gap, h + 2 * gap)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(area.BackColor)
