@@ -508,6 +508,41 @@ Public Class StaticIndexList
    End Sub
 
    Private Sub Process_Print_Button()
+      ' Prints or previews the list of static indexes, as the other modules' list prints do.
+      Try
+         printFont = New System.Drawing.Font("Courier New", 7)
+         print_page_count = 0
+         If doing_preview Then
+            PrintPreviewDialog1.Document = PrintDocument1
+            PrintPreviewDialog1.ShowDialog(Me)
+         Else
+            PrintDialog1.Document = PrintDocument1
+            If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then PrintDocument1.Print()
+         End If
+      Catch ex As Exception
+         MsgBox("Process_Print_Button rtn failed: " & ex.ToString)
+      End Try
+   End Sub
+
+   Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+      Dim lineHeight As Single = printFont.GetHeight(e.Graphics)
+      Dim linesPerPage As Integer = CInt(Int(e.MarginBounds.Height / lineHeight))
+      Dim header() As String = {"    M K S   U N I V E R S   S Y S T E M (c) 1986-2017   Ver " + rtn.z_rpt_version, _
+         DateString & Space(14) & display_program_name & " FILE" & Space(17) & TimeString(), _
+         Space(20) & rtn.z_user_name, "", "Index Description                            Creation Date"}
+      Dim indexArray() As String = tblIdx.indexList
+      Dim count As Integer = 0
+      For Each line In header
+         e.Graphics.DrawString(line, printFont, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top + count * lineHeight)
+         count += 1
+      Next
+      Do While print_page_count < indexArray.Length And count < linesPerPage
+         e.Graphics.DrawString(indexArray(print_page_count), printFont, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top + count * lineHeight)
+         print_page_count += 1
+         count += 1
+      Loop
+      e.HasMorePages = print_page_count < indexArray.Length
+      If Not e.HasMorePages Then print_page_count = 0
    End Sub
 
 
