@@ -53,7 +53,7 @@ Public Class Selfil
         ' SelfilTable 0 means no table, and a chained table is loaded only when a primary one is.
         If setup.SelfilTable > 0 Then
             selfil_record = getSelfil(setup.SelfilTable.ToString("000"))
-            If setup.ChainedTable > 0 Then selfil_chain = getSelfil(setup.ChainedTable.ToString("000"))
+            If setup.ChainedTable > 0 Then selfil_chained = getSelfil(setup.ChainedTable.ToString("000"))
         End If
         WriteSetup()
         runtime = New SelfilRuntime(Me)   ' allow read/update
