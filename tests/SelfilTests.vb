@@ -119,6 +119,18 @@ Public Class SelfilTests
     End Sub
 
     <Fact>
+    Public Sub NewSelectionDropsTheChain()
+        Dim uv As Routines = MakeData()
+        Dim sel As New Selfil(uv)
+        sel.SetSelection("002")
+        sel.runparms.ChainedTable = 3
+        sel.selfil_chain = "2"
+        Assert.Equal(New Integer() {5}, Run(sel))
+        sel.SetSelection("002")
+        Assert.Equal(New Integer() {2, 5, 8}, Run(sel))
+    End Sub
+
+    <Fact>
     Public Sub UpdateWritesChangedCardBack()
         Dim uv As Routines = MakeData()
         Dim sel As New Selfil(uv)

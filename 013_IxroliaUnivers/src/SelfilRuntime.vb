@@ -348,8 +348,8 @@ check_selfil:
 
                 If passes_selfil_criteria Then
                     ' The chain record is only checked after the main record passes. Both must
-                    ' pass, and an empty chain counts as passed.
-                    If Mid(sel.selfil_chain, 136, 1) = vbNullChar Then GoTo selfil_satisfied
+                    ' pass, and an empty chain, or none in the run parameters, counts as passed.
+                    If sel.runparms.ChainedTable = 0 OrElse Mid(sel.selfil_chain, 136, 1) = vbNullChar Then GoTo selfil_satisfied
                     Selfil_Criteria_Check(sel.selfil_chain)
                     If passes_selfil_criteria Then GoTo selfil_satisfied
                     ' A rejected record yields no series-card passes, so the next pass reads the
