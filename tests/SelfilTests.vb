@@ -119,6 +119,15 @@ Public Class SelfilTests
     End Sub
 
     <Fact>
+    Public Sub StaticIndexReadsParcelsInItsOrder()
+        Dim uv As Routines = MakeData()
+        Put(uv.z_data_path & "U155N012", Routines.GetPPNStr(9) & Chr(1) & Routines.GetPPNStr(3) & Chr(1) & Routines.GetPPNStr(5) & Chr(1))
+        Dim p As Selfil.SelfilParms = Parms(uv, "001")
+        p.KeyNumb = 12
+        Assert.Equal(New Integer() {9, 3, 5}, Run(New Selfil(uv, p)))
+    End Sub
+
+    <Fact>
     Public Sub NewSelectionDropsTheChain()
         Dim uv As Routines = MakeData()
         Dim sel As New Selfil(uv)
