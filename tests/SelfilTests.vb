@@ -80,12 +80,15 @@ Public Class SelfilTests
     End Function
 
     <Fact>
-    Public Sub KeyRangeReadsParcelsBetweenLowAndHighPPN()
+    Public Sub KeyRangeReadsParcelsBetweenLowAndHighPPNOnEveryRun()
         Dim uv As Routines = MakeData()
         Dim p As Selfil.SelfilParms = Parms(uv, "001")
         p.LowKeyVal = Routines.Pad_With_Nulls("3", 30)
         p.HighKeyVal = Routines.Pad_With_Nulls("6", 30)
-        Assert.Equal(New Integer() {3, 4, 5, 6}, Run(New Selfil(uv, p)))
+        Dim sel As New Selfil(uv, p)
+        Assert.Equal(New Integer() {3, 4, 5, 6}, Run(sel))
+        ' A second run through the same Selfil (GAR's Start again) reads the same range.
+        Assert.Equal(New Integer() {3, 4, 5, 6}, Run(sel))
     End Sub
 
     <Fact>

@@ -52,6 +52,8 @@ Friend Class SelfilRuntime
     '   if static number, then number of index
     Private staticFile As Integer = 109             ' File pointer for static index file
     Private EndOfFile As Boolean = False            ' Static EOF flag (read functions)
+    Private b_low_key As String                     ' Key range of this scan; the run parameters
+    Private b_high_key As String                    '   keep the values as the user gave them
 #End Region
 #Region " Public Properties "
     ' For exposing to clients
@@ -146,18 +148,19 @@ read_next_record:
                 b_max_base_rcds = b_max_base_rcds + Asc(Mid(DBuf(1), 10, 1)) * 16777216
                 ' force the high and low key values within range of non-displayable
                 ' characters, but only if the field number is 1.
+                b_low_key = sel.runparms.LowKeyVal : b_high_key = sel.runparms.HighKeyVal
                 If sel.runparms.KeyNumb = 1 Then
                     ' A low key starting with Chr(0) or a high key starting with Chr(255) already
                     ' marks an open end of the range and is left unchanged.
                     If Asc(Mid(sel.runparms.LowKeyVal, 1, 1)) > 0 Then
                         Dim temp_string As String
                         temp_string = Routines.GetPPNStr(sel.runparms.LowKeyVal)
-                        sel.runparms.LowKeyVal = temp_string & StrDup(27, vbNullChar)
+                        b_low_key = temp_string & StrDup(27, vbNullChar)
                     End If
                     If Asc(Mid(sel.runparms.HighKeyVal, 1, 1)) < 255 Then
                         Dim temp_string As String
                         temp_string = Routines.GetPPNStr(sel.runparms.HighKeyVal)
-                        sel.runparms.HighKeyVal = temp_string & StrDup(27, vbNullChar)
+                        b_high_key = temp_string & StrDup(27, vbNullChar)
                     End If
                 End If
                 ' Get first record's values.
@@ -189,7 +192,7 @@ read_next_record:
                     staticIndex = 0
                     b_which_key = sel.runparms.KeyNumb
                     BKeyLen = b_univers_base_keylen(b_which_key)
-                    BKey = Routines.Pad_With_Nulls(sel.runparms.LowKeyVal, BKeyLen)
+                    BKey = Routines.Pad_With_Nulls(b_low_key, BKeyLen)
                     BOper = 9           ' Get Greater or Equal
                 End If
                 ' assign only applicable values to call parameters.
@@ -294,7 +297,7 @@ read_next_record:
             ' means no further record.
             If BStat = 9 Or _
                (sel.runparms.NumbFinds > 0 And b_found_count >= sel.runparms.NumbFinds) _
-               Or (Left(BKey, BKeyLen) > Left(sel.runparms.HighKeyVal, BKeyLen)) Then
+               Or (Left(BKey, BKeyLen) > Left(b_high_key, BKeyLen)) Then
                 EndOfFile = True
             End If
             ' Check if end of file
