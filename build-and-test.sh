@@ -6,7 +6,7 @@ dotnet build Univers.slnx -nologo -v q
 runner="$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -n 1)"
 export MONO_IOMAP=all
 set +e
-xvfb-run -a mono "$runner" bin/UniversTests.dll -xml bin/test-results.xml -parallel none
+xvfb-run -a mono "$runner" bin/UniversTests.dll -xml bin/test-results.xml -parallel none -noshadow
 rc=$?
 set -e
 python3 - <<'PY'
