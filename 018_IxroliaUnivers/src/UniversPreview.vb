@@ -46,7 +46,6 @@ Public Class UniversPreview
         area.Controls.Add(picture)
         Controls.Add(area)
         Controls.Add(toolBar)
-        StartPosition = FormStartPosition.CenterParent
     End Sub
 
     ''' <summary>Set while pages are generated, also from a worker thread.</summary>
@@ -92,7 +91,8 @@ Public Class UniversPreview
     Private Sub UniversPreview_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         textButton.Visible = allowTextSave
         Cursor = Cursors.WaitCursor
-        Refresh()
+        ' Paint the window before the pages are generated, so their progress shows.
+        Application.DoEvents()
         Try
             Dim recorder As New PageRecorder
             recorder.preview = Me
