@@ -22,7 +22,7 @@ Public Class UniversPreview
     Private customZoom As Single = 1
     Private cancelDlg As CancelSaveAs
 
-    Private WithEvents toolBar As New ToolStrip
+    Private toolBar As New ToolStrip
     Private WithEvents printButton As New ToolStripButton("Print")
     Private WithEvents textButton As New ToolStripButton("Save as Text")
     Private WithEvents zoomBox As New ToolStripComboBox
