@@ -183,7 +183,7 @@ Module ParList
          DebugOut(DebugMode, "After call to GetCrd")
          ' Counts characters before the first NUL. The appended NUL ensures a match, so "ABC" with
          ' no NUL gives 3.
-         MaxKeyNum = InStr(KeyItm & Chr$(0), Chr$(0)) - 1
+         MaxKeyNum = InStr(KeyItm & Chr(0), Chr(0)) - 1
          If ParcelKeyNum < 1 Or ParcelKeyNum > MaxKeyNum Then Err.Raise(vbObjectError + 1112)
 
          ' The 10th byte of the card type entry gives the number of fields on the card; every

@@ -731,7 +731,7 @@ Module Update
             'Write the value to the database
             DebugOut(DebugMode, _
                 String.Format("Card({0}) Factor({1}) Type({2}) Pos({3}) Len({4}) In[{5}] Out[{6}]", _
-                               CardNum, I, FactorType, FactorPosition, FactorSize, TMPNEW, StringToHex.StrToHex(Text)))
+                               CardNum, I, FactorType, FactorPosition, FactorSize, TMPNEW, Routines.Convert_String_to_Hex(Text)))
 
             ' A Mid assignment never changes the length of RecBuf, and it replaces at most
             ' FactorSize characters.
