@@ -847,6 +847,7 @@ Continue_I: Next I
         If DebugMsgs = True Then My.Application.Log.WriteEntry("Line 530")
 
         BOper = 2                ' INSERT BRECORD
+        Mid$(ParcelKeyValue2, 5, 1) = Chr(1)  ' the new card is series 1; DeleteBRecord left the old last series here
         BKey = ParcelKeyValue2
         BKeyNbr = ParcelKeyNum2 - 1
         ' The new record starts with the six-character key and is padded with nulls to the card's
