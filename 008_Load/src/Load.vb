@@ -378,7 +378,7 @@ Add_Date:
         StrDataOut.Close()
     End Sub
     '------------------------------------------------------------------------------------------------------------
-    Sub ReadBRecord(ByVal CardNum As Integer, ByVal BRecLen As Integer, ByVal ParcelKeyNum As Integer, ByVal ParcelKeyValue As String, ByRef RecBuf As String, ByVal BOper As Integer, ByVal BStat As Integer)
+    Sub ReadBRecord(ByVal CardNum As Integer, ByVal BRecLen As Integer, ByVal ParcelKeyNum As Integer, ByVal ParcelKeyValue As String, ByRef RecBuf As String, ByRef BOper As Integer, ByRef BStat As Integer)
         ' The Btrieve file name is null-terminated. The data buffer is sized to the card's record
         ' length.
         BFilNam = uv.z_data_path & "U020NB" & Right(Str(100 + CardNum), 2) & ".MKD" & vbNullChar : DBuf = StrDup(BRecLen, vbNullChar)
