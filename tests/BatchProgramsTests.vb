@@ -11,8 +11,7 @@ Public Class BatchProgramsTests
 
     ''' <summary>Copies sample/data, ws and exe into a scratch folder and fills in the paths.</summary>
     Public Sub New()
-        Dim bin As String = IO.Path.GetDirectoryName(GetType(BatchProgramsTests).Assembly.Location)
-        Dim sample As String = IO.Path.Combine(bin, "..", "sample")
+        Dim sample As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "sample")
         Dim run As String = TestData.NewFolder()
         For Each d As String In {"data", "ws", "exe"}
             For Each f As String In IO.Directory.GetFiles(IO.Path.Combine(sample, d), "*", IO.SearchOption.AllDirectories)
@@ -36,7 +35,7 @@ Public Class BatchProgramsTests
         Dim lines() As String = IO.File.ReadAllLines(u000n)
         lines(8) = key
         IO.File.WriteAllLines(u000n, lines)
-        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & IO.Path.Combine(IO.Path.GetDirectoryName(GetType(BatchProgramsTests).Assembly.Location), exe & ".exe") & """ " & args)
+        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe & ".exe") & """ " & args)
         psi.WorkingDirectory = ws
         psi.UseShellExecute = False
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
