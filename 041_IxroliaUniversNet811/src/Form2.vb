@@ -1025,6 +1025,18 @@ Public Class Form2
         End Try
 
     End Sub
+    Private Sub txt_srch_position1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_position1.Leave
+        Try
+            If Val(txt_srch_position1.Text) = ud_data_starting_pos Then
+                Exit Sub
+            End If
+            something_changed = True
+            ud_data_starting_pos = Val(txt_srch_position1.Text)
+        Catch ex As Exception
+            MsgBox("txt_srch_position1_Leave rtn failed: " & ex.ToString)
+        End Try
+
+    End Sub
     Private Sub txt_low_limit_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_low_limit.Leave
         Try
             Select Case main_form.nf_type(ud_card_type - 1, ud_item_nr - 1)
