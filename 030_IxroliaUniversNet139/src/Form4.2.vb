@@ -100,7 +100,7 @@ Partial Public Class Form4
         editorForm = New Form2(f, False)
         ' This reads f.rtn, so it throws NullReferenceException when f is Nothing, after form1 and
         ' editorForm have already been assigned.
-        sel = New Selfil.Selfil(f.rtn, s)
+        sel = New Selfil(f.rtn, s)
     End Sub
 
 #End Region
