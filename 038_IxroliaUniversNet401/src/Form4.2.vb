@@ -183,6 +183,7 @@ Partial Public Class Form4
     Public Sub New(ByVal f As Form1, ByVal s As Selfil.SelfilParms)
         InitializeComponent()
         mainForm = f
+        form1 = f
         mainForm.ul = 1
         editorForm = New Form2(f)
         editorForm.Update_UD_Items_From_Table()

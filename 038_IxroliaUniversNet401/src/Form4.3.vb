@@ -520,6 +520,27 @@ ok:
 
         '=========================================================
     End Sub
+    ''' <summary>
+    ''' Takes the factors of every defined cross tab from the current record, then adds the record
+    ''' to that tab's statistics. A factor whose card the record lacks is marked with Datf -1.
+    ''' </summary>
+    Private Sub Process_Record_Fields_by_Data_Type()
+        Recount = Recount + 1
+        For K = 1 To TTLINE
+            For H = 1 To 3
+                Datf(K, H) = 0
+                If CrdNum(K, H) <> 0 Then
+                    If sel.DBuf(CrdNum(K, H)) = Nothing Then
+                        Datf(K, H) = -1
+                    Else
+                        Export_Data(CrdNum(K, H), ItmNum(K, H))
+                        Data(K, H) = temp_export_field
+                    End If
+                End If
+            Next
+            Call Calc_Record_Stats()
+        Next
+    End Sub
     Private Sub Calc_Record_Stats()
 
         ' Compute Percentages if report is an N or Q type at Individual Card Recors

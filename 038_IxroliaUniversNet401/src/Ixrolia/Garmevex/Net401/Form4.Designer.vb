@@ -1,5 +1,3 @@
-Imports Ixrolia.Univers.Net401
-Namespace Global.Ixrolia.Garmevex.Net401
 Partial Class Form4
     Inherits System.Windows.Forms.Form
 
@@ -881,4 +879,3 @@ Partial Class Form4
     End Sub
 
 End Class
-End Namespace
