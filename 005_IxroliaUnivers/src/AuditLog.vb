@@ -216,5 +216,48 @@ Public Class AuditList
         logdataset = uv.z_data_path & "U089NA" & uv.z_ver & uv.z_user
     End Sub
 
+    ''' <summary>
+    ''' Reads the audit entries, records 2 up to the pointer in sys record 15, for the report's binding source.
+    ''' </summary>
+    Public Function AuditRecs() As List(Of AuditRec)
+        Dim s, retstr As String
+        Dim RecNumber As Integer
+
+        loglist = New List(Of AuditRec)
+        s = Space(4)
+        ' File 1 must be the sys parameter file for GetSys.
+        FileOpen(1, syspar, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 4)
+        GetSys(15, s)
+        FileClose(1)
+        RecNumber = Routines.Convert_String_to_Integer(Left(s, 2))
+        If Not IO.File.Exists(logdataset) Then Return loglist
+
+        FileOpen(3, logdataset, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 58)
+        For r As Integer = 2 To RecNumber
+            retstr = Space(58)
+            FileGet(3, retstr, r, True)
+            _auditrec = New AuditRec
+            _auditrec.RecNo = r
+            _auditrec.User = Mid(retstr, 13, 3)
+            _auditrec.LoggedOn = AuditTime(Mid(retstr, 1, 6))
+            _auditrec.LoggedOff = AuditTime(Mid(retstr, 7, 6))
+            For i As Integer = 0 To AuditRec.NumberMods - 1
+                _auditrec.ModuleAccess(i) = Asc(Mid(retstr, 19 + i, 1))
+            Next
+            loglist.Add(_auditrec)
+        Next
+        FileClose(3)
+        Return loglist
+    End Function
+
+    ''' <summary>
+    ''' Month, day, two-byte year, hour, minute as the audit record holds them; a session not yet
+    ''' signed off has zeros and gives DateTime.MinValue.
+    ''' </summary>
+    Private Shared Function AuditTime(ByVal t As String) As DateTime
+        If Asc(Mid(t, 1, 1)) = 0 Then Return DateTime.MinValue
+        Return New DateTime(Routines.Convert_String_to_Integer(Mid(t, 3, 2)), Asc(Mid(t, 1, 1)), Asc(Mid(t, 2, 1)), _
+                            Asc(Mid(t, 5, 1)), Asc(Mid(t, 6, 1)), 0)
+    End Function
 
 End Class
