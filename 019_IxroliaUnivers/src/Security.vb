@@ -170,8 +170,8 @@ Public Class Security
 		MinPWLen = "6"     'default minimum length
 
 		Initial = Ixrolia.Univers.Routines.Convert_Integer_to_String(compressInitials(secAdmin)) & StrDup(16, Chr(0)) 'administrator
-		PsWd = passWord & StrDup(Asc(MinPWLen) - Len(passWord), Chr(0)) _
-			  & StrDup(8 * Asc(MinPWLen), Chr(0)) 'extra characters for sign-on of users 2 to 9
+		PsWd = passWord & StrDup(CInt(MinPWLen) - Len(passWord), Chr(0)) _
+			  & StrDup(8 * CInt(MinPWLen), Chr(0)) 'extra characters for sign-on of users 2 to 9
 
 		RWLvl = StrDup(1, Chr(255)) & StrDup(8, Chr(0))
 		ModAcc = StrDup(34, Chr(0))
@@ -184,6 +184,7 @@ Public Class Security
 
 		SecurBuf = VerCr & Chr(uv.lsn) & ChrW(0)
 		FilePut(2, SecurBuf, 1, True)        'write record 1 to file
+		AdminHasLock = True              'byte 253 holds this station's lsn: the administrator lock, released at close
 		SecurBuf = StrDup(254, Chr(0))
 		For I As Integer = 2 To 25        'clear other records
 			FilePut(2, SecurBuf, I, True)
