@@ -8,6 +8,7 @@ Public Class Net015
     ''' </summary>
     Private SecLevels As String() = {"Public", "ReadOnly", "Normal", "Administrator"}
     Private _UserAddedRowIndex As Integer = -1
+    Private _RowChanged As Boolean
     Public Sub New()
         uv = New Routines() ' <== Instantiate Utility Module
 
@@ -476,7 +477,7 @@ Public Class Net015
                        "Existing entries must be removed before more may be added", MsgBoxStyle.Information, "User Limit Reached")
                 DataGridView1.AllowUserToAddRows = False
             End If
-        ElseIf DataGridView1.IsCurrentRowDirty Then ' an existing row, not just entered, was modified
+        ElseIf DataGridView1.IsCurrentRowDirty OrElse _RowChanged Then ' an existing row, not just entered, was modified
             If sec.updateUser(DataGridView1.CurrentRow.Cells(0).Value, _
                            DataGridView1.CurrentRow.Cells(1).Value, _
                            mapSecLevel(DataGridView1.CurrentRow.Cells(2).Value)) Then
@@ -488,6 +489,29 @@ Public Class Net015
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono's DataGridView raises no RowValidating, raises UserAddedRow at other moments than .NET, and its
+    ''' IsCurrentRowDirty is only the current cell's, already committed when the row is left. There the row being
+    ''' edited counts as added while sec does not hold its initials, and RowLeave runs RowValidating for a row
+    ''' whose cells changed.
+    ''' </summary>
+    Private ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
+        If OnMono Then _UserAddedRowIndex = If(sec.findPosition(DataGridView1.Rows(e.RowIndex).Cells(0).Value) = 0, e.RowIndex, -1)
+    End Sub
+
+    Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+        _RowChanged = True
+    End Sub
+
+    Private Sub DataGridView1_RowLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.RowLeave
+        If _RowChanged AndAlso OnMono Then
+            DataGridView1_RowValidating(sender, New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex))
+        End If
+        _RowChanged = False
     End Sub
 
     ''' <summary>
