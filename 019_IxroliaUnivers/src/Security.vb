@@ -135,7 +135,7 @@ Public Class Security
 	''' <returns>Array containing up to 34 bytes whose value denote valid Univers modules</returns>
 	Public ReadOnly Property ModAccList() As Byte()
 		Get
-			Return System.Text.Encoding.GetEncoding(0).GetBytes(ModAcc)
+			Return System.Text.Encoding.GetEncoding(1252).GetBytes(ModAcc)
 		End Get
 	End Property
 	''' <summary>
