@@ -134,17 +134,17 @@ Top:
 
         ' Bytes 2-3 of sys record lsn*50+51 keep this station's entry number for closeAuditRec;
         ' for lsn 2 that is record 151.
-        FileGet(1, s, (uv.lsn * 50) + 51)      'now record the new record number in the user's sys record so it can be used as a pointer at sign off
+        FileGet(1, s, (uv.lsn * 50) + 51, True)      'now record the new record number in the user's sys record so it can be used as a pointer at sign off
         Mid(s, 2, 2) = Routines.Convert_Integer_to_String(CShort(RecNumber))
-        FilePut(1, s, (uv.lsn * 50) + 51)
+        FilePut(1, s, (uv.lsn * 50) + 51, True)
 
 
         FileOpen(3, uv.AuditFileName, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, 58)
         retstr = Space(58)
 
         If RecNumber = 2 Then
-            retstr = uv.z_ver & uv.z_user & " Univers -- (c) 1988, 2012 -- Ixrolia Technologies Inc"
-            FilePut(3, retstr, 1)
+            Mid(retstr, 1) = uv.z_ver & uv.z_user & " Univers -- (c) 1988, 2012 -- Ixrolia Technologies Inc"
+            FilePut(3, retstr, 1, True)
         End If
 
         dt = Now()
@@ -163,7 +163,7 @@ Top:
         Mid(retstr, 1, 6) = Chr(month) & Chr(day) & Routines.Convert_Integer_to_String(CShort(year)) & Chr(hour) & Chr(minute)   'this also handles year 2000 issue
         Mid(retstr, 13, 5) = uv.userID & Chr(status) & Chr(mod_index)
 
-        FilePut(3, retstr, RecNumber)
+        FilePut(3, retstr, RecNumber, True)
         FileClose(3)
         ' Closing all files also releases file 1.
         FileClose()
@@ -193,10 +193,10 @@ Top:
         svar2 = svar2 & Chr(DateAndTime.Hour(dt)) & Chr(Minute(dt))       'this also handles year 2000 issue
 
         s = Space(58)
-        FileGet(3, s, logindex)
+        FileGet(3, s, logindex, True)
         Mid(s, 7, 6) = svar2 'mark the signoff time
         Mid(s, 19, 34) = uniquestuff
-        FilePut(3, s, logindex)
+        FilePut(3, s, logindex, True)
 
         FileClose()  'Close the Audit and SysParameter files
     End Sub
