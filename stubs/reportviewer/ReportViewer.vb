@@ -30,5 +30,6 @@ Public Class ReportViewer
     ''' <summary>Binds the grid to the first data source, so the records show.</summary>
     Public Sub RefreshReport()
         If LocalReport.DataSources.Count > 0 Then grid.DataSource = LocalReport.DataSources(0).Value
+        grid.AutoResizeColumns()
     End Sub
 End Class
