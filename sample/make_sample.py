@@ -2,7 +2,7 @@
 """Writes the binary files of sample/data: the U020 dictionary (NC, NA, NF, NR, NL, NV), U011NS70.USR in the
 form the LSN-1 reset keeps, and the nine card files U020NB01-09.MKD in the record-manager stand-in's format
 (stubs/btrieve/README.md). Layouts: shared/notes/README.md 2.1, 2.7, 2.8. Run from anywhere; rewrites its output."""
-import os, struct, datetime
+import os, struct, sys, datetime
 
 DATA = os.path.join(os.path.dirname(os.path.abspath(__file__)), 'data')
 SIG = b'70.USR  Univers '
@@ -268,6 +268,11 @@ def cards():
 
 
 if __name__ == '__main__':
+    if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
+        for c, (name, lay, reclen) in enumerate(LAYOUT):
+            print('\n'.join('%d %s %3d %-20s type %d size %3d pos %4d' % (c + 1, name, *((v[0], k) + v[1:]))
+                            for k, v in lay.items() if not k.startswith('SPARE')))
+        sys.exit()
     os.makedirs(DATA, exist_ok=True)
     dictionary()
     syspar(len(PARCELS))
