@@ -31,4 +31,14 @@ Public Module TestData
         Next
         Return ws
     End Function
+
+    ''' <summary>
+    ''' The workstation as a module sees it: the current folder is ws, and Routines reads the desktop's hand-off files there.
+    ''' </summary>
+    Public Function Workstation(ByVal ws As String) As Routines
+        ChDir(ws)
+        Dim uv As New Routines
+        uv.Get_Common_Block_File()
+        Return uv
+    End Function
 End Module
