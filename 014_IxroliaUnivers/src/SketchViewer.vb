@@ -27,7 +27,7 @@ Public Class SketchViewer
 
    End Sub
 
-   <Security.Permissions.PermissionSetAttribute(Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
+   <Global.System.Security.Permissions.PermissionSetAttribute(Global.System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
    Private Sub SketchViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
       uv.Get_Common_Block_File()
       vectorsFilePath = uv.z_start_in_path & "\vectors" & uv.NetStation
@@ -140,7 +140,7 @@ Public Class SketchViewer
          sketch = New SketchImage(uv, LCI, vectors, additions)
 
          sketch.writeSketchJPG(uv.z_start_in_path, "sketch")
-         PictureBox1.Load(uv.z_start_in_path & "\sketch.jpg")
+         PictureBox1.Load(Path.Combine(uv.z_start_in_path, "sketch.jpg"))
       Catch ex As Exception
          MsgBox("Unable to a produce a sketch due to the following exception:" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "SketchViewer Failure")
          My.Application.Log.WriteException(ex, TraceEventType.Error, "SketchViewer loadSketchImage()")
