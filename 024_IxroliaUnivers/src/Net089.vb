@@ -9,7 +9,7 @@ Module Net089
     Dim uv As New Routines
     Sub Main()
         uv.Issu = "7.60.66.1"
-        Dim MySec As Global.Security
+        Dim MySec As Ixrolia.Univers.Security
 1:      Try
             uv.Get_Common_Block_File()
             ' A z_1 of 0 raises 1100 above vbObjectError (-2147221504 + 1100 = -2147220404),
@@ -26,7 +26,7 @@ Module Net089
                 Err.Raise(-2147220402)
             End If
 10:         uv.ModuleRevision(21, uv.Issu)
-30:         MySec = New Global.Security(uv)
+30:         MySec = New Ixrolia.Univers.Security(uv)
             If MySec.isLive Then
                 AuditLog.closeAuditRec(uv)
             End If
