@@ -134,17 +134,17 @@ Top:
 
         ' Bytes 2-3 of sys record lsn*50+51 keep this station's entry number for closeAuditRec;
         ' for lsn 2 that is record 151.
-        FileGet(1, s, (uv.lsn * 50) + 51)      'now record the new record number in the user's sys record so it can be used as a pointer at sign off
+        FileGet(1, s, (uv.lsn * 50) + 51, True)      'now record the new record number in the user's sys record so it can be used as a pointer at sign off
         Mid(s, 2, 2) = Routines.Convert_Integer_to_String(CShort(RecNumber))
-        FilePut(1, s, (uv.lsn * 50) + 51)
+        FilePut(1, s, (uv.lsn * 50) + 51, True)
 
 
         FileOpen(3, uv.AuditFileName, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, 58)
         retstr = Space(58)
 
         If RecNumber = 2 Then
-            retstr = uv.z_ver & uv.z_user & " Univers -- (c) 1988, 2012 -- Ixrolia Technologies Inc"
-            FilePut(3, retstr, 1)
+            Mid(retstr, 1) = uv.z_ver & uv.z_user & " Univers -- (c) 1988, 2012 -- Ixrolia Technologies Inc"
+            FilePut(3, retstr, 1, True)
         End If
 
         dt = Now()
@@ -163,7 +163,7 @@ Top:
         Mid(retstr, 1, 6) = Chr(month) & Chr(day) & Routines.Convert_Integer_to_String(CShort(year)) & Chr(hour) & Chr(minute)   'this also handles year 2000 issue
         Mid(retstr, 13, 5) = uv.userID & Chr(status) & Chr(mod_index)
 
-        FilePut(3, retstr, RecNumber)
+        FilePut(3, retstr, RecNumber, True)
         FileClose(3)
         ' Closing all files also releases file 1.
         FileClose()
@@ -193,10 +193,10 @@ Top:
         svar2 = svar2 & Chr(DateAndTime.Hour(dt)) & Chr(Minute(dt))       'this also handles year 2000 issue
 
         s = Space(58)
-        FileGet(3, s, logindex)
+        FileGet(3, s, logindex, True)
         Mid(s, 7, 6) = svar2 'mark the signoff time
         Mid(s, 19, 34) = uniquestuff
-        FilePut(3, s, logindex)
+        FilePut(3, s, logindex, True)
 
         FileClose()  'Close the Audit and SysParameter files
     End Sub
@@ -216,5 +216,48 @@ Public Class AuditList
         logdataset = uv.z_data_path & "U089NA" & uv.z_ver & uv.z_user
     End Sub
 
+    ''' <summary>
+    ''' Reads the audit entries, records 2 up to the pointer in sys record 15, for the report's binding source.
+    ''' </summary>
+    Public Function AuditRecs() As List(Of AuditRec)
+        Dim s, retstr As String
+        Dim RecNumber As Integer
+
+        loglist = New List(Of AuditRec)
+        s = Space(4)
+        ' File 1 must be the sys parameter file for GetSys.
+        FileOpen(1, syspar, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 4)
+        GetSys(15, s)
+        FileClose(1)
+        RecNumber = Routines.Convert_String_to_Integer(Left(s, 2))
+        If Not IO.File.Exists(logdataset) Then Return loglist
+
+        FileOpen(3, logdataset, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 58)
+        For r As Integer = 2 To RecNumber
+            retstr = Space(58)
+            FileGet(3, retstr, r, True)
+            _auditrec = New AuditRec
+            _auditrec.RecNo = r
+            _auditrec.User = Mid(retstr, 13, 3)
+            _auditrec.LoggedOn = AuditTime(Mid(retstr, 1, 6))
+            _auditrec.LoggedOff = AuditTime(Mid(retstr, 7, 6))
+            For i As Integer = 0 To AuditRec.NumberMods - 1
+                _auditrec.ModuleAccess(i) = Asc(Mid(retstr, 19 + i, 1))
+            Next
+            loglist.Add(_auditrec)
+        Next
+        FileClose(3)
+        Return loglist
+    End Function
+
+    ''' <summary>
+    ''' Month, day, two-byte year, hour, minute as the audit record holds them; a session not yet
+    ''' signed off has zeros and gives DateTime.MinValue.
+    ''' </summary>
+    Private Shared Function AuditTime(ByVal t As String) As DateTime
+        If Asc(Mid(t, 1, 1)) = 0 Then Return DateTime.MinValue
+        Return New DateTime(Routines.Convert_String_to_Integer(Mid(t, 3, 2)), Asc(Mid(t, 1, 1)), Asc(Mid(t, 2, 1)), _
+                            Asc(Mid(t, 5, 1)), Asc(Mid(t, 6, 1)), 0)
+    End Function
 
 End Class
