@@ -3,19 +3,6 @@
 ''' </summary>
 Public Class SketchTests
 
-    ' A station folder for LSN 1 as the Loader leaves it, with the data folder's Addition.xml.
-    Private Shared Function Station() As String
-        Dim root As String = TestData.NewFolder()
-        Dim ws As String = IO.Path.Combine(root, "ws")
-        Dim data As String = IO.Path.Combine(root, "data")
-        IO.Directory.CreateDirectory(ws)
-        IO.Directory.CreateDirectory(data)
-        IO.File.WriteAllText(IO.Path.Combine(data, "Addition.xml"), "<ADDITIONS><ADDITION><CODE>10</CODE><DESCR>ONE STORY FRAME</DESCR></ADDITION></ADDITIONS>")
-        IO.File.WriteAllText(IO.Path.Combine(ws, "U000V000"), "CLT=001" & vbCrLf & "1" & vbCrLf)
-        IO.File.WriteAllText(IO.Path.Combine(ws, "U000N001"), String.Join(vbCrLf, "-1", "", "70", ".USR", root & "\", data & "\", "1", "7.60", "") & vbCrLf)
-        Return ws
-    End Function
-
     Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
         Dim until As Date = Now.AddSeconds(20)
         Do Until done() OrElse Now > until
@@ -27,10 +14,10 @@ Public Class SketchTests
 
     <Fact>
     Public Sub ViewerDrawsVectorsFileAndRedrawsWhenItChanges()
-        Dim ws As String = Station()
+        ' The sample's station 1 with its hand-made vectors file (a main area and a garage).
+        Dim ws As String = TestData.Sample()
         Dim vectors As String = IO.Path.Combine(ws, "vectors.001")
         Dim jpg As String = IO.Path.Combine(ws, "sketch.jpg")
-        IO.File.WriteAllText(vectors, "LCI=R" & vbCrLf & "[VECTORS]" & vbCrLf & "V=A0CR40D30L40U30F" & vbCrLf & "V=A1R40CR20D20L20U20F" & vbCrLf & "[ADDITIONS]" & vbCrLf & "0=10" & vbCrLf & "1=31" & vbCrLf)
         Dim before As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = ws
         Dim viewer As New SketchViewer()
@@ -52,7 +39,7 @@ Public Class SketchTests
     <Fact>
     Public Sub AreaSizesGoToTheSlotOfTheAreaNumber()
         Dim uv As New Routines
-        uv.z_data_path = IO.Path.GetDirectoryName(Station()) & "\data\"
+        uv.z_data_path = IO.Path.Combine(IO.Path.GetDirectoryName(TestData.Sample()), "data") & "\"
         Dim additions(15) As String
         additions(0) = "10      "
         additions(2) = "31      "
