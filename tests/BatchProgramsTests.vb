@@ -9,22 +9,9 @@ Public Class BatchProgramsTests
     Private ReadOnly ws As String
     Private ReadOnly data As String
 
-    ''' <summary>Copies sample/data, ws and exe into a scratch folder and fills in the paths.</summary>
     Public Sub New()
-        Dim sample As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "sample")
-        Dim run As String = TestData.NewFolder()
-        For Each d As String In {"data", "ws", "exe"}
-            For Each f As String In IO.Directory.GetFiles(IO.Path.Combine(sample, d), "*", IO.SearchOption.AllDirectories)
-                Dim target As String = IO.Path.Combine(run, d, f.Substring(IO.Path.Combine(sample, d).Length + 1))
-                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
-                IO.File.Copy(f, target)
-            Next
-        Next
-        ws = IO.Path.Combine(run, "ws")
-        data = IO.Path.Combine(run, "data")
-        For Each f As String In IO.Directory.GetFiles(ws)
-            IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace("@EXE@", IO.Path.Combine(run, "exe") & "\").Replace("@DATA@", data & "\"))
-        Next
+        ws = TestData.Sample()
+        data = IO.Path.Combine(ws, "..", "data")
     End Sub
 
     ''' <summary>As the desktop's Loader: U000V000 names the station, line 9 of U000Nnnn holds the key;
