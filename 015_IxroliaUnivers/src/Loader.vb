@@ -368,7 +368,8 @@ Public Class Loader
 
         ' hide this form once MainMenu is loaded
         Me.Hide()
-        UniversMenu.BringToFront()
+        ' Mono raises Shown before the Close that Load posts when it stops early, so no menu may exist.
+        If UniversMenu IsNot Nothing Then UniversMenu.BringToFront()
 
     End Sub
 
