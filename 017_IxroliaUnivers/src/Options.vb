@@ -16,9 +16,12 @@ Public Class Options
 
         ' Add any initialization after the InitializeComponent() call.
         ' The same sorted list the modules' selection filter boxes show, so an index means the same entry.
+        Dim selfilFile As Integer = FreeFile()
         Try
             ComboBoxSelfil.Items.AddRange(New Selfil(uv).selfil_index)
         Catch ex As Exception
+            ' Selfil leaves the file it failed on open; it took the first free number.
+            FileClose(selfilFile)
             My.Application.Log.WriteException(ex, TraceEventType.Error, "Options.New()")
         End Try
         If owner.SelfilSection < ComboBoxSelfil.Items.Count Then ComboBoxSelfil.SelectedIndex = owner.SelfilSection
