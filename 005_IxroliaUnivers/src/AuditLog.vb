@@ -185,7 +185,10 @@ Top:
         FileGet(1, uniquestuff, ((uv.lsn * 50) + 50) * 4 + 161, False)
         ' Record 1 is the header and 0 is no record, so a value below 2 means no entry was
         ' assigned.
-        If logindex < 2 Then Throw New System.ApplicationException("Audit record pointer is corrupt")
+        If logindex < 2 Then
+            FileClose(1)
+            Throw New System.ApplicationException("Audit record pointer is corrupt")
+        End If
 
         FileOpen(3, uv.AuditFileName, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, 58)
         dt = Now()
