@@ -167,6 +167,13 @@ def selection():
     write('U095NX70.USR', bytes([0]) + struct.pack('<h', 1) + b'240701000000' + bytes(294) + bytes(e))
 
 
+def indexes():
+    """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
+                         ('U203NX', 46), ('U232NX', 46), ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
+        write(name + '70.USR', bytes(reclen))
+
+
 def ymd(s):
     return float(s.replace('-', ''))
 
@@ -277,4 +284,5 @@ if __name__ == '__main__':
     dictionary()
     syspar(len(PARCELS))
     selection()
+    indexes()
     cards()

@@ -9,7 +9,6 @@ Public Class Net811Tests
     Public Sub ImportWritesEachRecordsFieldsIntoItsParcel()
         Dim ws As String = TestData.Sample()
         Dim uv As Routines = TestData.Workstation(ws)
-        IO.File.WriteAllBytes(uv.z_data_path & "U811NX" & uv.z_ver & uv.z_user, New Byte(45) {})
         ' Table 001: the parcel ID from columns 1-8, then card 1 item 16 (LAND_VALUE, a 4-byte integer) from 10-17.
         Dim table As String = uv.z_ver & uv.z_user & Chr(0) & Chr(0) & "  UNIVERS -- (c) 1986 --" & Space(4) & _
             Routines.Convert_Integer_to_String(1) & Chr(8) & Chr(0) & Chr(1) & Chr(2) & StrDup(10, Chr(0)) & StrDup(10, Chr(255)) & StrDup(10, Chr(0)) & _

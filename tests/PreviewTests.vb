@@ -57,7 +57,13 @@ Public Class PreviewTests
             If pdf IsNot Nothing Then Exit For
         Next
         Assert.NotNull(pdf)
-        Threading.Thread.Sleep(1000)
+        ' cups-pdf may still be writing it: wait until its size holds.
+        Dim size As Long = -1
+        For i As Integer = 1 To 20
+            Threading.Thread.Sleep(500)
+            If New IO.FileInfo(pdf).Length = size Then Exit For
+            size = New IO.FileInfo(pdf).Length
+        Next
         Dim content As String = System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf))
         Assert.Equal(3, System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count)
     End Sub
