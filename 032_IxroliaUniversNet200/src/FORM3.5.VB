@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Partial Friend Class Form3
+Partial Public Class Form3
     Inherits System.Windows.Forms.Form
 	
 	Public Sub Cmd_Display()

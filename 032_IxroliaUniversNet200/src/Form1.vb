@@ -116,7 +116,7 @@ Partial Public Class Form1
             ' for example, 7 -> "007 ".
             gb_selfil_selection.Text = "Selfil Selection = " & Format(sel.selfil_mods.SelfilTable, "000 ") & StrConv(Mid$(sel.selfil_rec, 1, 40), VbStrConv.ProperCase)
             ' Characters 5-44 of the index record hold the procedure name.
-            gb_value_procedure_selection.Text = display_program_name & " Selection = " & Format(u011_univers_index_report, "000 ") & StrConv(Mid$(tblIdx.get_indexRec(u011_univers_index_report), 5, 40), VbStrConv.ProperCase)
+            gb_value_procedure_selection.Text = display_program_name & " Selection = " & Format(u011_univers_index_report, "000 ") & StrConv(Mid$(tblIdx.indexRec(u011_univers_index_report), 5, 40), VbStrConv.ProperCase)
 
         Catch ex As Exception
             MsgBox("Form1_Load rtn failed: " & ex.ToString)
