@@ -396,7 +396,7 @@ Partial Public Class Form3
 		Dim nr_format_as_str As String
 		
 		nr_format_as_str = form1.sel.nr_format(Val(temp_arg3))
-		len_of_value = CInt(nr_format_as_str)
+		len_of_value = Len(nr_format_as_str)
 		
 		print_buffer = print_buffer & RSet(Format(temp_arg1, nr_format_as_str), len_of_value)
 		last_print_pos = last_print_pos + len_of_value
