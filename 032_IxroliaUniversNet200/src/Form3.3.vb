@@ -140,7 +140,7 @@ Partial Public Class Form3
             ' Directed runs print without asking.
             If directed_processing Then
                 Dim command As String = "/VALGEN=" & print_pathfile
-                Dim form_print_file As New PrintFile("/YES", command)
+                Dim form_print_file As New PrintFile("/NO", command)
                 form_print_file.Process_Print()
             Else
                 Dim done As Boolean = False

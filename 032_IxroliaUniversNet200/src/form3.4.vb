@@ -598,7 +598,7 @@ Partial Public Class Form3
 
             ' Under directed processing the output is always printed, with no dialog shown.
             If directed_processing Then
-                Dim p As New PrintFile("/YES", "/VALGEN=" + print_pathfile)
+                Dim p As New PrintFile("/NO", "/VALGEN=" + print_pathfile)
                 p.Process_Print()
             Else
                 Dim Finished As Boolean
