@@ -1,0 +1,115 @@
+''' <summary>
+''' Net201 Execute Value Procedure and its runtime Net200, on the sample: value procedure 001 rates
+''' each parcel's land (card 1 TOTAL_ACRES x the value table's rate of its LAND_USE) into LAND_VALUE.
+''' </summary>
+Public Class Net200Tests
+
+    Private Shared ReadOnly LandValue() As String = {
+        "( 001", "L 010", "g 090", "t 001 003 1013 a1 a1 010", "A 002 1015 * 003", "A 1016 002 + a0",
+        "P 1002 12 256", "P 1016 00 002", "P 1002 00 258 >S01", "T 010", "L 090", "Q"}
+
+    ''' <summary>The sample's workstation with procedure 001 and value table 001 (rows: land use 1-3, exact; one Single rate).</summary>
+    Private Shared Function Valuation(ByVal ParamArray lines() As String) As Routines
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim nx As String = uv.z_data_path & "U203NX" & uv.z_ver & uv.z_user
+        IO.File.WriteAllBytes(nx, New Byte(45) {})
+        Dim idx As New TableIndex(nx, 46, 1)
+        idx.lockIndex()
+        idx.addEntry("001", "Land value")
+        idx.unlockIndex()
+        Dim proc As String = Chr(lines.Length + 1) & StrDup(63, Chr(0))
+        For Each l As String In lines
+            proc &= LSet(l & Chr(254), 64)
+        Next
+        Dim hdr As New IO.MemoryStream
+        Dim w As New IO.BinaryWriter(hdr)
+        w.Write(New Byte() {3, 1, 2, 1}) : w.Write(New Byte(7) {})
+        w.Write(New Byte() {1, 1, 2, 0}) : w.Write(New Byte(7) {})
+        w.Write(New Byte() {4, 1, 1, 2}) : w.Write(New Byte(19 + 120) {})
+        For Each h As Short In {1S, 2S, 3S, 1S}
+            w.Write(h) : w.Write(New Byte(21) {})
+        Next
+        IO.File.WriteAllText(uv.z_data_path & "U203N001", proc, System.Text.Encoding.GetEncoding(1252))
+        IO.File.WriteAllBytes(uv.z_data_path & "U202N001" & uv.z_user, hdr.ToArray())
+        Dim cells As New IO.MemoryStream
+        Dim c As New IO.BinaryWriter(cells)
+        c.Write(100000.0F) : c.Write(250000.0F) : c.Write(5000.0F)
+        IO.File.WriteAllBytes(uv.z_data_path & "U202N001", cells.ToArray())
+        Return uv
+    End Function
+
+    Private Shared Function LandValueOf(ByVal uv As Routines, ByVal ppn As Integer) As Integer
+        Dim cards As New Routines
+        cards.z_data_path = uv.z_data_path
+        cards.z_lsn = "001"
+        cards.card_type(0) = 1
+        Dim abort, eof, maxRecs, notFound As Object
+        cards.Btrieve_Direct_Read(5, abort, eof, 1, Routines.Pad_With_Nulls(Routines.GetPPNStr(ppn), 30), maxRecs, notFound, 1)
+        Return Routines.Convert_String_to_True_Integer(Mid(cards.DBuf(1), 238, 4))
+    End Function
+
+    Private Shared Function List(ByVal uv As Routines) As Net201.Form1
+        Dim desk As New MainMenu(New System.Windows.Forms.Form, uv, Nothing)
+        Dim lst As New Net201.Form1(uv, desk)
+        lst.Show()
+        lst.SelfilComboBox.SelectedIndex = 0
+        Return lst
+    End Function
+
+    <Fact>
+    Public Sub StartOpensTheRuntimeOnTheChosenProcedure()
+        Dim uv As Routines = Valuation(LandValue)
+        Using lst As Net201.Form1 = List(uv)
+            Assert.Contains("Land value", lst.ListBox1.Items(0).ToString)
+            lst.Button_Start.PerformClick()
+            Dim run As Net200.Form1 = Assert.IsType(Of Net200.Form1)(lst.OwnedForms(0))
+            Assert.Equal("Net200001", run.Tag)
+            Assert.Equal(LandValue.Length, run.ListBox1.Items.Count)
+            Assert.Equal("( 001", Trim(run.ListBox1.Items(0).ToString))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunWritesTheValuesBackToTheCards()
+        Dim uv As Routines = Valuation("( 001", "L 010", "g 090", "t 001 003 1013 a1 a1 010", "A 002 1015 * 003", "A 1016 002 + a0", "T 010", "L 090", "Q")
+        Dim sel As New Selfil(uv)
+        sel.SetSelection(0)
+        Using run As New Net200.Form1(uv, 1S, sel.selfil_mods)
+            run.Show()
+            run.Button_Start.PerformClick()
+            Dim vg As Net200.Form3 = Assert.IsType(Of Net200.Form3)(run.OwnedForms(0))
+            vg.Button_Pause.PerformClick()
+            Assert.Equal("Status = Finished", vg.lbl_status.Text)
+        End Using
+        Assert.Equal(25000, LandValueOf(uv, 1))
+        Assert.Equal(125000, LandValueOf(uv, 4))
+        Assert.Equal(525000, LandValueOf(uv, 8))
+    End Sub
+
+    <Fact>
+    Public Sub BatchFileRunsTheProcedureUnattendedAndPrints()
+        Dim uv As Routines = Valuation(LandValue)
+        IO.File.WriteAllLines("U040NDAT.001", {"1", "2", "3", "4", "5", "6", "7", "8"})
+        Using lst As Net201.Form1 = List(uv)
+            lst.Button_Start.PerformClick()
+            Assert.Empty(lst.OwnedForms)
+        End Using
+        Assert.False(IO.File.Exists("U040NDAT.001"))
+        Assert.Empty(IO.Directory.GetFiles(CurDir(), "UVBP1*"))
+        Assert.Equal(80000, LandValueOf(uv, 2))
+    End Sub
+
+    <Fact>
+    Public Sub ZeroResetsTheStorageAreaToItsTypes()
+        Dim uv As Routines = Valuation("s 3 001 5.5", "s 1 002 ABC", "s 9 003 7", "z 001 003", "Q")
+        Using run As New Net200.Form1(uv, 1S, New Selfil(uv).selfil_mods), vg As New Net200.Form3(run)
+            vg.current_command_seq_nr = 1
+            Do Until vg.processed_quit
+                vg.Execute_Commands()
+            Loop
+            Assert.Equal(0.0F, vg.univers_data_ms(1))
+            Assert.Equal("   ", vg.univers_data_ms(2))
+            Assert.Equal(0, vg.univers_data_ms(3))
+        End Using
+    End Sub
+End Class
