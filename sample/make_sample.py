@@ -267,6 +267,22 @@ def cards():
         cardfile(c, recs[c])
 
 
+def valuation():
+    """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
+    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    and a print line per parcel."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
+    lines = ['! LAND VALUE = TOTAL ACRES X THE RATE OF THE LAND USE (TABLE 001)', '( 001', 'L 010', 'g 090',
+             't 001 003 1013 a1 a1 010', 'A 002 1015 * 003', 'A 1016 002 + a0', 'P 1002 12 256', 'P 1016 00 002',
+             'P 1002 00 258 >S01', 'T 010', 'L 090', 'Q']
+    write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
+    head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
+    head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202N001.USR', head)
+    write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -278,3 +294,4 @@ if __name__ == '__main__':
     syspar(len(PARCELS))
     selection()
     cards()
+    valuation()

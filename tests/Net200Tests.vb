@@ -4,37 +4,16 @@
 ''' </summary>
 Public Class Net200Tests
 
-    Private Shared ReadOnly LandValue() As String = {
-        "( 001", "L 010", "g 090", "t 001 003 1013 a1 a1 010", "A 002 1015 * 003", "A 1016 002 + a0",
-        "P 1002 12 256", "P 1016 00 002", "P 1002 00 258 >S01", "T 010", "L 090", "Q"}
-
-    ''' <summary>The sample's workstation with procedure 001 and value table 001 (rows: land use 1-3, exact; one Single rate).</summary>
+    ''' <summary>The sample's workstation; given lines replace procedure 001's.</summary>
     Private Shared Function Valuation(ByVal ParamArray lines() As String) As Routines
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        Dim nx As String = uv.z_data_path & "U203NX" & uv.z_ver & uv.z_user
-        IO.File.WriteAllBytes(nx, New Byte(45) {})
-        Dim idx As New TableIndex(nx, 46, 1)
-        idx.lockIndex()
-        idx.addEntry("001", "Land value")
-        idx.unlockIndex()
-        Dim proc As String = Chr(lines.Length + 1) & StrDup(63, Chr(0))
-        For Each l As String In lines
-            proc &= LSet(l & Chr(254), 64)
-        Next
-        Dim hdr As New IO.MemoryStream
-        Dim w As New IO.BinaryWriter(hdr)
-        w.Write(New Byte() {3, 1, 2, 1}) : w.Write(New Byte(7) {})
-        w.Write(New Byte() {1, 1, 2, 0}) : w.Write(New Byte(7) {})
-        w.Write(New Byte() {4, 1, 1, 2}) : w.Write(New Byte(19 + 120) {})
-        For Each h As Short In {1S, 2S, 3S, 1S}
-            w.Write(h) : w.Write(New Byte(21) {})
-        Next
-        IO.File.WriteAllText(uv.z_data_path & "U203N001", proc, System.Text.Encoding.GetEncoding(1252))
-        IO.File.WriteAllBytes(uv.z_data_path & "U202N001" & uv.z_user, hdr.ToArray())
-        Dim cells As New IO.MemoryStream
-        Dim c As New IO.BinaryWriter(cells)
-        c.Write(100000.0F) : c.Write(250000.0F) : c.Write(5000.0F)
-        IO.File.WriteAllBytes(uv.z_data_path & "U202N001", cells.ToArray())
+        If lines.Length > 0 Then
+            Dim proc As String = Chr(lines.Length + 1) & StrDup(63, Chr(0))
+            For Each l As String In lines
+                proc &= LSet(l & Chr(254), 64)
+            Next
+            IO.File.WriteAllText(uv.z_data_path & "U203N001", proc, System.Text.Encoding.GetEncoding(1252))
+        End If
         Return uv
     End Function
 
@@ -58,14 +37,14 @@ Public Class Net200Tests
 
     <Fact>
     Public Sub StartOpensTheRuntimeOnTheChosenProcedure()
-        Dim uv As Routines = Valuation(LandValue)
+        Dim uv As Routines = Valuation()
         Using lst As Net201.Form1 = List(uv)
-            Assert.Contains("Land value", lst.ListBox1.Items(0).ToString)
+            Assert.Contains("Land value by land use", lst.ListBox1.Items(0).ToString)
             lst.Button_Start.PerformClick()
             Dim run As Net200.Form1 = Assert.IsType(Of Net200.Form1)(lst.OwnedForms(0))
             Assert.Equal("Net200001", run.Tag)
-            Assert.Equal(LandValue.Length, run.ListBox1.Items.Count)
-            Assert.Equal("( 001", Trim(run.ListBox1.Items(0).ToString))
+            Assert.Equal(13, run.ListBox1.Items.Count)
+            Assert.Equal("( 001", Trim(run.ListBox1.Items(1).ToString))
         End Using
     End Sub
 
@@ -88,7 +67,7 @@ Public Class Net200Tests
 
     <Fact>
     Public Sub BatchFileRunsTheProcedureUnattendedAndPrints()
-        Dim uv As Routines = Valuation(LandValue)
+        Dim uv As Routines = Valuation()
         IO.File.WriteAllLines("U040NDAT.001", {"1", "2", "3", "4", "5", "6", "7", "8"})
         Using lst As Net201.Form1 = List(uv)
             lst.Button_Start.PerformClick()
@@ -110,6 +89,31 @@ Public Class Net200Tests
             Assert.Equal(0.0F, vg.univers_data_ms(1))
             Assert.Equal("   ", vg.univers_data_ms(2))
             Assert.Equal(0, vg.univers_data_ms(3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TableLookupInterpolatesBetweenSingleRowHeaders()
+        Dim uv As Routines = Valuation("( 002", "s 3 001 1.5", "t 002 003 001 a1 a1 090", "Q")
+        Dim head As New IO.BinaryWriter(New IO.MemoryStream)
+        head.Write(New Byte() {3, 2, 4, 4, 65, 67, 82, 69, 83, 0, 0, 0, 1, 1, 2, 0}) : head.Write(New Byte(7) {})
+        head.Write(New Byte() {4, 1, 1, 2}) : head.Write(New Byte(139) {})
+        For Each h As Single In {0.0F, 1.0F, 2.0F}
+            head.Write(h) : head.Write(New Byte(19) {})
+        Next
+        head.Write(1S) : head.Write(New Byte(21) {})
+        IO.File.WriteAllBytes(uv.z_data_path & "U202N002" & uv.z_user, CType(head.BaseStream, IO.MemoryStream).ToArray())
+        Dim cells As New IO.MemoryStream
+        For Each v As Single In {0.0F, 100.0F, 300.0F}
+            cells.Write(BitConverter.GetBytes(v), 0, 4)
+        Next
+        IO.File.WriteAllBytes(uv.z_data_path & "U202N002", cells.ToArray())
+        Using run As New Net200.Form1(uv, 1S, New Selfil(uv).selfil_mods), vg As New Net200.Form3(run)
+            vg.current_command_seq_nr = 1
+            Do Until vg.processed_quit
+                vg.Execute_Commands()
+            Loop
+            Assert.Equal(200.0, CDbl(vg.univers_data_ms(3)))
         End Using
     End Sub
 End Class
