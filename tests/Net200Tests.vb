@@ -116,4 +116,16 @@ Public Class Net200Tests
             Assert.Equal(200.0, CDbl(vg.univers_data_ms(3)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub FactorNameGivesTheCardItemsName()
+        Dim uv As Routines = Valuation("N 004 1002", "Q")
+        Using run As New Net200.Form1(uv, 1S, New Selfil(uv).selfil_mods), vg As New Net200.Form3(run)
+            vg.current_command_seq_nr = 1
+            Do Until vg.processed_quit
+                vg.Execute_Commands()
+            Loop
+            Assert.Equal("Parcel_Id", RTrim(vg.univers_data_ms(4)))
+        End Using
+    End Sub
 End Class

@@ -39,8 +39,8 @@ Partial Public Class Form3
 	
 	Sub Cmd_Print_Header(ByVal passed_header_text As Object)
 		Try
-			print_buffer = Space(30) & "A C M E   U N I V E R S   S Y S T E M (c) 2015" & Space(8) & "Ver " & main_form.rtn.z_rpt_version & CrLf
-			Dim text_line As String = RTrim(main_form.rtn.z_user_name) & "  " & passed_header_text
+			print_buffer = Space(30) & "A C M E   U N I V E R S   S Y S T E M (c) 2015" & Space(8) & "Ver " & form1.rtn.z_rpt_version & CrLf
+			Dim text_line As String = RTrim(form1.rtn.z_user_name) & "  " & passed_header_text
 			' Padding goes on both sides of the title so it sits between the date and the time.
 			' Assigning to Integer rounds half to even: a 40-character line gives 69 / 2 = 34.5,
 			' stored as 34.
@@ -347,9 +347,9 @@ Partial Public Class Form3
 			If arg_ind(which_arg) = "C" Then
 				' In the resolved address, character 1 is the group and characters 2-5 are the
 				' field. Both are 1-based and are converted to 0-based indexes.
-				update_arg_value = main_form.sel.field_names(Mid(arg_resolved_addr(which_arg), 1, 1) - 1, Mid(arg_resolved_addr(which_arg), 2, 4) - 1)
+				update_arg_value = form1.sel.field_names(Mid(arg_resolved_addr(which_arg), 1, 1) - 1, Mid(arg_resolved_addr(which_arg), 2, 4) - 1)
 			Else
-				update_arg_value = main_form.sel.field_names(arg_ind(which_arg) - 1, arg_value(which_arg) - 1)
+				update_arg_value = form1.sel.field_names(arg_ind(which_arg) - 1, arg_value(which_arg) - 1)
 			End If
 			
 			' The field name is written to the storage of argument 1.
