@@ -59,7 +59,7 @@ Partial Class PrintDisposition
         'PrintDisposition
         '
         Me.AcceptButton = Me.Button_Print
-        Me.ClientSize = New System.Drawing.Size(324, 75)
+        Me.ClientSize = New System.Drawing.Size(324, 80)
         Me.ControlBox = False
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Button_Print)
