@@ -17,11 +17,11 @@ Public Class GARTests
             Assert.True(f.ButtonStart.Enabled)
             f.ButtonStart.PerformClick()
             Dim until As Date = Now.AddSeconds(60)
-            Do While f.ButtonStop.Enabled AndAlso Now < until
+            Do Until f.ToolStrip1.Enabled OrElse Now > until
                 Windows.Forms.Application.DoEvents()
                 Threading.Thread.Sleep(10)
             Loop
-            Assert.False(f.ButtonStop.Enabled)
+            Assert.True(f.ToolStrip1.Enabled)
             Return f.getStatus()
         End Using
     End Function
@@ -104,5 +104,37 @@ Public Class GARTests
         Assert.Matches("Sketch Error Listing\r?\n-+\r?\n0101-003 +Encountered an area number greater than 15: A16", status)
         Assert.Equal(status, IO.File.ReadAllText(uv.z_data_path.TrimEnd("\"c) & "/GlobalAreaRecalcStatus.txt"))
         Assert.False(IO.File.Exists(IO.Path.Combine(ws, "AreaRecalcErrorLog.txt")))
+    End Sub
+
+    ''' <summary>Answers the open message box titled title on its own thread; False while none is open.</summary>
+    Private Shared Function Answer(ByVal title As String, ByVal result As Windows.Forms.DialogResult) As Boolean
+        For Each box As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+            If box.Text = title Then
+                box.Invoke(New Action(Sub() box.DialogResult = result))
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub StopAbortsTheRun()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim status As String = Run(uv, True, True, Sub(f)
+                                                       AddHandler f.ButtonStart.Click, Sub()
+                                                                                           Dim t As New Windows.Forms.Timer With {.Interval = 1}
+                                                                                           AddHandler t.Tick, Sub()
+                                                                                                                  If Answer("Confirm Abort Request", Windows.Forms.DialogResult.Yes) Then t.Stop()
+                                                                                                              End Sub
+                                                                                           t.Start()
+                                                                                           f.ButtonStop.PerformClick()
+                                                                                           Dim until As Date = Now.AddSeconds(30)
+                                                                                           Do Until Answer("Processing Stopped", Windows.Forms.DialogResult.OK) OrElse Now > until
+                                                                                               Windows.Forms.Application.DoEvents()
+                                                                                           Loop
+                                                                                       End Sub
+                                                   End Sub)
+        Assert.EndsWith("Processing stopped prior to completion." & Environment.NewLine, status)
+        Assert.Equal(status, IO.File.ReadAllText(uv.z_data_path.TrimEnd("\"c) & "/GlobalAreaRecalcStatus.txt"))
     End Sub
 End Class
