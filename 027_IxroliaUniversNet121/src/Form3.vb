@@ -258,7 +258,7 @@ Public Class Form3
                 End If
                 count += 1
                 ' The list number is padded to three digits, so 7 prints as "007".
-                line = "  " & Format(mainForm.ul, "000") & "  -  " & WipeOut(Mid(mainForm.tblIdx.get_indexRec(mainForm.ul), 5, 40)) & Space(61) & "Page " & Format(print_page_count, "##")
+                line = "  " & Format(mainForm.ul, "000") & "  -  " & WipeOut(Mid(mainForm.tblIdx.indexRec(mainForm.ul), 5, 40)) & Space(61) & "Page " & Format(print_page_count, "##")
                 y_pos = top_margin + (count * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
