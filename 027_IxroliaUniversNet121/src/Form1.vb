@@ -548,9 +548,9 @@ Public Class Form1
                           MsgBoxStyle.YesNo, "Print Selection") = MsgBoxResult.Yes Then
 
                     printFont = New System.Drawing.Font("Courier New", 7)
-                    ' The listing starts at table number 1, and PrintDocument1_PrintPage advances
-                    ' ul across pages.
-                    Me.ul = 1
+                    ' The listing starts at the first entry of indexList, and
+                    ' PrintDocument1_PrintPage advances ul across pages.
+                    Me.ul = 0
                     PrintDocument1.Print()
 
                 End If
@@ -635,7 +635,7 @@ Public Class Form1
             ' Print each line of the file.
             Dim indexArray() = tblIdx.indexList
             ' ul is a field, so it keeps its value between PrintPage calls and the next page
-            ' resumes at the next table number. Process_Print sets it to 1 before the job starts.
+            ' resumes at the next entry. Process_Print sets it to 0 before the job starts.
             While count < linesPerPage
 
                 'prevent Nothing index
@@ -647,10 +647,10 @@ Public Class Form1
                 End If
 
                 ul += 1
-                ' Table numbers run from 001 to 999. Reaching 1000 clears line, which is what ends
-                ' the job below. If the page fills first, line still holds the last entry printed
-                ' and another page is requested.
-                If ul = 1000 Then
+                ' Passing the last entry clears line, which is what ends the job below. If the
+                ' page fills first, line still holds the last entry printed and another page is
+                ' requested.
+                If ul = indexArray.Length Then
                     line = Nothing
                     Exit While
                 End If

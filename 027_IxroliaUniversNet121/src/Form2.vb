@@ -148,7 +148,11 @@ Public Class Form2
         ud_data_starting_pos = Routines.Convert_String_to_Integer(Mid(univers_data(ud), 46, 2))
     End Sub
 
+    ''' <summary>
+    ''' Lists every column; ud is kept for the caller.
+    ''' </summary>
     Private Sub Populate_List_Box()
+        Dim keep_ud As Integer = ud
         ListBox1.BeginUpdate()
         ListBox1.Items.Clear()
         For ud = 1 To univers_data.Length - 1
@@ -159,6 +163,7 @@ Public Class Form2
                                Format(ud_data_field_size, "000") & "  " & Format(ud_data_starting_pos, "000"))
         Next
         ListBox1.EndUpdate()
+        ud = keep_ud
     End Sub
 
     ''' <summary>

@@ -1,0 +1,225 @@
+Imports System.Windows.Forms
+Imports Ixrolia.Univers.Net121
+
+''' <summary>
+''' Net121 Quick Print: the table list (add, copy, rename, delete), the table editor, the
+''' printouts and the run over the selected parcels, on SelfilTests' trial data.
+''' </summary>
+Public Class Net121Tests
+
+    ''' <summary>SelfilTests' ten parcels, with an empty quick-print index.</summary>
+    Private Shared Function MakeData() As Routines
+        Dim uv As Routines = CType(GetType(SelfilTests).GetMethod("MakeData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), Routines)
+        uv.z_lsn = "001"
+        uv.z_exe_path = uv.z_data_path
+        uv.z_start_in_path = uv.z_data_path
+        IO.File.WriteAllText(uv.z_data_path & "SYSTEM.INI", "[SYSTEM]" & vbCrLf & "PRINT_FONT=Courier New" & vbCrLf)
+        IO.File.WriteAllText(uv.z_data_path & "UNIVERS.INI", "PRINT_FONT=Courier New" & vbCrLf)
+        IO.File.WriteAllBytes(uv.z_data_path & "U121NX" & uv.z_ver & uv.z_user, New Byte(45) {})
+        Return uv
+    End Function
+
+    Private Shared Function OpenList(ByVal uv As Routines) As Form1
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+        list.Show()
+        Return list
+    End Function
+
+    Private Shared Function TableFile(ByVal uv As Routines, ByVal num As String) As String
+        Return IO.File.ReadAllText(uv.z_data_path & "U121N" & num, Text.Encoding.GetEncoding(1252))
+    End Function
+
+    ''' <summary>Adds table ul through Form1's own Add, closing the editor it opens.</summary>
+    Private Shared Sub AddTable(ByVal list As Form1, ByVal num As String, ByVal descr As String)
+        list.tblIdx.lockIndex()
+        list.ultext = num
+        list.ul = CInt(num)
+        list.Process_Add_Table(descr)
+        list.tblIdx.unlockIndex()
+        list.editorForm.something_changed = False
+        list.editorForm.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Presses, in each modal box the job raises, the button (or fills the text box) named next,
+    ''' and keeps the boxes' texts.
+    ''' </summary>
+    Private Class Answerer
+        Implements IDisposable
+        Private WithEvents timer As New Timer With {.Interval = 50}
+        Private ReadOnly answers As Queue(Of String)
+        Public ReadOnly Texts As New List(Of String)
+        Sub New(ByVal ParamArray answer() As String)
+            answers = New Queue(Of String)(answer)
+            timer.Start()
+        End Sub
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+            For Each f As Form In Application.OpenForms
+                If Not f.Modal OrElse answers.Count = 0 Then Continue For
+                Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
+                Dim answer As String = answers.Dequeue()
+                For Each c As Control In All(f)
+                    If answer.StartsWith("=") AndAlso TypeOf c Is TextBox Then c.Text = answer.Substring(1) : answer = "OK"
+                Next
+                For Each c As Control In All(f)
+                    If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = answer Then CType(c, Button).PerformClick() : Exit For
+                Next
+                Exit For
+            Next
+        End Sub
+        Private Function All(ByVal c As Control) As List(Of Control)
+            Dim l As New List(Of Control)
+            For Each child As Control In c.Controls
+                l.Add(child)
+                l.AddRange(All(child))
+            Next
+            Return l
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AddWritesTheIndexEntryAndTheTableWithParcelIdAndCopyCopiesIt()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "007", "Parcel list")
+            Assert.Contains("Parcel list", list.ListBox1.Items(0).ToString)
+            Dim table As String = TableFile(uv, "007")
+            Assert.Equal(96, table.Length)
+            Assert.Equal(Chr(1) & Chr(2) & "PARCEL ID", RTrim(Mid(table, 49, 11)))
+            Assert.Equal(Chr(20) & Chr(0) & Chr(1) & Chr(0), Mid(table, 92, 4))
+
+            list.ListBox1.SelectedIndex = 0
+            list.tblIdx.lockIndex()
+            list.ultext = "012"
+            list.ul = 12
+            list.Process_Copy_Table("Copy of it")
+            list.tblIdx.unlockIndex()
+            list.editorForm.Close()
+            Assert.Equal(2, list.ListBox1.Items.Count)
+            Assert.Equal(table, TableFile(uv, "012"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameChangesTheDescriptionAndDeleteRemovesEntryAndFile()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "003", "Old name")
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("=New name")
+                list.RenameMenuItem.PerformClick()
+            End Using
+            Assert.Contains("New name", list.ListBox1.Items(0).ToString)
+
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("Yes")
+                list.DeleteMenuItem.PerformClick()
+            End Using
+            Assert.Equal(0, list.ListBox1.Items.Count)
+            Assert.False(IO.File.Exists(uv.z_data_path & "U121N003"))
+        End Using
+        Assert.Empty(New TableIndex(uv.z_data_path & "U121NX70.USR", 46, 1).indexList)
+    End Sub
+
+    <Fact>
+    Public Sub EditorSetsAColumnFromTheCatalogueInsertsAndSavesWithPositions()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "005", "Land")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = list.editorForm
+            editor.ListBox1.SelectedIndex = 0
+            editor.Button_Insert.PerformClick()
+            editor.cbo_card_type.SelectedIndex = 1
+            editor.cbo_item_nr.SelectedIndex = 2
+            Assert.Equal("Land_Size", editor.txt_item_name.Text)
+            editor.txt_data_format.Text = "#,##0"
+            editor.num_field_size.Value = 8
+            editor.Button_Done.PerformClick()
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Dim table As String = TableFile(uv, "005")
+        Assert.Equal(48 * 3, table.Length)
+        Assert.Equal(Chr(2) & Chr(3) & "Land_Size", RTrim(Mid(table, 49, 11)))
+        Assert.Equal("#,##0", RTrim(Mid(table, 71, 21)))
+        Assert.Equal(Chr(8) & Chr(0) & Chr(1) & Chr(0), Mid(table, 92, 4))
+        ' PARCEL ID follows, one space after the 8 columns.
+        Assert.Equal(Chr(1) & Chr(2) & "PARCEL ID", RTrim(Mid(table, 97, 11)))
+        Assert.Equal(Chr(20) & Chr(0) & Chr(10) & Chr(0), Mid(table, 140, 4))
+    End Sub
+
+    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
+    Private Class PageCounter
+        Inherits Drawing.Printing.PrintController
+        Public Pages As Integer
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Pages += 1
+            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub PrintsTheTableListingAndOneTablesDefinition()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "001", "First")
+            AddTable(list, "002", "Second")
+            Dim listing As New PageCounter
+            list.PrintDocument1.PrintController = listing
+            list.ListBox1.SelectedIndex = -1
+            Using a As New Answerer("Yes", "OK", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Single(a.Texts)
+            End Using
+            Assert.Equal(1, listing.Pages)
+
+            Dim definition As New PageCounter
+            list.PrintDocument2.PrintController = definition
+            list.ListBox1.SelectedIndex = 1
+            Using a As New Answerer("Yes", "OK", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Single(a.Texts)
+            End Using
+            Assert.Equal(1, definition.Pages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunPreviewShowsTheSelectedParcelsAndTheAverages()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "004", "Land sizes")
+            Dim editor As New Form2(list)
+            editor.Load_Table()
+            editor.ud = 2
+            editor.ud_card_type = 2 : editor.ud_item_nr = 3 : editor.ud_item_name = "LAND_SIZE" : editor.ud_data_format = "#,##0"
+            editor.ud_data_field_size = 8 : editor.ud_data_starting_pos = 22
+            editor.Update_UD_Items_To_Table()
+            editor.Unload_Table()
+            list.SelfilComboBox.ComboBox.SelectedIndex = 3 ' 004 Land over 500: PPN 6-10
+            list.ListBox1.SelectedIndex = 0
+            list.Button_Run.PerformClick()
+            Dim run As Form4 = CType(list.OwnedForms.First(Function(f) CStr(f.Tag) = "Form4004"), Form4)
+            run.rb_view_results_yes.Checked = True
+            run.CheckBoxAverages.Checked = True
+            run.Button_Start.PerformClick()
+            Application.DoEvents()
+            Dim report As Form3 = CType(list.OwnedForms.First(Function(f) TypeOf f Is Form3), Form3)
+            Dim lines = report.ListBoxResults.Items.Cast(Of String).Where(Function(s) s <> "").ToList
+            Assert.Equal(5, lines.Count)
+            Assert.Equal("P-0006" & Space(15) & "     600", RTrim(lines(0)))
+            report.ButtonYes.PerformClick()
+            lines = report.ListBoxResults.Items.Cast(Of String).Where(Function(s) s <> "").ToList
+            Assert.StartsWith("Land_Size", lines(1))
+            Assert.EndsWith("4,000.000" & Space(18) & "800.000", RTrim(lines(1)))
+        End Using
+    End Sub
+End Class
