@@ -156,6 +156,31 @@ Public Class Net121Tests
         Assert.Equal(Chr(20) & Chr(0) & Chr(10) & Chr(0), Mid(table, 140, 4))
     End Sub
 
+    <Fact>
+    Public Sub EditorRefusesToSaveALineLongerThan132()
+        Dim uv As Routines = MakeData()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "006", "Too wide")
+            Dim before As String = TableFile(uv, "006")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = list.editorForm
+            Using a As New Answerer("OK", "OK", "OK", "OK")
+                For i = 1 To 6
+                    editor.ListBox1.SelectedIndex = 0
+                    editor.Button_Insert.PerformClick()
+                    editor.Button_Done.PerformClick()
+                Next
+                a.Texts.Clear()
+                editor.Button_Save.PerformClick()
+                Assert.Contains("maximum print length of 132", a.Texts.Single)
+            End Using
+            editor.something_changed = False
+            editor.Close()
+            Assert.Equal(before, TableFile(uv, "006"))
+        End Using
+    End Sub
+
     ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
     Private Class PageCounter
         Inherits Drawing.Printing.PrintController
