@@ -3,20 +3,13 @@ Imports Ixrolia.Univers.Net121
 
 ''' <summary>
 ''' Net121 Quick Print: the table list (add, copy, rename, delete), the table editor, the
-''' printouts and the run over the selected parcels, on SelfilTests' trial data.
+''' printouts and the run over the selected parcels, on the sample data.
 ''' </summary>
 Public Class Net121Tests
 
-    ''' <summary>SelfilTests' ten parcels, with an empty quick-print index.</summary>
+    ''' <summary>A fresh copy of the sample data set, as the workstation sees it.</summary>
     Private Shared Function MakeData() As Routines
-        Dim uv As Routines = CType(GetType(SelfilTests).GetMethod("MakeData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing), Routines)
-        uv.z_lsn = "001"
-        uv.z_exe_path = uv.z_data_path
-        uv.z_start_in_path = uv.z_data_path
-        IO.File.WriteAllText(uv.z_data_path & "SYSTEM.INI", "[SYSTEM]" & vbCrLf & "PRINT_FONT=Courier New" & vbCrLf)
-        IO.File.WriteAllText(uv.z_data_path & "UNIVERS.INI", "PRINT_FONT=Courier New" & vbCrLf)
-        IO.File.WriteAllBytes(uv.z_data_path & "U121NX" & uv.z_ver & uv.z_user, New Byte(45) {})
-        Return uv
+        Return TestData.Workstation(TestData.Sample())
     End Function
 
     Private Shared Function OpenList(ByVal uv As Routines) As Form1
@@ -137,7 +130,7 @@ Public Class Net121Tests
             editor.Button_Insert.PerformClick()
             editor.cbo_card_type.SelectedIndex = 1
             editor.cbo_item_nr.SelectedIndex = 2
-            Assert.Equal("Land_Size", editor.txt_item_name.Text)
+            Assert.Equal("Frontage", editor.txt_item_name.Text)
             editor.txt_data_format.Text = "#,##0"
             editor.num_field_size.Value = 8
             editor.Button_Done.PerformClick()
@@ -148,7 +141,7 @@ Public Class Net121Tests
         End Using
         Dim table As String = TableFile(uv, "005")
         Assert.Equal(48 * 3, table.Length)
-        Assert.Equal(Chr(2) & Chr(3) & "Land_Size", RTrim(Mid(table, 49, 11)))
+        Assert.Equal(Chr(2) & Chr(3) & "Frontage", RTrim(Mid(table, 49, 11)))
         Assert.Equal("#,##0", RTrim(Mid(table, 71, 21)))
         Assert.Equal(Chr(8) & Chr(0) & Chr(1) & Chr(0), Mid(table, 92, 4))
         ' PARCEL ID follows, one space after the 8 columns.
@@ -225,11 +218,11 @@ Public Class Net121Tests
             Dim editor As New Form2(list)
             editor.Load_Table()
             editor.ud = 2
-            editor.ud_card_type = 2 : editor.ud_item_nr = 3 : editor.ud_item_name = "LAND_SIZE" : editor.ud_data_format = "#,##0"
-            editor.ud_data_field_size = 8 : editor.ud_data_starting_pos = 22
+            editor.ud_card_type = 1 : editor.ud_item_nr = 18 : editor.ud_item_name = "TOTAL VALUE" : editor.ud_data_format = "#,###,##0"
+            editor.ud_data_field_size = 10 : editor.ud_data_starting_pos = 22
             editor.Update_UD_Items_To_Table()
             editor.Unload_Table()
-            list.SelfilComboBox.ComboBox.SelectedIndex = 3 ' 004 Land over 500: PPN 6-10
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0 ' 001 all parcels
             list.ListBox1.SelectedIndex = 0
             list.Button_Run.PerformClick()
             Dim run As Form4 = CType(list.OwnedForms.First(Function(f) CStr(f.Tag) = "Form4004"), Form4)
@@ -239,12 +232,12 @@ Public Class Net121Tests
             Application.DoEvents()
             Dim report As Form3 = CType(list.OwnedForms.First(Function(f) TypeOf f Is Form3), Form3)
             Dim lines = report.ListBoxResults.Items.Cast(Of String).Where(Function(s) s <> "").ToList
-            Assert.Equal(5, lines.Count)
-            Assert.Equal("P-0006" & Space(15) & "     600", RTrim(lines(0)))
+            Assert.Equal(10, lines.Count) ' one line per series: PPN 2 and 5 have two
+            Assert.Equal("0101-001" & Space(16) & "210,000", RTrim(lines(0)))
             report.ButtonYes.PerformClick()
             lines = report.ListBoxResults.Items.Cast(Of String).Where(Function(s) s <> "").ToList
-            Assert.StartsWith("Land_Size", lines(1))
-            Assert.EndsWith("4,000.000" & Space(18) & "800.000", RTrim(lines(1)))
+            Assert.StartsWith("Total_Value", lines(1))
+            Assert.EndsWith("6,632,000.000" & Space(14) & "663,200.000", RTrim(lines(1)))
         End Using
     End Sub
 End Class

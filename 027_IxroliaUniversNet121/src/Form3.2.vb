@@ -42,8 +42,10 @@ Partial Public Class Form3
                             value = Routines.Convert_String_to_Single(field)
                         Case 4
                             value = Routines.Convert_String_to_Double(field)
-                        Case 5
+                        Case 5, 7
                             value = Asc(field)
+                        Case 9
+                            value = Routines.Convert_String_to_True_Integer(field)
                         Case Else
                             is_numeric = False
                     End Select
