@@ -6,7 +6,7 @@ Public Class MXForm
     Private saveDialog As SaveAsDialog
     Private mx As MarketExtract
     Delegate Sub rowMoveCallBack(ByVal oldIdx As Integer, ByVal newIdx As Integer)
-    Private WithEvents UniversMenu As Ixrolia.Univers.Net232.MainMenu
+    Private WithEvents UniversMenu As MainMenu
     Private WindowMinimized As Boolean = False
 
     Private dirty As Boolean
