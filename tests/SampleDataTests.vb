@@ -25,7 +25,7 @@ Public Class SampleDataTests
     Public Sub CardReadByPpnAndByParcelId()
         Dim uv As Routines = Cards(TestData.Sample())
         Assert.Equal("0201-010", ParcelId(Read(uv, 5, 1, Routines.GetPPNStr(4))))
-        Assert.Equal("C", Mid(uv.DBuf(1), 410, 1))
+        Assert.Equal("C", Mid(uv.DBuf(1), 438, 1))
         Assert.Equal(7, CInt(Routines.GetPPNbr(Left(Read(uv, 5, 2, "0101-003"), 3))))
     End Sub
 
