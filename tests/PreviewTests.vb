@@ -45,6 +45,15 @@ Public Class PreviewTests
     Public Sub PrintFilePrintsTheReportToTheDefaultPrinter()
         Dim file As String = Report()
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        ' Earlier tests' printouts go to the same PDF file name: let CUPS finish them first.
+        For i As Integer = 1 To 60
+            Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim queued As String = lpstat.StandardOutput.ReadToEnd()
+            lpstat.WaitForExit()
+            If queued.Trim().Length = 0 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(1000)
         Dim started As Date = Date.Now.AddSeconds(-1)
         Call New PrintFile("/PRINT", "/VALGEN=" & file).Process_Print()
         Assert.False(IO.File.Exists(file))
