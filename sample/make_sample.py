@@ -173,7 +173,7 @@ def selection():
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
     for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
-                         ('U232NX', 46), ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
+                         ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
 
@@ -294,6 +294,18 @@ def valuation():
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
 
 
+def market():
+    """Market extract format 001 (U232NX70.USR, U232N001; Net232 writes its extract of the selected parcels to
+    DATA\\mdsada.dat, which Net243 hands to masp76): parcel ID as text 1-30, then the numbers sale price, sale date,
+    total acres, total value and total living area."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U232NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('MARKET VALUATION', 40) + date2)
+    recs = [(1, 2, 'PARCEL_ID', b'T', 0, 30, 1), (7, 5, 'SALE_PRICE', b'N', 1, 4, 1), (7, 4, 'SALE_DATE', b'N', 1, 4, 2),
+            (1, 15, 'TOTAL_ACRES', b'N', 1, 4, 3), (1, 18, 'TOTAL_VALUE', b'N', 1, 4, 4), (3, 138, 'TOTAL_LIVING_AREA', b'N', 1, 4, 5)]
+    write('U232N001', pad(SIG.replace(b'70', b'76'), 32) + b''.join(bytes([c, i]) + pad(n, 20) + t + bytes([f]) +
+                                                               struct.pack('<hh', sz, ps) + bytes(4) for c, i, n, t, f, sz, ps in recs))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -307,3 +319,4 @@ if __name__ == '__main__':
     indexes()
     cards()
     valuation()
+    market()

@@ -8,7 +8,7 @@ Public Class MarketValuation
     Dim uv As Univers.Routines
     Private sel As Univers.Selfil
     Private mxIdx As Univers.TableIndex
-    Private mx As Univers.MarketExtract
+    Private mx As Univers.Net232.MarketExtract
     Dim Mrkt As Univers.MarketData
 
     Private subjBASE, subjVALU As Btrv
@@ -79,7 +79,7 @@ Public Class MarketValuation
         ' The first three characters of the selfil entry are its code, and characters 2 to 4 of
         ' the extract entry are its number.
         sel = New Univers.Selfil(uv, Strings.Left(ComboBoxSelfil.Items(ComboBoxSelfil.SelectedIndex), 3), ppn)
-        mx = New Univers.MarketExtract(uv, sel)
+        mx = New Univers.Net232.MarketExtract(uv, sel)
         mx.Load(Mid(ComboBoxMX.Items(ComboBoxMX.SelectedIndex), 2, 3))
         ' The file name includes the format number and station, so each station writes its own
         ' work file.
@@ -105,6 +105,8 @@ Public Class MarketValuation
         ' With no resolver, external DTDs and entities in the program's output are not fetched.
         xDoc.XmlResolver = Nothing
         xDoc.LoadXml(rtn)
+        Mrkt = New Univers.MarketData(xDoc)
+        If CheckBoxPost.Checked Then ValuationPosting(Mrkt)
 
         sel.Close()
 
@@ -127,7 +129,7 @@ Public Class MarketValuation
         Else
             Dim inValue As String
             Dim dType As Byte, mxID As Byte
-            For Each m As MarketExtract.MXrecord In mx.MXrecs
+            For Each m As Univers.Net232.MarketExtract.MXrecord In mx.MXrecs
                 ' MXrecord card and item numbers are 1-based, while the sel format tables are
                 ' 0-based.
                 mxID = sel.nf_format(m.CardType - 1, m.ItemNumbr - 1)

@@ -234,7 +234,6 @@ Partial Class MainMenu
         '
         'QUANELINMarketValuationToolStripMenuItem
         '
-        Me.QUANELINMarketValuationToolStripMenuItem.Enabled = False
         Me.QUANELINMarketValuationToolStripMenuItem.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Italic)
         Me.QUANELINMarketValuationToolStripMenuItem.Name = "QUANELINMarketValuationToolStripMenuItem"
         Me.QUANELINMarketValuationToolStripMenuItem.Size = New System.Drawing.Size(210, 22)

@@ -1,0 +1,37 @@
+Imports Ixrolia.Univers.Net243
+
+''' <summary>
+''' Net243 Market Valuation: one parcel valued through masp76 on the market data set that Net232's extract writes,
+''' and the values posted to its cards.
+''' </summary>
+Public Class Net243Tests
+
+    <Fact>
+    Public Sub ValuationAnswersAndPostsTheValuesAndComparables()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)))
+        Dim sel As New Selfil(uv, "001")
+        Dim mx As New Ixrolia.Univers.Net232.MarketExtract(uv, sel)
+        mx.Load("001")
+        Using extract As New Ixrolia.Univers.Net232.ProcessingDialog(uv, mx, sel)
+            extract.Extract(uv.z_data_path & "mdsada.dat")
+        End Using
+        Using valuation As New MarketValuation(uv)
+            valuation.Show()
+            valuation.TextBoxParcel.Text = "0101-001"
+            valuation.ComboBoxSelfil.SelectedIndex = 0
+            valuation.ComboBoxMX.SelectedIndex = 0
+            valuation.CheckBoxPost.Checked = True
+            valuation.OK_Button.PerformClick()
+            Assert.Contains("<COMP_PARCEL_ID_1>", valuation.TextBox1.Text)
+        End Using
+        Dim answer As New Xml.XmlDocument
+        Dim abort, eof, maxRecs, notFound, present As Object
+        uv.card_type(0) = 1 : uv.card_type(1) = 9
+        uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0101-001", 30), maxRecs, notFound, 1, present)
+        Dim market As Double = Routines.Convert_String_to_Double(Mid(uv.DBuf(1), 460, 8))
+        Assert.True(market > 0)
+        Dim comp1 As String = Routines.WipeOut(Mid(uv.DBuf(9), 1 + 6, 30)).Trim
+        Assert.NotEqual("", comp1)
+        Assert.NotEqual("0101-001", comp1)
+    End Sub
+End Class
