@@ -1,4 +1,4 @@
-Public Class Form14
+Public Class Form12
     Private form1 As Form1
     Private go_to_exit As Boolean
     Private MunisServer As String
@@ -114,7 +114,7 @@ Public Class Form14
     End Sub
 
     Private Sub Button_Update_Click _
-    (ByVal sender As System.Object, ByVal e As System.EventArgs)
+    (ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Update.Click
         Dim ans As MsgBoxResult
         If Len(Dir(form1.exe_path & "MunisUpd.dll")) = 0 Then
             MsgBox("Munis Data Exchange modules are not installed on this system.", _
