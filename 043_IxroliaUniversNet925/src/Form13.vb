@@ -124,8 +124,9 @@ Public Class Form13
 
             'Check for graphic files in the directory at all and exit if there are none
             Dim FilePaths() As String
-            ' Only checks that some JPG exists; the loop below looks up each file by name.
-            FilePaths = Directory.GetFiles(ExtrapolatorFilePath, "*.jpg") 'Returns the files in the extrapolator directory with the specified pattern
+            ' Only checks that some JPG exists; the loop below looks up each file by name (.JPG, as here;
+            ' the search is case-sensitive on Mono).
+            FilePaths = Directory.GetFiles(ExtrapolatorFilePath, "*.JPG") 'Returns the files in the extrapolator directory with the specified pattern
             If FilePaths.Length = 0 Then
                 MsgBox("No image files exist in the specified directory")
                 Exit Sub

@@ -1,0 +1,1 @@
+munis-batch

@@ -1,0 +1,227 @@
+Imports Ixrolia.Univers.Net925
+Imports System.Windows.Forms
+
+''' <summary>
+''' Net925 System Administration: station list, login lock, module versions, database utilities
+''' (statistics, check, missing, pictures, repair) and the Munis transfer, on the sample data.
+''' </summary>
+Public Class Net925Tests
+
+    ''' <summary>
+    ''' Answers the modal windows (message boxes, dialogs) that appear while a job runs: clicks Yes or
+    ''' OK where there is one, else closes the window, and keeps their texts.
+    ''' </summary>
+    Private Class Answer
+        Implements IDisposable
+        Public ReadOnly Seen As New List(Of String)
+        Private ReadOnly tried As New List(Of Form)
+        Private WithEvents tick As New Timer With {.Interval = 100}
+
+        Public Sub New()
+            tick.Start()
+        End Sub
+
+        Private Sub tick_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tick.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If Not f.Modal Then Continue For
+                ' Mono's message box draws its text itself and keeps it in msgbox_text.
+                Dim message As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim text As String = f.Text & ":" & If(message Is Nothing, "", message.GetValue(f) & ":") & String.Join(" ", Controls(f).Select(Function(c) c.Text))
+                Dim button As Button = Controls(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
+                If tried.Contains(f) OrElse button Is Nothing Then
+                    f.Close()
+                Else
+                    Seen.Add(text)
+                    tried.Add(f)
+                    button.PerformClick()
+                End If
+            Next
+        End Sub
+
+        Private Shared Function Controls(ByVal c As Control) As IEnumerable(Of Control)
+            Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Controls(x)))
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            tick.Stop()
+            tick.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The sample workstation as station 1 after its sign-on: one user online, station block in use with
+    ''' initials ABC, activity now.
+    ''' </summary>
+    Private Shared Function SignedOn() As Routines
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim sys As Byte() = IO.File.ReadAllBytes(uv.SysParName)
+        ReDim Preserve sys(799)
+        sys(48) = 1
+        sys(400) = 1
+        Text.Encoding.ASCII.GetBytes("ABC").CopyTo(sys, 412)
+        IO.File.WriteAllBytes(uv.SysParName, sys)
+        uv.ActivityUpdate()
+        Return uv
+    End Function
+
+    Private Shared Function Admin(ByVal uv As Routines) As Form1
+        Dim f As New Form1(uv, Nothing)
+        f.Show()
+        f.Process_Fresh()
+        Return f
+    End Function
+
+    Private Shared Function SysByte(ByVal uv As Routines, ByVal pos As Integer) As Byte
+        Return IO.File.ReadAllBytes(uv.SysParName)(pos - 1)
+    End Function
+
+    <Fact>
+    Public Sub StationListShowsEachSignedOnStationAndPreviews()
+        Dim uv As Routines = SignedOn()
+        Using f As Form1 = Admin(uv), answer As New Answer
+            Assert.Equal(1, f.ListBox1.Items.Count)
+            Assert.Equal(" ABC" & Space(11) & "001*" & Space(4) & Now.ToString("MM/dd"), Left(CStr(f.ListBox1.Items(0)), 28))
+            f.PrintPreviewToolStripMenuItem.PerformClick()
+            Assert.DoesNotContain(answer.Seen, Function(s) s.Contains("failed"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DisablingLoginsLocksTheSystemForThisStationAndEnablingFreesIt()
+        Dim uv As Routines = SignedOn()
+        Using f As Form1 = Admin(uv)
+            f.LoginsCheckBox.Checked = False
+            Assert.Equal(1, SysByte(uv, 51))
+            Assert.True(f.Button_Reset.Enabled)
+            f.LoginsCheckBox.Checked = True
+            Assert.Equal(0, SysByte(uv, 51))
+            Assert.False(f.Button_Database.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ModulesListsEachProgramsVersionAndFlagsADifference()
+        Dim uv As Routines = SignedOn()
+        IO.File.WriteAllLines(uv.z_data_path & "U925NREV.DAT", {"UV925N76.DLL", "1.0.0.0"})
+        IO.File.WriteAllLines(uv.z_data_path & "VERSINFO.TXT", {"NOSUCH.EXE", "7.60"})
+        IO.File.Copy(GetType(Form1).Assembly.Location, uv.z_exe_path.TrimEnd("\"c) & "/UV925N76.DLL")
+        Using f As Form1 = Admin(uv), modules As New Form3(f)
+            modules.Show()
+            Assert.Equal({"NOSUCH.EXE" & Space(8) & "7.60" & Space(14) & "not found" & Space(7) & "Yes",
+                          "UV925N76.DLL" & Space(6) & "1.0.0.0" & Space(11) & "1.0.0.0"},
+                         modules.ListBox1.Items.Cast(Of String).Select(Function(s) Mid(s, 8).TrimEnd()))
+        End Using
+    End Sub
+
+    ''' <summary>Database: statistics of the nine card files, Check, Missing.</summary>
+    <Fact>
+    Public Sub DatabaseShowsCardFileStatisticsAndCheckAllowsRepair()
+        Dim uv As Routines = SignedOn()
+        Using f As Form1 = Admin(uv), answer As New Answer
+            Using db As New Form7(f, Nothing)
+                db.Show()
+                Assert.Equal(9, db.ListBox1.Items.Count)
+                Using check As New Form8(f)
+                    check.Show()
+                    check.Check_Database()
+                    Assert.Contains("Base records      = 8", check.ListBox1.Items.Cast(Of String))
+                    Assert.True(f.DbCheckFlag)
+                End Using
+                Using missing As New Form10(f)
+                    missing.Show()
+                    missing.Load_Table()
+                    Assert.Equal({"0 missing parcels"}, missing.ListBox1.Items.Cast(Of String))
+                End Using
+            End Using
+            Assert.Empty(answer.Seen)
+        End Using
+        Assert.Contains("***Stop Check Database", IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT"))
+    End Sub
+
+    <Fact>
+    Public Sub RepairDoAllRaisesTheLastPPNValueToTheHighestUsedAndLogs()
+        Dim uv As Routines = SignedOn()
+        Dim sys As Byte() = IO.File.ReadAllBytes(uv.SysParName)
+        sys(46) = 5
+        IO.File.WriteAllBytes(uv.SysParName, sys)
+        Using f As Form1 = Admin(uv), answer As New Answer
+            f.DbCheckFlag = True
+            Using db As New Form7(f, Nothing)
+                db.Show()
+                Using repair As New Form11(f)
+                    repair.Show()
+                    repair.Button_Start.PerformClick()
+                    Assert.Equal("8", repair.Lbl_Last_PPN_Used.Text)
+                    Assert.False(repair.Button_Do3.Enabled)
+                    repair.Close()
+                End Using
+            End Using
+            Assert.DoesNotContain(answer.Seen, Function(s) s.Contains("FATAL") OrElse s.Contains("failed"))
+        End Using
+        Assert.Equal(8, uv.Get_Last_PPN())
+        Dim log As String = IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT")
+        Assert.Contains("Last PPN value updated from 5 to 8", log)
+        Assert.Contains("===End ODBC Key Updates", log)
+        Assert.Contains("***Stop Repair Database", log)
+    End Sub
+
+    <Fact>
+    Public Sub PicturesCopiesEachParcelsExtrapolatorImageIntoPicture()
+        Dim uv As Routines = SignedOn()
+        Dim shots As String = TestData.NewFolder()
+        ' The photo index is an alpha item: here the parcel ID (card 1 item 2).
+        Dim ini As String = uv.z_exe_path.TrimEnd("\"c) & "/SYSTEM.INI"
+        IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("PHOTO_INDEX=34", "PHOTO_INDEX=2"))
+        IO.File.WriteAllText(IO.Path.Combine(shots, "0101-002-2.JPG"), "jpg")
+        IO.Directory.CreateDirectory(uv.z_data_path.TrimEnd("\"c) & "/PICTURE")
+        Using f As Form1 = Admin(uv), answer As New Answer
+            Using db As New Form7(f, Nothing)
+                db.Show()
+                Using pics As New Form13(f)
+                    pics.Show()
+                    pics.Txt_Extrapolator_Path.Text = shots
+                    pics.Button_Start.PerformClick()
+                End Using
+            End Using
+        End Using
+        Assert.True(IO.File.Exists(uv.z_data_path.TrimEnd("\"c) & "/PICTURE/00000202.JPG"))
+        Assert.Contains("***Stop Import Landisc Image Files", IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT"))
+    End Sub
+
+    <Fact>
+    Public Sub MunisGetUpdateSendMovesTheFilesAndOpensTheUpdateModule()
+        Dim uv As Routines = SignedOn()
+        Dim exe As String = uv.z_exe_path.TrimEnd("\"c)
+        Dim server As String = TestData.NewFolder()
+        IO.Directory.CreateDirectory(server & "/munis")
+        For Each name As String In {"parcel.txt", "legal.txt", "names.txt"}
+            IO.File.WriteAllText(server & "/munis/" & name, name)
+        Next
+        IO.File.AppendAllText(exe & "/SYSTEM.INI", vbCrLf & "[MUNIS]" & vbCrLf & "TRANSFER_DIRECTORY=/munis" & vbCrLf &
+                              "SERVER_NAME=localhost" & vbCrLf & "USER=univers" & vbCrLf & "PASSWORD=secret" & vbCrLf)
+        IO.File.WriteAllText(exe & "/MunisUpd.dll", "")
+        IO.File.WriteAllText("CMPARCEL.DAT", "C")
+        IO.File.WriteAllText("RSPARCEL.DAT", "R")
+        Environment.SetEnvironmentVariable("MUNIS_FTP_ROOT", server)
+        Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "stubs", "munis")) & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim opened As New List(Of String)
+        Using host As New Form, menu As New Ixrolia.Univers.MainMenu(host, uv, Function(tag)
+                                                                   opened.Add(tag)
+                                                                   Return New Form
+                                                               End Function)
+            Using f As New Form1(uv, menu), answer As New Answer
+                f.Show()
+                f.Process_Fresh()
+                Using munis As New Form12(f)
+                    munis.Show()
+                    munis.Button_System_Logs.PerformClick()
+                    Assert.Equal("names.txt", IO.File.ReadAllText(uv.z_data_path.TrimEnd("\"c) & "/names.txt"))
+                    munis.Button_Local_Logs.PerformClick()
+                    Assert.Equal("R", IO.File.ReadAllText(server & "/munis/RSPARCEL.DAT"))
+                    munis.Button_Update.PerformClick()
+                End Using
+            End Using
+        End Using
+        Assert.Equal({"MunisUpd"}, opened)
+    End Sub
+End Class
