@@ -1004,7 +1004,7 @@ nxt_pg:
                 If univers_index_line(ul) <> Nothing Then
 
                     line = " " & Mid(univers_index_line(ul), 1, 3) & Space(5) & Mid(univers_index_line(ul), 4, 3) & _
-                                Space(4) & Mid(univers_index_line(ul), 8)
+                                Space(4) & Mid(univers_index_line(ul), 7)
 
                     yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
