@@ -57,7 +57,10 @@ CARDS = [
          (22, 'MAX_LAND_CARD', S), (23, 'MAX_RES_CARD', S), (24, 'MAX_OBY_CARD', S), (25, 'MAX_CBLD_CARD', S),
          (26, 'MAP_LOT', T, 20), (27, 'LAST_UPDATE', D, 8, DATE), (28, 'MAP_ROUTE', T, 10), (29, 'STATE_CLASS', T, 4),
          (30, 'MAX_COBY_CARD', S), (31, 'MARKET_VALUE', L, 4, MONEY), (32, 'MRA_VALUE', L, 4, MONEY),
-         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', L), (39, 'RES_AREAS', B), (117, 'LCI', T, 1)),
+         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', L), (39, 'RES_AREAS', B),
+         *run(104, ['CURRENT_LAND', 'CURRENT_BLDG', 'CURRENT_TOTAL', 'COST_LAND'], D, 8, MONEY), (117, 'LCI', T, 1),
+         *run(123, ['MRA_ESTIMATE', 'WEIGHTED_EST', 'MARKET_ESTIMATE'], D, 8, MONEY), (155, 'ACRES', F, 4, DEC),
+         *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY)),
     card('LAND', (1, 'KEY', 0, 6), (2, 'LAND_TYPE', C, 1, NUM, 'LAND CODE'), (3, 'FRONTAGE', S), (4, 'DEPTH', S),
          (5, 'ACRES', F, 4, DEC), (6, 'UNIT_PRICE', F, 4, DEC), (7, 'LAND_VALUE', L, 4, MONEY),
          *run(33, nums('LAND_CODE_', 1, 6), C, 1, NUM, 'LAND CODE'), *run(69, nums('LAND_VALUE_', 1, 6), L, 4, MONEY),
@@ -84,15 +87,15 @@ CARDS = [
          (8, 'GRANTEE', T, 30), (9, 'DEED_BOOK_PAGE', T, 12), (10, 'PRIOR_SALE_DATE', D, 8, DATE),
          (11, 'PRIOR_SALE_PRICE', L, 4, MONEY)),
     card('NOTE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'NOTE_1', T, 60), (5, 'NOTE_2', T, 60)),
-    card('VALU', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'COST_VALUE', L, 4, MONEY),
-         (5, 'MRKT_VAL', L, 4, MONEY), (6, 'MRA_VAL', L, 4, MONEY), (7, 'WEIGHTED_ESTIMATE', L, 4, MONEY),
-         *run(8, nums('COMP_PARCEL_ID_', 1, 5), T, 30), *run(13, nums('COMP_LOCATION_', 1, 5), T, 30),
-         *run(18, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE), *run(23, nums('COMP_SALE_PRICE_', 1, 5), L, 4, MONEY),
-         *run(28, nums('COMP_TLA_', 1, 5), S), *run(33, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'),
-         *run(38, nums('COMP_GRADE_', 1, 5), C, 1, NUM, 'GRADE'), *run(43, nums('COMP_YEAR_BUILT_', 1, 5), S),
-         *run(48, nums('COMP_BEDROOMS_', 1, 5), B), *run(53, nums('COMP_FULL_BATHS_', 1, 5), B),
-         *run(58, nums('COMP_HALF_BATHS_', 1, 5), B), *run(63, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
-         *run(68, nums('COMP_ADJ_SP_', 1, 5), L, 4, MONEY)),
+    card('VALU', (1, 'KEY', 0, 6), *run(2, nums('COMP_PARCEL_ID_', 1, 5), T, 30),
+         *run(7, nums('COMP_LOCATION_', 1, 5), T, 30), *run(12, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE),
+         *run(17, nums('COMP_ADJ_SP_', 1, 5), D, 8, MONEY), *run(22, nums('COMP_TLA_', 1, 5), S),
+         *run(27, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'), *run(32, nums('COMP_GRADE_', 1, 5), C, 1, NUM, 'GRADE'),
+         *run(37, nums('COMP_YEAR_BUILT_', 1, 5), S), *run(42, nums('COMP_BEDROOMS_', 1, 5), B),
+         *run(47, nums('COMP_FULL_BATHS_', 1, 5), B), *run(52, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
+         (57, 'COST_VALUE', L, 4, MONEY), (58, 'MRKT_VAL', L, 4, MONEY), (59, 'MRA_VAL', L, 4, MONEY),
+         (60, 'WEIGHTED_ESTIMATE', L, 4, MONEY), *run(105, nums('COMP_HALF_BATHS_', 1, 5), B), (110, 'PPN_2', L),
+         (111, 'SERIES_CARD', S)),
 ]
 KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attributes (1 duplicates, 2 modifiable)
 
@@ -167,6 +170,13 @@ def selection():
     write('U095NX70.USR', bytes([0]) + struct.pack('<h', 1) + b'240701000000' + bytes(294) + bytes(e))
 
 
+def indexes():
+    """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
+                         ('U232NX', 46), ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
+        write(name + '70.USR', bytes(reclen))
+
+
 def ymd(s):
     return float(s.replace('-', ''))
 
@@ -236,7 +246,8 @@ def cards():
                               MAX_RES_CARD=nser if res else 0, MAX_OBY_CARD=nser if res else 0,
                               MAX_CBLD_CARD=0 if res else nser, MAX_COBY_CARD=0 if res else nser,
                               MAP_LOT=pid.replace('-', '-00-'), LAST_UPDATE='2024-07-01', MAP_ROUTE='R%s' % pid[:2],
-                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci))
+                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci, CURRENT_LAND=float(land),
+                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres))
         for s in range(1, nser + 1):
             share = land // nser
             recs[2].append(record(2, ppn, s, LAND_TYPE=1 if res else 3, FRONTAGE=80, DEPTH=int(acres * 43560 / 80 / nser),
@@ -267,6 +278,22 @@ def cards():
         cardfile(c, recs[c])
 
 
+def valuation():
+    """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
+    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    and a print line per parcel."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
+    lines = ['! LAND VALUE = TOTAL ACRES X THE RATE OF THE LAND USE (TABLE 001)', '( 001', 'L 010', 'g 090',
+             't 001 003 1013 a1 a1 010', 'A 002 1015 * 003', 'A 1016 002 + a0', 'P 1002 12 256', 'P 1016 00 002',
+             'P 1002 00 258 >S01', 'T 010', 'L 090', 'Q']
+    write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
+    head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
+    head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202N001.USR', head)
+    write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -277,4 +304,6 @@ if __name__ == '__main__':
     dictionary()
     syspar(len(PARCELS))
     selection()
+    indexes()
     cards()
+    valuation()
