@@ -224,4 +224,53 @@ Public Class Net925Tests
         End Using
         Assert.Equal({"MunisUpd"}, opened)
     End Sub
+
+    <Fact>
+    Public Sub ClosingLeavesALockHeldByAnotherStation()
+        Dim uv As Routines = SignedOn()
+        Dim sys As Byte() = IO.File.ReadAllBytes(uv.SysParName)
+        sys(50) = 2
+        IO.File.WriteAllBytes(uv.SysParName, sys)
+        Using answer As New Answer, f As Form1 = Admin(uv)
+            f.Close()
+        End Using
+        Assert.Equal(2, SysByte(uv, 51))
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseIsRefusedWhileAnotherUserIsOn()
+        Dim uv As Routines = SignedOn()
+        Dim sys As Byte() = IO.File.ReadAllBytes(uv.SysParName)
+        sys(48) = 2
+        sys(50) = 1
+        IO.File.WriteAllBytes(uv.SysParName, sys)
+        Using answer As New Answer, f As Form1 = Admin(uv)
+            f.Button_Database.PerformClick()
+            Assert.Empty(f.OwnedForms)
+            Assert.Contains(answer.Seen, Function(s) s.Contains("All other users must exit UNIVERS"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RepairDoesNotStartWithoutTheItemNumbersItReads()
+        Dim uv As Routines = SignedOn()
+        Dim ini As String = uv.z_exe_path.TrimEnd("\"c) & "/SYSTEM.INI"
+        IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("MAX_SUB_CARD=21", ""))
+        Using answer As New Answer, f As Form1 = Admin(uv)
+            f.DbCheckFlag = True
+            Using db As New Form7(f, Nothing)
+                db.Show()
+                Using repair As New Form11(f)
+                    repair.Show()
+                    repair.Button_Start.PerformClick()
+                    Assert.True(repair.Button_Do2.Enabled)
+                    repair.Close()
+                End Using
+            End Using
+            Assert.Contains(answer.Seen, Function(s) s.Contains("MAX SUB CARD item number not found"))
+        End Using
+        Dim log As String = IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT")
+        Assert.Contains("Repair processing has STOPPED.", log)
+        Assert.DoesNotContain("***Start Repair Database", log)
+    End Sub
 End Class

@@ -193,9 +193,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        'If User is closing and system lock is used, then UNLOCK
+        'If User is closing and system lock is used by this station, then UNLOCK
         'Otherwise System will remain locked and require "Higher Authority"
-        If LockSystem > 0 Then
+        If LockSystem = NetSta Then
             ' Read-modify-write of the 4-byte block at offset 49. Only the lock byte changes, so
             ' the user count in the first byte is kept.
             FileOpen(3, u011_pathfile, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.Shared)
