@@ -57,7 +57,7 @@ CARDS = [
          (22, 'MAX_LAND_CARD', S), (23, 'MAX_RES_CARD', S), (24, 'MAX_OBY_CARD', S), (25, 'MAX_CBLD_CARD', S),
          (26, 'MAP_LOT', T, 20), (27, 'LAST_UPDATE', D, 8, DATE), (28, 'MAP_ROUTE', T, 10), (29, 'STATE_CLASS', T, 4),
          (30, 'MAX_COBY_CARD', S), (31, 'MARKET_VALUE', L, 4, MONEY), (32, 'MRA_VALUE', L, 4, MONEY),
-         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', L), (39, 'RES_AREAS', B),
+         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', T, 4), (39, 'RES_AREAS', B),
          *run(104, ['CURRENT_LAND', 'CURRENT_BLDG', 'CURRENT_TOTAL', 'COST_LAND'], D, 8, MONEY), (117, 'LCI', T, 1),
          *run(123, ['MRA_ESTIMATE', 'WEIGHTED_EST', 'MARKET_ESTIMATE'], D, 8, MONEY), (155, 'ACRES', F, 4, DEC),
          *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY)),
