@@ -9,6 +9,7 @@ Partial Public Class CompSelection
     Sub New(ByVal uv As Routines, ByVal f As Form1)
 
         Me.InitializeComponent()
+        Call Dimension_Arrays()
         Form1 = f
         doing_preview = Form1.doing_preview
         previewDlg = New UniversPreview
@@ -68,7 +69,7 @@ Partial Public Class CompSelection
 
         MaxDist = Val(PARM(17))
         SplitChar = Val(PARM(25))
-        If (Left(PARM(18), 1) = "P") Then
+        If (Strings.Left(PARM(18), 1) = "P") Then
             Printer = True
         Else
             Printer = False
@@ -85,7 +86,7 @@ Partial Public Class CompSelection
         End If
 
         ' Characters 5 to 44 of the index record become the report heading in proper case.
-        HEAD1 = RTrim(StrConv(Routines.WipeOut(Mid$(Form1.tblIdx.get_indexRec(Form1.ul), 5, 40)), VbStrConv.ProperCase))
+        HEAD1 = RTrim(StrConv(Routines.WipeOut(Mid$(Form1.tblIdx.indexRec(Form1.ul), 5, 40)), VbStrConv.ProperCase))
         Tbl = Format(Form1.ul, "000")
         OnlineCompFlag = 0
         Call Initial_Screen()

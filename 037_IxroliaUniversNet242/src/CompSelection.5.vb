@@ -273,7 +273,7 @@ Partial Public Class CompSelection
 
         ' The message is cut to 64 characters before it is shown.
         Msg = Mid$(Msg, 1, 64)
-        MsgBox("A Fatal Error has occurred." + Chr$(13) + Msg + Chr$(13) + "Comp Sales processing has STOPPED.  Please correct Fatal Error and try again.", MsgBoxStyle.Critical, "FATAL ERROR")
+        MsgBox("A Fatal Error has occurred." + Chr(13) + Msg + Chr(13) + "Comp Sales processing has STOPPED.  Please correct Fatal Error and try again.", MsgBoxStyle.Critical, "FATAL ERROR")
         fatal_error_msg = True
     End Sub
 #Region "OPEN SALES"

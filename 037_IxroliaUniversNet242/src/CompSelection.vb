@@ -7,7 +7,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 Imports System.Math
 Imports Ixrolia.Univers.Net242.NbhdHandler
-Imports Ixrolia.Univers.Net242.UniversPreview
+Imports Ixrolia.Univers.UniversPreview
 ''' <summary>This partial part of CompSelection is attempting to condense related members.</summary>
 ''' <remarks>Reserved for numeric properties which are much required and sometimes hard to track row alignments.</remarks>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

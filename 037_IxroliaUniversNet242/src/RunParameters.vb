@@ -52,8 +52,8 @@ Friend Class RunParameters
         ud_parm_lvd_frame_nr_item_nr = Asc(Mid$(f.editData.univers_data(4), 21, 1))
         ud_parm_max_comps = Asc(Mid$(f.editData.univers_data(4), 14, 1))
         ' This field takes positions 22-23 and max distance takes 15-16; both are stored as Short.
-        ud_parm_reject_subject = Ixrolia.Univers.Net242.Routines.Convert_String_to_Integer(Mid$(f.editData.univers_data(4), 22, 2))
-        ud_parm_max_distance = Ixrolia.Univers.Net242.Routines.Convert_String_to_Integer(Mid$(f.editData.univers_data(4), 15, 2))
+        ud_parm_reject_subject = Routines.Convert_String_to_Integer(Mid$(f.editData.univers_data(4), 22, 2))
+        ud_parm_max_distance = Routines.Convert_String_to_Integer(Mid$(f.editData.univers_data(4), 15, 2))
         ud_parm_output_device = Asc(Mid$(f.editData.univers_data(4), 13, 1))
         ud_parm_print_weight_and_adj = Asc(Mid$(f.editData.univers_data(4), 17, 1))
         ud_parm_print_parcel_adj = Asc(Mid$(f.editData.univers_data(4), 18, 1))
