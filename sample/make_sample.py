@@ -89,7 +89,7 @@ CARDS = [
          *run(8, nums('COMP_PARCEL_ID_', 1, 5), T, 30), *run(13, nums('COMP_LOCATION_', 1, 5), T, 30),
          *run(18, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE), *run(23, nums('COMP_SALE_PRICE_', 1, 5), D, 8, MONEY),
          *run(28, nums('COMP_TLA_', 1, 5), F, 4, DEC), *run(33, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'),
-         *run(38, nums('COMP_GRADE_', 1, 5), C, 1, NUM, 'GRADE'), *run(43, nums('COMP_YEAR_BUILT_', 1, 5), S),
+         *run(38, nums('COMP_GRADE_', 1, 5), T, 15), *run(43, nums('COMP_YEAR_BUILT_', 1, 5), S),
          *run(48, nums('COMP_BEDROOMS_', 1, 5), B), *run(53, nums('COMP_FULL_BATHS_', 1, 5), B),
          *run(58, nums('COMP_HALF_BATHS_', 1, 5), B), *run(63, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
          *run(68, nums('COMP_ADJ_SP_', 1, 5), L, 4, MONEY)),

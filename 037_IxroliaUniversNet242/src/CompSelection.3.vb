@@ -142,9 +142,9 @@ next_clust:
 					row_value = 24 : col_value = 37 : display_string = "Searching File"
 					Call Cmd_Display()
 				End If
-				' Without a group index, every sales record is read in order.
+				' Without a group index, every sales record is read in order; record 1 is the header.
 				For K = 1 To NO_SALES
-					Seek(15, file15_rcd_len * (K - 1) + 1)
+					Seek(15, file15_rcd_len * K + 1)
 					Call Get_Sales_Set_Data()
 					If SubjectCheck(FFP) Then
 						Call compdist()

@@ -40,21 +40,16 @@ Partial Public Class CompSelection
          MKT_TOT = MKT_TOT + 1
         'LOAD MARKET
         K = 1
-        If Val(PARM(3)) > 0 And Val(PARM(10)) > 0 Then
-            MARKET(1) = PARMV(0, 2)
+        If Val(PARM(3)) > 0 And Val(PARM(10)) > 0 AndAlso CBool(PARMV(0, 2)) Then
+            MARKET(K) = PARMV(0, 2)
             K = K + 1
         End If
-        If Val(PARM(6)) > 0 And Val(PARM(13)) > 0 Then
-            ' A zero MRA value in slot 1 is overwritten by the weighted estimate.
-            If MARKET(1) <> 0 Then
-                MARKET(2) = WGT_ESTIM
-            Else
-                MARKET(1) = WGT_ESTIM
-            End If
+        If Val(PARM(6)) > 0 And Val(PARM(13)) > 0 AndAlso CBool(WGT_ESTIM) Then
+            MARKET(K) = WGT_ESTIM
             K = K + 1
         End If
         ' Comps fill the slots after the MRA and weighted estimates. K carries on from the count
-        ' of estimates loaded above.
+        ' of estimates loaded above, so MARKET(1..MKT_TOT) holds exactly the counted values.
         For L = 1 To 5
             If CBool(ADJ_SALE(L)) And S_DIST(L) <= MaxDist Then
                 MARKET(K) = ADJ_SALE(L)
