@@ -617,10 +617,13 @@ Public Class Selfil
         Return card & "-" & item
     End Function
     Private Sub buildCategoricalCache(ByVal card As Byte, ByVal item As Byte)
-        ' File numbers 1 and 2 are fixed here, so they must not be held open elsewhere when a
-        ' factor is first looked up. Records are 2 bytes in the nl file and 14 in the nv file.
-        FileOpen(1, uv.nl_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 2)
-        FileOpen(2, uv.nv_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 14)
+        ' Free file numbers: the print preview's page buffer (PageImageList) holds one open in
+        ' this library while a report looks factors up. Records are 2 bytes in the nl file and 14
+        ' in the nv file.
+        Dim nl As Integer = FreeFile()
+        FileOpen(nl, uv.nl_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 2)
+        Dim nv As Integer = FreeFile()
+        FileOpen(nv, uv.nv_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 14)
 
         Dim n_fctr_level_seg As Integer = nf_level_segment(card - 1, item - 1)
         Dim n_fctr_cat_levels As Integer = nf_cat_levels(card - 1, item - 1)
@@ -631,13 +634,13 @@ Public Class Selfil
             Dim bukid As Short
             ' Random-mode records are 1-based, hence the +1. The Short read is the first nv record
             ' for this factor, and its levels follow in consecutive records.
-            FileGet(1, bukid, n_fctr_level_seg + 1)
+            FileGet(nl, bukid, n_fctr_level_seg + 1)
             Dim i As Integer = 0
             Dim r As String = Space(14)
             For l As Integer = bukid To bukid + n_fctr_cat_levels - 1
 
                 ' Each 14-byte record is a 2-byte coded value followed by a 12-character name.
-                FileGet(2, r, l, True)
+                FileGet(nv, r, l, True)
                 calevels(i).catValue = Routines.Convert_String_to_Integer(Mid(r, 1, 2))
                 calevels(i).catName = Mid(r, 3)
                 i += 1
@@ -649,8 +652,8 @@ Public Class Selfil
             Dim calevels(0) As Categorical
             CategoricalCache.Add(calevels, catKey(card, item))
         End If
-        FileClose(1)
-        FileClose(2)
+        FileClose(nl)
+        FileClose(nv)
     End Sub
 
 #End Region
