@@ -231,16 +231,16 @@ Partial Public Class CompSelection
                                 Next B
 
                             Case 9
-                                line = line + LSet(Format(S_FAC(A), C_MSK(A)), 30)
+                                line = line + LSet(Format(Val(S_FAC(A)), C_MSK(A)), 30)
                                 For B = 1 To 5
                                     ADJUSTMENT = AdjustCalc(B, A)
                                     TOT_ADJ(B) = TOT_ADJ(B) + ADJUSTMENT
                                     If S_DIST(B) <= MaxDist And B <= NO_COMP Then
                                         If PARM(20) = "Yes" Then
-                                            line = line + LSet(Format(C_FAC(B, A), C_MSK(A)), 20)
+                                            line = line + LSet(Format(Val(C_FAC(B, A)), C_MSK(A)), 20)
                                             line = line + RSet(Format(ADJUSTMENT, "#######0"), 8) + "  "
                                         Else
-                                            line = line + LSet(Format(C_FAC(B, A), C_MSK(A)), 30)
+                                            line = line + LSet(Format(Val(C_FAC(B, A)), C_MSK(A)), 30)
                                         End If
                                     End If
                                 Next B

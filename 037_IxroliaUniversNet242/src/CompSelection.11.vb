@@ -228,12 +228,12 @@ Partial Public Class CompSelection
                             Next comp
 
                         Case 9
-                            line = line & LSet(Format(S_FAC(card), C_MSK(card)), 18)
+                            line = line & LSet(Format(Val(S_FAC(card)), C_MSK(card)), 18)
                             For comp = 1 To 5
                                 ADJUSTMENT = AdjustCalc(comp, card)
                                 TOT_ADJ(comp) = TOT_ADJ(comp) + ADJUSTMENT
                                 If S_DIST(comp) <= MaxDist And comp <= NO_COMP Then
-                                    line = line & LSet(Format(C_FAC(comp, card), C_MSK(card)), 18)
+                                    line = line & LSet(Format(Val(C_FAC(comp, card)), C_MSK(card)), 18)
                                 End If
                             Next comp
 
