@@ -137,11 +137,11 @@ Public Class Net242Tests
         Assert.Equal(223400, Routines.Convert_String_to_True_Integer(Mid(base, 312, 4)))
         Assert.Equal(223400, Routines.Convert_String_to_True_Integer(Mid(base, 320, 4)))
         Dim valu As String = Card(uv, 9, Chr(1) & Chr(0) & Chr(0) & Chr(1) & Chr(1) & Chr(9))
-        Assert.Equal("0102-005", RTrim(Routines.WipeOut(Mid(valu, 29, 30))))
-        Assert.Equal("7 OAK AVE", RTrim(Routines.WipeOut(Mid(valu, 179, 30))))
-        Assert.Equal(189500.0, Routines.Convert_String_to_Double(Mid(valu, 369, 8)))
-        Assert.Equal(1972, Routines.Convert_String_to_Integer(Mid(valu, 509, 2)))
-        Assert.Equal("0101-002", RTrim(Routines.WipeOut(Mid(valu, 59, 30))))
+        Assert.Equal("0102-005", RTrim(Routines.WipeOut(Mid(valu, 7, 30))))
+        Assert.Equal("7 OAK AVE", RTrim(Routines.WipeOut(Mid(valu, 157, 30))))
+        Assert.Equal(189500.0, Routines.Convert_String_to_Double(Mid(valu, 347, 8)))
+        Assert.Equal(1972, Routines.Convert_String_to_Integer(Mid(valu, 487, 2)))
+        Assert.Equal("0101-002", RTrim(Routines.WipeOut(Mid(valu, 37, 30))))
     End Sub
 
     ''' <summary>Runs the printed report into the preview (and saves it as text); returns its page count.</summary>
