@@ -55,9 +55,9 @@ Partial Public Class Form1
     End Sub
 
 #Region "Arrays and Variables"
-    Dim rtn As Routines
+    Friend rtn As Routines
     Dim selfil_line(999) As String
-    Dim sel As Selfil
+    Friend sel As Selfil
 
     Public WindowMinimized As New Boolean
 
@@ -69,7 +69,7 @@ Partial Public Class Form1
     Dim offset As Integer
     Dim cut_nf_size As Integer
     Dim end_report_now_flag As String
-    Dim tblIdx As TableIndex
+    Friend tblIdx As TableIndex
 
     Dim db_hits As Integer
     Dim mydb_index As Integer
@@ -92,7 +92,7 @@ Partial Public Class Form1
     Dim report_title As String
     Dim format_section As String
     Dim item_names_nn As String
-    Dim data_path As String
+    Friend data_path As String
 
     Dim bypass_flag_1 As Boolean
     Dim bypass_10 As Byte
@@ -100,13 +100,13 @@ Partial Public Class Form1
     Dim nf_pos(8, 255) As Short
     Dim nf_level_seg(8, 255) As Short
     Dim nf_cat_levels(8, 255) As Byte
-    Dim nf_name(8, 255) As String
+    Friend nf_name(8, 255) As String
     Dim nf_format(8, 255) As Byte
-    Dim nf_size(8, 255) As Byte
-    Dim nf_type(8, 255) As Byte
+    Friend nf_size(8, 255) As Byte
+    Friend nf_type(8, 255) As Byte
     Dim nr_format(255) As String
-    Dim nc_card_name(8) As String
-    Dim nc_max_card_factors(8) As Byte
+    Friend nc_card_name(8) As String
+    Friend nc_max_card_factors(8) As Byte
     Dim nl_value(98, 98) As Short
     Dim nl_name(98, 98) As String
 
@@ -118,7 +118,7 @@ Partial Public Class Form1
     Dim excel_newline As String
     Dim excel_comma_file As String
 
-    Dim using_card(10) As Boolean
+    Friend using_card(10) As Boolean
 
 #End Region
 

@@ -230,7 +230,7 @@ Partial Public Class Form1
             return_ul = Me.ListBox1.SelectedIndex
             editorForm = New Form2(Me, dirty)
             ' The description is the 40 characters starting at position 5 of the index record.
-            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ul), 5, 40))
+            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
             AddOwnedForm(editorForm)
             editorForm.Show()
         Else
@@ -300,7 +300,7 @@ Partial Public Class Form1
         ultext = Microsoft.VisualBasic.Mid(Me.ListBox1.SelectedItem.ToString, 2, 3)
         ul = CInt(ultext)
 
-        parmsDialog.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ul), 5, 40))
+        parmsDialog.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
 
         parmsDialog.ShowDialog(Me)
 
@@ -346,7 +346,7 @@ Partial Public Class Form1
             If formNotOpen(formName) Then
                 runForm = New Net242.Form1(rtn, CShort(ul), sel.selfil_mods)
                 AddOwnedForm(runForm)
-                runForm.Text += " - " + ultext + " " + Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ul), 5, 40))
+                runForm.Text += " - " + ultext + " " + Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
                 runForm.Tag = formName
                 runForm.Show()
             Else
@@ -372,7 +372,7 @@ Partial Public Class Form1
                 Else
                     ultext = newTableRequest.indexNumber
                     ul = CInt(newTableRequest.indexNumber)
-                    If tblIdx.get_Exists(ultext) Then
+                    If tblIdx.Exists(ultext) Then
                         MsgBox("This table number already exists. Please enter a different number.", MsgBoxStyle.Exclamation, "Existing Table Entry")
                     Else
                         Process_Add_Table(newTableRequest.add_table_description.Text)
@@ -392,10 +392,10 @@ Partial Public Class Form1
         Populate_List_Box()
         ' Selecting the new entry must come before showEditor, which reads the table number from
         ' the selected item.
-        Me.ListBox1.SelectedIndex = tblIdx.get_ptr(ultext)
+        Me.ListBox1.SelectedIndex = tblIdx.ptr(ultext)
         showEditor(True)
 
-        editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ultext), 5, 40))
+        editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ultext), 5, 40))
 
     End Sub
     Private Sub CopyRequest()
@@ -409,7 +409,7 @@ Partial Public Class Form1
                 Else
                     ultext = newTableRequest.indexNumber
                     ul = CInt(newTableRequest.indexNumber)
-                    If tblIdx.get_Exists(ultext) Then
+                    If tblIdx.Exists(ultext) Then
                         MsgBox("This table number already exists. Please enter a different number.", MsgBoxStyle.Exclamation, "Existing Table Entry")
                     Else
                         Process_Copy_Table(newTableRequest.add_table_description.Text)
@@ -433,7 +433,7 @@ Partial Public Class Form1
 
             tblIdx.addEntry(ultext, descr)
             Populate_List_Box()
-            Me.ListBox1.SelectedIndex = tblIdx.get_ptr(ultext)
+            Me.ListBox1.SelectedIndex = tblIdx.ptr(ultext)
 
             ' system copy the data files
             Dim univers_source_file_id As String = "U241N" & copy_name & ".dat"
@@ -459,7 +459,7 @@ Partial Public Class Form1
             System.IO.File.Copy(universe_source_pathfile, editorForm.univers_data_pathfile)
 
             showEditor()
-            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ul), 5, 40))
+            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
         Catch ex As Exception
             MsgBox("Process_Copy_Table rtn failed: " & ex.ToString)
         End Try
@@ -472,7 +472,7 @@ Partial Public Class Form1
             ul = CInt(ultext)
             return_ul = Me.ListBox1.SelectedIndex
             Dim descr As String
-            Dim olddescr As String = RTrim(Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.get_indexRec(ultext), 5, 40)))
+            Dim olddescr As String = RTrim(Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ultext), 5, 40)))
             ' InputBox returns an empty string on Cancel, so cancelling and a blank entry both
             ' keep the old description.
             descr = InputBox("Enter a new description for table number " & ultext, "Rename Table", olddescr)

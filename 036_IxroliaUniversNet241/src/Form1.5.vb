@@ -32,7 +32,7 @@ Partial Public Class Form1
 
             Dim my_pen As New Pen(Color.Black, 1)
 
-            ud = 1
+            editorForm.ud = 1
 
             Do
 
@@ -110,30 +110,30 @@ Partial Public Class Form1
                     ' bytes 3-6 the selection weight, bytes 7-10 the adjustment, byte 11 the
                     ' screen flag, and bytes 12 and 13 the two types. A Chr(0) card type ends the
                     ' list.
-                    If Mid(ud_data_pre_format(ud), 1, 1) <> Chr(0) Then
+                    If Mid(editorForm.ud_data_pre_format(editorForm.ud), 1, 1) <> Chr(0) Then
 
-                        ud_card_type = Asc(Mid(ud_data_pre_format(ud), 1, 1))
-                        ud_item_nr = Asc(Mid(ud_data_pre_format(ud), 2, 1))
-                        ud_selwgt = Convert_String_to_Single(Mid(ud_data_pre_format(ud), 3, 4))
-                        ud_adj = Convert_String_to_Single(Mid(ud_data_pre_format(ud), 7, 4))
-                        ud_screen = Asc(Mid(ud_data_pre_format(ud), 11, 1))
-                        If ud_screen = 1 Then
+                        editorForm.ud_card_type = Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 1, 1))
+                        editorForm.ud_item_nr = Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 2, 1))
+                        editorForm.ud_selwgt = Convert_String_to_Single(Mid(editorForm.ud_data_pre_format(editorForm.ud), 3, 4))
+                        editorForm.ud_adj = Convert_String_to_Single(Mid(editorForm.ud_data_pre_format(editorForm.ud), 7, 4))
+                        editorForm.ud_screen = Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 11, 1))
+                        If editorForm.ud_screen = 1 Then
                             itm_screen = "S"
                         Else
                             itm_screen = " "
                         End If
-                        ud_selwgt_type = Asc(Mid(ud_data_pre_format(ud), 12, 1))
-                        ud_adj_type = Asc(Mid(ud_data_pre_format(ud), 13, 1))
+                        editorForm.ud_selwgt_type = Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 12, 1))
+                        editorForm.ud_adj_type = Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 13, 1))
 
                         ' Card type 254 uses byte 2 as an index into univers_data for the name,
                         ' and its card, item, weight and type columns are left blank.
-                        If ud_card_type = 254 Then
+                        If editorForm.ud_card_type = 254 Then
                             itmCard = Space(2)
-                            itm_name = Mid(univers_data(Asc(Mid(ud_data_pre_format(ud), 2, 1))), 1, 40)
+                            itm_name = Mid(editorForm.univers_data(Asc(Mid(editorForm.ud_data_pre_format(editorForm.ud), 2, 1))), 1, 40)
                         Else
-                            itmCard = Format(ud_card_type, "00")
-                            itmCat_Ptr = ud_card_type
-                            itmNr_Ptr = ud_item_nr
+                            itmCard = Format(editorForm.ud_card_type, "00")
+                            itmCat_Ptr = editorForm.ud_card_type
+                            itmNr_Ptr = editorForm.ud_item_nr
                             ' The name and format tables are zero-based, so card and item are
                             ' reduced by one. A zero card prints a blank name instead.
                             If itmCat_Ptr > 0 Then
@@ -145,26 +145,26 @@ Partial Public Class Form1
                             End If
                         End If
 
-                        If ud_card_type = 254 Then
+                        If editorForm.ud_card_type = 254 Then
                             itmItem = Space(3)
                             itmSelWgt = " "
                             itmAdj = " "
                             itmSelWgtType = " "
                             itmAdjType = " "
                         Else
-                            itmItem = Format(ud_item_nr, "000")
+                            itmItem = Format(editorForm.ud_item_nr, "000")
                             ' The fixed width of 8 keeps the weight column aligned. For example,
                             ' 12.5 becomes "0012.500" before the zeros are treated.
-                            itmSelWgt = Format(ud_selwgt, "0000.000")
-                            itmSelWgt = Replace_Zero_Until_Period(itmSelWgt)
-                            itmAdj = Format(ud_adj, "0000.000")
-                            itmAdj = Replace_Zero_Until_Period(itmAdj)
-                            itmSelWgtType = Format(ud_selwgt_type, "0")
-                            itmAdjType = Format(ud_adj_type, "0")
+                            itmSelWgt = Format(editorForm.ud_selwgt, "0000.000")
+                            itmSelWgt = editorForm.Replace_Zero_Until_Period(itmSelWgt)
+                            itmAdj = Format(editorForm.ud_adj, "0000.000")
+                            itmAdj = editorForm.Replace_Zero_Until_Period(itmAdj)
+                            itmSelWgtType = Format(editorForm.ud_selwgt_type, "0")
+                            itmAdjType = Format(editorForm.ud_adj_type, "0")
                         End If
 
                         ' The spacing here must stay matched to the subheader columns built above.
-                        line = Space(7) & Format(ud, "00") & Space(4) & itmCard & Space(3) & itmItem & Space(4) & itm_screen & Space(5) & itm_name & Space(7) & itmSelWgt & Space(4) & itmSelWgtType & Space(7) & itmAdj & Space(4) & itmAdjType
+                        line = Space(7) & Format(editorForm.ud, "00") & Space(4) & itmCard & Space(3) & itmItem & Space(4) & itm_screen & Space(5) & itm_name & Space(7) & itmSelWgt & Space(4) & itmSelWgtType & Space(7) & itmAdj & Space(4) & itmAdjType
 
                         correct_position_on_page = topMargin + (myline_counter * printFont.GetHeight(e.Graphics))
                         what_page_to_print()
@@ -177,13 +177,13 @@ Partial Public Class Form1
 
                     ' The terminator sets finished_detail and clears line, so no further page is
                     ' requested. ud stays on the terminator.
-                    If Mid(ud_data_pre_format(ud), 1, 1) = Chr(0) Then
+                    If Mid(editorForm.ud_data_pre_format(editorForm.ud), 1, 1) = Chr(0) Then
                         finished_detail = True
                         line = Nothing
                         Exit While
                     End If
 
-                    ud = ud + 1
+                    editorForm.ud = editorForm.ud + 1
                 End While
 
                 ' A non-empty line means the page filled before the terminator was reached, so
@@ -205,7 +205,7 @@ Partial Public Class Form1
 
                 '76W NORMAL CORE-CODE to each Report
                 ul = Mid(ListBox1.SelectedItem.ToString, 2, 3)
-                line = Space(2) & Format(ul, "000") & " " & LSet(WipeOut(Mid(indexRec(ul), 5, 40)), 40) & Space(75) & "Page " & LSet(Format(print_page_count, "##0"), 3)
+                line = Space(2) & Format(ul, "000") & " " & LSet(WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)), 40) & Space(75) & "Page " & LSet(Format(print_page_count, "##0"), 3)
                 correct_position_on_page = topMargin + (myline_counter * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
