@@ -438,25 +438,25 @@ Partial Public Class Form1
             ' system copy the data files
             Dim univers_source_file_id As String = "U241N" & copy_name & ".dat"
             Dim universe_source_pathfile As String = data_path & univers_source_file_id
-            ' editorForm must already exist here, since its fields are written before showEditor
-            ' runs.
-            editorForm.univers_data_file_id = "U241N" & ultext & ".dat"
-            editorForm.univers_data_pathfile = data_path & editorForm.univers_data_file_id
+            Dim univers_data_file_id As String
+            Dim univers_data_pathfile As String
+            univers_data_file_id = "U241N" & ultext & ".dat"
+            univers_data_pathfile = data_path & univers_data_file_id
             ' File.Copy does not overwrite, so an existing target file raises an error, which is
             ' caught below after the index entry has already been added.
-            System.IO.File.Copy(universe_source_pathfile, editorForm.univers_data_pathfile)
+            System.IO.File.Copy(universe_source_pathfile, univers_data_pathfile)
 
             univers_source_file_id = "U241N" & copy_name & ".ndx"
             universe_source_pathfile = data_path & univers_source_file_id
-            editorForm.univers_data_file_id = "U241N" & ultext & ".ndx"
-            editorForm.univers_data_pathfile = data_path & editorForm.univers_data_file_id
-            System.IO.File.Copy(universe_source_pathfile, editorForm.univers_data_pathfile)
+            univers_data_file_id = "U241N" & ultext & ".ndx"
+            univers_data_pathfile = data_path & univers_data_file_id
+            System.IO.File.Copy(universe_source_pathfile, univers_data_pathfile)
 
             univers_source_file_id = "U241N" & copy_name & ".usr"
             universe_source_pathfile = data_path & univers_source_file_id
-            editorForm.univers_data_file_id = "U241N" & ultext & ".usr"
-            editorForm.univers_data_pathfile = data_path & editorForm.univers_data_file_id
-            System.IO.File.Copy(universe_source_pathfile, editorForm.univers_data_pathfile)
+            univers_data_file_id = "U241N" & ultext & ".usr"
+            univers_data_pathfile = data_path & univers_data_file_id
+            System.IO.File.Copy(universe_source_pathfile, univers_data_pathfile)
 
             showEditor()
             editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
@@ -546,15 +546,15 @@ Partial Public Class Form1
             End If
             parmsDialog = New ParametersDialog(Me)
 
-            ' No selection prints every table listing starting from table 1; a selection prints
-            ' only that table.
+            ' No selection prints every table listing starting from the first entry; a selection
+            ' prints only that table.
             If ListBox1.SelectedItem = Nothing Then
 
                 'print all tables
                 result = MsgBox("You have selected to print all Table Listings", MsgBoxStyle.YesNo, "Print Selection")
                 If result = MsgBoxResult.Yes Then
                     printFont = New Font(print_font, 7)
-                    ul = 1
+                    ul = 0
                     which_to_print = "s"
                 Else
                     Exit Sub

@@ -138,7 +138,7 @@ Partial Public Class Form1
                             ' reduced by one. A zero card prints a blank name instead.
                             If itmCat_Ptr > 0 Then
                                 itm_name = nf_name(itmCat_Ptr - 1, itmNr_Ptr - 1)
-                                k = Asc(nf_format(itmCat_Ptr - 1, itmNr_Ptr - 1))
+                                k = nf_format(itmCat_Ptr - 1, itmNr_Ptr - 1)
                                 itm_name = itm_name & " " & Mid(nr_format(k), 1, 18)
                             Else
                                 itm_name = Space(39)

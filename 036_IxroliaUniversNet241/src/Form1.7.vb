@@ -52,9 +52,9 @@ Partial Public Class Form1
                         page_start += 1
                     End If
                     ul += 1
-                    ' The index is scanned over slots 0 to 999. Reaching 1000 clears line so no
-                    ' further page is requested.
-                    If ul = 1000 Then
+                    ' The index list is scanned from its first entry. Passing the last clears line so
+                    ' no further page is requested.
+                    If ul = sc.Length Then
                         line = Nothing
                         Exit While
                     End If
