@@ -294,6 +294,23 @@ def valuation():
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
 
 
+def comparables():
+    """Comparable sales table 001 (U241NX70.USR, U241N001.USR: 48-byte records, Net241's editor layout): header,
+    run parameters in record 4 (parcel id 1/2, sale price 7/5, MRA 1/32, neighbourhood 1/12; screen format 1,
+    4 comparables, distance 999, lambda 2), lines 1-3 YEAR_BUILT, GROUND_FLOOR_AREA, TOTAL_ACRES and a remark line 4
+    (records 5-17, field by field), the remark in record 18. Generate makes its sales set U241N001.DAT/.NDX."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U241NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Residential comparables', 40) + date2)
+    recs = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' '), bytes(48), bytes(48)]
+    recs.append(pad(bytes([1, 7, 1, 1, 0, 0, 2, 5, 32, 12, 0, 0, 0, 4]) + struct.pack('<h', 999) + bytes(7) + b'  2', 48))
+    lines = [(3, 3, 1.0, 0.0, 1, 1, 0), (3, 64, 2.5, 35.0, 1, 1, 1), (1, 15, 1.0, 0.0, 0, 1, 0), (254, 18, 0.0, 0.0, 0, 0, 0)]
+    field = lambda k: pad(bytes(l[k] for l in lines), 48)
+    singles = lambda k: [pad(b''.join(struct.pack('<f', l[k]) for l in lines), 48)] + [bytes(48)] * 3
+    recs += [field(0), field(1)] + singles(2) + singles(3) + [field(4), field(5), field(6)]
+    recs.append(pad('Residential sales 2020-2024', 48, b' '))
+    write('U241N001.USR', b''.join(recs))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -307,3 +324,4 @@ if __name__ == '__main__':
     indexes()
     cards()
     valuation()
+    comparables()
