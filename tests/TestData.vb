@@ -1,3 +1,5 @@
+Imports System.Windows.Forms
+
 ''' <summary>
 ''' Scratch folders for the tests, and fresh copies of the sample data set.
 ''' </summary>
@@ -42,3 +44,44 @@ Public Module TestData
         Return uv
     End Function
 End Module
+
+''' <summary>
+''' Presses, in each modal box the job raises, the button (or fills the text box) named next,
+''' and keeps the boxes' texts.
+''' </summary>
+Public Class Answerer
+    Implements IDisposable
+    Private WithEvents timer As New Timer With {.Interval = 50}
+    Private ReadOnly answers As Queue(Of String)
+    Public ReadOnly Texts As New List(Of String)
+    Sub New(ByVal ParamArray answer() As String)
+        answers = New Queue(Of String)(answer)
+        timer.Start()
+    End Sub
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        For Each f As Form In Application.OpenForms
+            If Not f.Modal OrElse answers.Count = 0 Then Continue For
+            Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
+            Dim answer As String = answers.Dequeue()
+            For Each c As Control In All(f)
+                If answer.StartsWith("=") AndAlso TypeOf c Is TextBox Then c.Text = answer.Substring(1) : answer = "OK"
+            Next
+            For Each c As Control In All(f)
+                If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = answer Then CType(c, Button).PerformClick() : Exit For
+            Next
+            Exit For
+        Next
+    End Sub
+    Private Function All(ByVal c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each child As Control In c.Controls
+            l.Add(child)
+            l.AddRange(All(child))
+        Next
+        Return l
+    End Function
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

@@ -11,8 +11,8 @@ Partial Public Class Form3
         Try
             'indicates which type of box and labels for the specified position
 
-            current_location.X = ud_location_x(ud)
-            current_location.Y = ud_location_y(ud)
+            current_location.X = editorForm.ud_location_x(editorForm.ud)
+            current_location.Y = editorForm.ud_location_y(editorForm.ud)
 
             label_location.X = current_location.X
             label_location.Y = current_location.Y
@@ -23,11 +23,11 @@ Partial Public Class Form3
             ' Card types are 1-based and the sel tables 0-based, hence the - 1 on every index. The
             ' text is the item number then the field name, so item 7 named "LAND VALUE" gives "7
             ' LAND VALUE".
-            hold_text = Format(ud_item_nr(ud), "##0") & " " & RTrim(WipeOut(sel.field_names(ud_card_type(ud) - 1, ud_item_nr(ud) - 1)))
+            hold_text = Format(editorForm.ud_item_nr(editorForm.ud), "##0") & " " & RTrim(WipeOut(sel.field_names(editorForm.ud_card_type(editorForm.ud) - 1, editorForm.ud_item_nr(editorForm.ud) - 1)))
 
             ' Only type 1 (char) fields take their width from nf_size; every other type gets 15.
-            If sel.nf_type(ud_card_type(ud) - 1, ud_item_nr(ud) - 1) = 1 Then
-                textbox_size = sel.nf_size(ud_card_type(ud) - 1, ud_item_nr(ud) - 1)
+            If sel.nf_type(editorForm.ud_card_type(editorForm.ud) - 1, editorForm.ud_item_nr(editorForm.ud) - 1) = 1 Then
+                textbox_size = sel.nf_size(editorForm.ud_card_type(editorForm.ud) - 1, editorForm.ud_item_nr(editorForm.ud) - 1)
             Else
                 textbox_size = 15
             End If
@@ -35,20 +35,20 @@ Partial Public Class Form3
             ' The box is read-only for the ppn_2 item, the series card item, item 1 of any card,
             ' and, on card type 1, any item listed in the first eight nc_keys entries.
             enable_box = True
-            If ppn_2(ud_card_type(ud) - 1) = ud_item_nr(ud) Then
+            If ppn_2(editorForm.ud_card_type(editorForm.ud) - 1) = editorForm.ud_item_nr(editorForm.ud) Then
                 enable_box = False
 
-            ElseIf series_card(ud_card_type(ud) - 1) = ud_item_nr(ud) Then
+            ElseIf series_card(editorForm.ud_card_type(editorForm.ud) - 1) = editorForm.ud_item_nr(editorForm.ud) Then
                 enable_box = False
 
-            ElseIf ud_item_nr(ud) = 1 Then
+            ElseIf editorForm.ud_item_nr(editorForm.ud) = 1 Then
                 enable_box = False
 
             Else
-                If ud_card_type(ud) - 1 = 0 Then
+                If editorForm.ud_card_type(editorForm.ud) - 1 = 0 Then
                     Dim i As Integer
                     For i = 0 To 7
-                        If ud_item_nr(ud) = sel.nc_keys(i) Then
+                        If editorForm.ud_item_nr(editorForm.ud) = sel.nc_keys(i) Then
                             enable_box = False
                             Exit For
                         End If
@@ -75,7 +75,7 @@ Partial Public Class Form3
 
             hold_label_text = Mid(hold_text, start_pos)
 
-            current_field = ud
+            current_field = editorForm.ud
 
             Build_Box_And_Labels()
         Catch ex As Exception
@@ -229,10 +229,10 @@ Partial Public Class Form3
             ' arrays is not read here.
             For i = 1 To 38
 
-                If ud_card_type(i) <> 0 Then
+                If editorForm.ud_card_type(i) <> 0 Then
                     ' Export_Data returns its result through temp_export_field, so it has to be
                     ' read before the next call.
-                    Export_Data(ud_card_type(i), ud_item_nr(i))
+                    Export_Data(editorForm.ud_card_type(i), editorForm.ud_item_nr(i))
 
                     Select Case i
                         Case 1
@@ -553,6 +553,10 @@ Partial Public Class Form3
     End Sub
 
     Private Sub txt_map_block_lot_nr_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txt_map_block_lot_nr.Leave
+        Populate_Key_Area()
+    End Sub
+
+    Private Sub txt_side_card_nr_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txt_side_card_nr.Leave, txt_gis_plan_code.Leave, txt_series_card.Leave
         Populate_Key_Area()
     End Sub
 

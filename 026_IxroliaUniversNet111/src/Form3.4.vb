@@ -5,6 +5,40 @@ Partial Public Class Form3
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Fields 1 to 20 leave as fields 21 to 38 do (Panel1_Textbox21_Leave): the field number is the
+    ''' number of the textbox, and the held value is that field's hold_textbox.
+    ''' </summary>
+    Private Sub Panel1_Textbox1_to_20_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel1_Textbox1.Leave, Panel1_Textbox2.Leave, Panel1_Textbox3.Leave, Panel1_Textbox4.Leave, Panel1_Textbox5.Leave, Panel1_Textbox6.Leave, Panel1_Textbox7.Leave, Panel1_Textbox8.Leave, Panel1_Textbox9.Leave, Panel1_Textbox10.Leave, Panel1_Textbox11.Leave, Panel1_Textbox12.Leave, Panel1_Textbox13.Leave, Panel1_Textbox14.Leave, Panel1_Textbox15.Leave, Panel1_Textbox16.Leave, Panel1_Textbox17.Leave, Panel1_Textbox18.Leave, Panel1_Textbox19.Leave, Panel1_Textbox20.Leave
+        Dim box As TextBox = CType(sender, TextBox)
+        Dim field As Integer = Array.IndexOf(New TextBox() {Panel1_Textbox1, Panel1_Textbox2, Panel1_Textbox3, Panel1_Textbox4, Panel1_Textbox5, Panel1_Textbox6, Panel1_Textbox7, Panel1_Textbox8, Panel1_Textbox9, Panel1_Textbox10, Panel1_Textbox11, Panel1_Textbox12, Panel1_Textbox13, Panel1_Textbox14, Panel1_Textbox15, Panel1_Textbox16, Panel1_Textbox17, Panel1_Textbox18, Panel1_Textbox19, Panel1_Textbox20}, box) + 1
+        Dim hold As String = {hold_textbox1, hold_textbox2, hold_textbox3, hold_textbox4, hold_textbox5, hold_textbox6, hold_textbox7, hold_textbox8, hold_textbox9, hold_textbox10, hold_textbox11, hold_textbox12, hold_textbox13, hold_textbox14, hold_textbox15, hold_textbox16, hold_textbox17, hold_textbox18, hold_textbox19, hold_textbox20}(field - 1)
+        Try
+            box.BackColor = Color.White
+            If box.Text = hold Then
+                Exit Sub
+            End If
+            update_live_data_text = box.Text  ' Update Univers
+            Call Update_Live_Data(field)
+            If failed_range_check = True Then
+                failed_range_check = False
+                box.BackColor = Color.Red
+                range_response = MsgBox("Data entered is outside of Range Check.  Please correct.", MsgBoxStyle.OKCancel)  ' vbCancel
+                If range_response = MsgBoxResult.Cancel Then  ' Reset the Data in the Form to original value
+                    box.BackColor = Color.White
+                    box.Text = hold
+                    Exit Sub
+                End If
+                box.Focus()  ' Set focus back to this field to re-enter correct data
+                Exit Sub
+            Else
+                something_changed = True
+            End If
+        Catch ex As Exception
+            MsgBox("Panel1_Textbox" & field & "_Leave rtn failed: " & ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Runs when focus leaves field 21. An unchanged value ends early. A changed one is sent to
     ''' Update_Live_Data, and if it fails the range check the field turns red while the user picks
     ''' OK to correct it or Cancel to restore the held value.
