@@ -91,7 +91,9 @@ Public Class Form1
     End Sub
 
     Private Function selfil_line(ByVal sl As Integer) As String
-        Return selfilLines.get_indexRec(sl)
+        ' The entry without its 4-byte prefix (lock byte and number); Nothing for an unused number.
+        If Not selfilLines.Exists(Format(sl, "000")) Then Return Nothing
+        Return Mid(selfilLines.indexRec(sl), 5)
     End Function
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
@@ -239,8 +241,8 @@ Public Class Form1
         Populate_List_Box()
         ' The new entry must be selected before showEditor, which takes the table number and
         ' description from ListBox1.SelectedItem.
-        ListBox1.SelectedIndex = selfilLines.get_ptr(sltext)
-        slRec = selfilLines.get_indexRec(sltext) 'sets sequence to 2 and turns search to "all"
+        ListBox1.SelectedIndex = selfilLines.ptr(sltext)
+        slRec = selfilLines.indexRec(sltext) 'sets sequence to 2 and turns search to "all"
         ' The record fetched by string key has its description at 5 (see RenameRequest), while
         ' selfil_line has it at 1. So these offsets are four higher than in the print routine: 47
         ' here covers the access key read at 43, 79 the high value read at 75, and 109 the first
@@ -248,7 +250,7 @@ Public Class Form1
         Mid(slRec, 47, 2) = Routines.Convert_Integer_to_String(2)
         Mid(slRec, 79, 30) = StrDup(30, Chr(255))
         Mid(slRec, 109, 1) = Chr(1)
-        selfilLines.set_indexRec(sltext, slRec)
+        selfilLines.indexRec(sltext) = slRec
         ' The editor is opened with dirty set to True here; the Modify paths pass False.
         showEditor(True)
     End Sub
@@ -283,17 +285,17 @@ Public Class Form1
         ' The source number comes from the list selection, which still points at the entry being
         ' copied. This must run before Populate_List_Box rebuilds the list and the selection moves
         ' to the new entry.
-        oldTableId = selfilLines.get_indexRec(Mid(ListBox1.SelectedItem.ToString, 2, 3)).Substring(45)
+        oldTableId = selfilLines.indexRec(Mid(ListBox1.SelectedItem.ToString, 2, 3)).Substring(45)
         ' Substring is zero-based. The new entry keeps its first 45 characters, which include its
         ' description at 5 to 44, and every character from the 46th on comes from the source
         ' entry.
-        newTableId = selfilLines.get_indexRec(sltext).Substring(0, 45)
-        selfilLines.set_indexRec(sltext, newTableId & oldTableId)
+        newTableId = selfilLines.indexRec(sltext).Substring(0, 45)
+        selfilLines.indexRec(sltext) = newTableId & oldTableId
         ' No editor is opened for a copy, so the new entry is unlocked here; Process_Add_Table
         ' opens the editor instead.
         selfilLines.unlockEntry(sltext)
         Populate_List_Box()
-        ListBox1.SelectedIndex = selfilLines.get_ptr(sltext)
+        ListBox1.SelectedIndex = selfilLines.ptr(sltext)
     End Sub
 
 
@@ -306,14 +308,14 @@ Public Class Form1
             sltext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             sl = CInt(sltext)
             return_sl = ListBox1.SelectedIndex
-            Dim oldDescription As String = RTrim(Routines.WipeOut(Mid(selfilLines.get_indexRec(sltext), 5, 40)))
+            Dim oldDescription As String = RTrim(Routines.WipeOut(Mid(selfilLines.indexRec(sltext), 5, 40)))
             newDescription = InputBox("Enter a new description for Selfil Table number " & sl, "Rename Selfil Specification", oldDescription)
             ' Cancel and an empty entry both return an empty string, so the old description is
             ' kept. The index lock is still released below.
             If newDescription.Length > 0 Then
                 selfilLines.renameEntry(sltext, newDescription)
                 Populate_List_Box()
-                ListBox1.SelectedIndex = selfilLines.get_ptr(sltext)
+                ListBox1.SelectedIndex = selfilLines.ptr(sltext)
             End If
             selfilLines.unlockIndex()
         Else

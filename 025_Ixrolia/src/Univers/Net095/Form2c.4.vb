@@ -11,111 +11,111 @@ Partial Public Class Form2c
             If which_one = 1 Then
                 ' If the record is shorter than this position, Asc gets an empty string and raises
                 ' an error, which the Catch below reports in a message box.
-                selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
-                If selfil_srch_condition(0) = 1 Then
+                form1.selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
+                If form1.selfil_srch_condition(0) = 1 Then
                     cbo_srch_condition1.SelectedIndex = 0
                 End If
-                If selfil_srch_condition(0) = 2 Then
+                If form1.selfil_srch_condition(0) = 2 Then
                     cbo_srch_condition1.SelectedIndex = 1
                 End If
-                If selfil_srch_condition(0) = 3 Then
+                If form1.selfil_srch_condition(0) = 3 Then
                     cbo_srch_condition1.SelectedIndex = 2
                 End If
-                If selfil_srch_condition(0) = 4 Then
+                If form1.selfil_srch_condition(0) = 4 Then
                     cbo_srch_condition1.SelectedIndex = 3
                 End If
-                If selfil_srch_condition(0) = 5 Then
+                If form1.selfil_srch_condition(0) = 5 Then
                     cbo_srch_condition1.SelectedIndex = 4
                 End If
-                If selfil_srch_condition(0) = 6 Then
+                If form1.selfil_srch_condition(0) = 6 Then
                     cbo_srch_condition1.SelectedIndex = 5
                 End If
 
             End If
             If which_one = 2 Then
-                selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
-                If selfil_srch_condition(0) = 1 Then
+                form1.selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
+                If form1.selfil_srch_condition(0) = 1 Then
                     cbo_srch_condition2.SelectedIndex = 0
                 End If
-                If selfil_srch_condition(0) = 2 Then
+                If form1.selfil_srch_condition(0) = 2 Then
                     cbo_srch_condition2.SelectedIndex = 1
                 End If
-                If selfil_srch_condition(0) = 3 Then
+                If form1.selfil_srch_condition(0) = 3 Then
                     cbo_srch_condition2.SelectedIndex = 2
                 End If
-                If selfil_srch_condition(0) = 4 Then
+                If form1.selfil_srch_condition(0) = 4 Then
                     cbo_srch_condition2.SelectedIndex = 3
                 End If
-                If selfil_srch_condition(0) = 5 Then
+                If form1.selfil_srch_condition(0) = 5 Then
                     cbo_srch_condition2.SelectedIndex = 4
                 End If
-                If selfil_srch_condition(0) = 6 Then
+                If form1.selfil_srch_condition(0) = 6 Then
                     cbo_srch_condition2.SelectedIndex = 5
                 End If
 
             End If
             If which_one = 3 Then
-                selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
-                If selfil_srch_condition(0) = 1 Then
+                form1.selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
+                If form1.selfil_srch_condition(0) = 1 Then
                     cbo_srch_condition3.SelectedIndex = 0
                 End If
-                If selfil_srch_condition(0) = 2 Then
+                If form1.selfil_srch_condition(0) = 2 Then
                     cbo_srch_condition3.SelectedIndex = 1
                 End If
-                If selfil_srch_condition(0) = 3 Then
+                If form1.selfil_srch_condition(0) = 3 Then
                     cbo_srch_condition3.SelectedIndex = 2
                 End If
-                If selfil_srch_condition(0) = 4 Then
+                If form1.selfil_srch_condition(0) = 4 Then
                     cbo_srch_condition3.SelectedIndex = 3
                 End If
-                If selfil_srch_condition(0) = 5 Then
+                If form1.selfil_srch_condition(0) = 5 Then
                     cbo_srch_condition3.SelectedIndex = 4
                 End If
-                If selfil_srch_condition(0) = 6 Then
+                If form1.selfil_srch_condition(0) = 6 Then
                     cbo_srch_condition3.SelectedIndex = 5
                 End If
 
             End If
             If which_one = 4 Then
-                selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
-                If selfil_srch_condition(0) = 1 Then
+                form1.selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
+                If form1.selfil_srch_condition(0) = 1 Then
                     cbo_srch_condition4.SelectedIndex = 0
                 End If
-                If selfil_srch_condition(0) = 2 Then
+                If form1.selfil_srch_condition(0) = 2 Then
                     cbo_srch_condition4.SelectedIndex = 1
                 End If
-                If selfil_srch_condition(0) = 3 Then
+                If form1.selfil_srch_condition(0) = 3 Then
                     cbo_srch_condition4.SelectedIndex = 2
                 End If
-                If selfil_srch_condition(0) = 4 Then
+                If form1.selfil_srch_condition(0) = 4 Then
                     cbo_srch_condition4.SelectedIndex = 3
                 End If
-                If selfil_srch_condition(0) = 5 Then
+                If form1.selfil_srch_condition(0) = 5 Then
                     cbo_srch_condition4.SelectedIndex = 4
                 End If
-                If selfil_srch_condition(0) = 6 Then
+                If form1.selfil_srch_condition(0) = 6 Then
                     cbo_srch_condition4.SelectedIndex = 5
                 End If
 
             End If
             If which_one = 5 Then
-                selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
-                If selfil_srch_condition(0) = 1 Then
+                form1.selfil_srch_condition(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 138, 1))
+                If form1.selfil_srch_condition(0) = 1 Then
                     cbo_srch_condition5.SelectedIndex = 0
                 End If
-                If selfil_srch_condition(0) = 2 Then
+                If form1.selfil_srch_condition(0) = 2 Then
                     cbo_srch_condition5.SelectedIndex = 1
                 End If
-                If selfil_srch_condition(0) = 3 Then
+                If form1.selfil_srch_condition(0) = 3 Then
                     cbo_srch_condition5.SelectedIndex = 2
                 End If
-                If selfil_srch_condition(0) = 4 Then
+                If form1.selfil_srch_condition(0) = 4 Then
                     cbo_srch_condition5.SelectedIndex = 3
                 End If
-                If selfil_srch_condition(0) = 5 Then
+                If form1.selfil_srch_condition(0) = 5 Then
                     cbo_srch_condition5.SelectedIndex = 4
                 End If
-                If selfil_srch_condition(0) = 6 Then
+                If form1.selfil_srch_condition(0) = 6 Then
                     cbo_srch_condition5.SelectedIndex = 5
                 End If
 
@@ -130,11 +130,11 @@ Partial Public Class Form2c
 
         Try
             If which_one = 1 Then
-                selfil_srch_relation(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
+                form1.selfil_srch_relation(0) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
 
                 Dim bit4, bit123 As Byte
-                bit4 = selfil_srch_relation(0) And 8
-                bit123 = selfil_srch_relation(0) And 7
+                bit4 = form1.selfil_srch_relation(0) And 8
+                bit123 = form1.selfil_srch_relation(0) And 7
 
                 ' Low-bit values 3 to 7 match no case and leave the combo unchanged.
                 Select Case bit123
@@ -156,11 +156,11 @@ Partial Public Class Form2c
 
             End If
             If which_one = 2 Then
-                selfil_srch_relation(1) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
+                form1.selfil_srch_relation(1) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
 
                 Dim bit4, bit123 As Byte
-                bit4 = selfil_srch_relation(1) And 8
-                bit123 = selfil_srch_relation(1) And 7
+                bit4 = form1.selfil_srch_relation(1) And 8
+                bit123 = form1.selfil_srch_relation(1) And 7
 
                 Select Case bit123
                     Case 0
@@ -181,11 +181,11 @@ Partial Public Class Form2c
 
             End If
             If which_one = 3 Then
-                selfil_srch_relation(2) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
+                form1.selfil_srch_relation(2) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
 
                 Dim bit4, bit123 As Byte
-                bit4 = selfil_srch_relation(2) And 8
-                bit123 = selfil_srch_relation(2) And 7
+                bit4 = form1.selfil_srch_relation(2) And 8
+                bit123 = form1.selfil_srch_relation(2) And 7
 
                 Select Case bit123
                     Case 0
@@ -206,11 +206,11 @@ Partial Public Class Form2c
 
             End If
             If which_one = 4 Then
-                selfil_srch_relation(3) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
+                form1.selfil_srch_relation(3) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
 
                 Dim bit4, bit123 As Byte
-                bit4 = selfil_srch_relation(3) And 8
-                bit123 = selfil_srch_relation(3) And 7
+                bit4 = form1.selfil_srch_relation(3) And 8
+                bit123 = form1.selfil_srch_relation(3) And 7
 
                 Select Case bit123
                     Case 0
@@ -231,11 +231,11 @@ Partial Public Class Form2c
 
             End If
             If which_one = 5 Then
-                selfil_srch_relation(4) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
+                form1.selfil_srch_relation(4) = Asc(Mid(temp_selfil_line, ((which_one - 1) * 33) + 139, 1))
 
                 Dim bit4, bit123 As Byte
-                bit4 = selfil_srch_relation(4) And 8
-                bit123 = selfil_srch_relation(4) And 7
+                bit4 = form1.selfil_srch_relation(4) And 8
+                bit123 = form1.selfil_srch_relation(4) And 7
 
                 Select Case bit123
                     Case 0
@@ -272,46 +272,46 @@ Partial Public Class Form2c
     ''' </summary>
     Sub set_ct()
         Dim ct_count As Integer = 0
-        selfil_card_type(0) = 0
-        selfil_card_type(1) = 0
-        selfil_card_type(2) = 0
-        selfil_card_type(3) = 0
-        selfil_card_type(4) = 0
+        form1.selfil_card_type(0) = 0
+        form1.selfil_card_type(1) = 0
+        form1.selfil_card_type(2) = 0
+        form1.selfil_card_type(3) = 0
+        form1.selfil_card_type(4) = 0
         If cb_ct1.Checked Then
-            selfil_card_type(ct_count) = 1
+            form1.selfil_card_type(ct_count) = 1
             ct_count = ct_count + 1
         End If
         If cb_ct2.Checked Then
-            selfil_card_type(ct_count) = 2
+            form1.selfil_card_type(ct_count) = 2
             ct_count = ct_count + 1
         End If
         If cb_ct3.Checked Then
-            selfil_card_type(ct_count) = 3
+            form1.selfil_card_type(ct_count) = 3
             ct_count = ct_count + 1
         End If
         If cb_ct4.Checked Then
-            selfil_card_type(ct_count) = 4
+            form1.selfil_card_type(ct_count) = 4
             ct_count = ct_count + 1
         End If
         If cb_ct5.Checked Then
-            selfil_card_type(ct_count) = 5
+            form1.selfil_card_type(ct_count) = 5
             ct_count = ct_count + 1
         End If
 
         If cb_ct6.Checked Then
-            selfil_card_type(ct_count) = 6
+            form1.selfil_card_type(ct_count) = 6
             ct_count = ct_count + 1
         End If
         If cb_ct7.Checked Then
-            selfil_card_type(ct_count) = 7
+            form1.selfil_card_type(ct_count) = 7
             ct_count = ct_count + 1
         End If
         If cb_ct8.Checked Then
-            selfil_card_type(ct_count) = 8
+            form1.selfil_card_type(ct_count) = 8
             ct_count = ct_count + 1
         End If
         If cb_ct9.Checked Then
-            selfil_card_type(ct_count) = 9
+            form1.selfil_card_type(ct_count) = 9
             ct_count = ct_count + 1
         End If
     End Sub
@@ -346,8 +346,8 @@ Partial Public Class Form2c
             something_changed = True
             set_ct()
             ' lsn is padded to three digits, so lsn 7 gives UVBT095.007.
-            Dim file_name As String = "UVBT095." & Format(lsn, "000")
-            Dim fullfile_name As String = MyPath & "\" & file_name
+            Dim file_name As String = "UVBT095." & Format(form1.lsn, "000")
+            Dim fullfile_name As String = form1.MyPath & "\" & file_name
             ' Binary mode does not truncate an existing file, so an older, longer file would leave
             ' stale bytes after the new data.
             If IO.File.Exists(fullfile_name) Then IO.File.Delete(fullfile_name)
@@ -356,11 +356,11 @@ Partial Public Class Form2c
             ' Positions 105 to 109 of the old line are skipped and replaced by the five card-type
             ' values. This lines up only if each value is written as one byte.
             FilePut(2, Mid(temp_selfil_line, 1, 104))
-            FilePut(2, selfil_card_type(0))
-            FilePut(2, selfil_card_type(1))
-            FilePut(2, selfil_card_type(2))
-            FilePut(2, selfil_card_type(3))
-            FilePut(2, selfil_card_type(4))
+            FilePut(2, form1.selfil_card_type(0))
+            FilePut(2, form1.selfil_card_type(1))
+            FilePut(2, form1.selfil_card_type(2))
+            FilePut(2, form1.selfil_card_type(3))
+            FilePut(2, form1.selfil_card_type(4))
             ' 104 + 5 + 196 gives 305 bytes in all.
             FilePut(2, Mid(temp_selfil_line, 110, 196))
             Seek(2, 1)
@@ -555,15 +555,15 @@ Partial Public Class Form2c
     Private Sub cbo_selfil_access_key_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_selfil_access_key.Leave
 
         ' The access key is held as two characters at positions 43 and 44.
-        selfil_access_key = Convert_String_to_Integer(Mid(temp_selfil_line, 43, 2))
+        form1.selfil_access_key = Convert_String_to_Integer(Mid(temp_selfil_line, 43, 2))
         ' The number is taken from the first three characters of the item. Val stops at the first
         ' non-numeric character, so "012 …" gives 12 and "7 x…" gives 7.
-        If CShort(Val(Mid(cbo_selfil_access_key.SelectedItem, 1, 3))) = selfil_access_key Then Exit Sub
+        If CShort(Val(Mid(cbo_selfil_access_key.SelectedItem, 1, 3))) = form1.selfil_access_key Then Exit Sub
         something_changed = True
-        selfil_access_key = Val(Mid(cbo_selfil_access_key.SelectedItem, 1, 3))
+        form1.selfil_access_key = Val(Mid(cbo_selfil_access_key.SelectedItem, 1, 3))
         ' The key is written back only when it differs from the stored value, and
         ' something_changed is set first.
-        Mid(temp_selfil_line, 43, 2) = Convert_Integer_to_String(selfil_access_key)
+        Mid(temp_selfil_line, 43, 2) = Convert_Integer_to_String(form1.selfil_access_key)
 
     End Sub
 
