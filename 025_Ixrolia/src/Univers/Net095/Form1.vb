@@ -285,11 +285,11 @@ Public Class Form1
         ' The source number comes from the list selection, which still points at the entry being
         ' copied. This must run before Populate_List_Box rebuilds the list and the selection moves
         ' to the new entry.
-        oldTableId = selfilLines.indexRec(Mid(ListBox1.SelectedItem.ToString, 2, 3)).Substring(45)
-        ' Substring is zero-based. The new entry keeps its first 45 characters, which include its
-        ' description at 5 to 44, and every character from the 46th on comes from the source
-        ' entry.
-        newTableId = selfilLines.indexRec(sltext).Substring(0, 45)
+        oldTableId = selfilLines.indexRec(Mid(ListBox1.SelectedItem.ToString, 2, 3)).Substring(46)
+        ' Substring is zero-based. The new entry keeps its first 46 characters, which include its
+        ' description at 5 to 44 and its date at 45 to 46, and every character from the 47th on
+        ' comes from the source entry.
+        newTableId = selfilLines.indexRec(sltext).Substring(0, 46)
         selfilLines.indexRec(sltext) = newTableId & oldTableId
         ' No editor is opened for a copy, so the new entry is unlocked here; Process_Add_Table
         ' opens the editor instead.

@@ -31,6 +31,7 @@ Partial Public Class Form2c
                 txt_selfil_high_value.Text = "High Value"
                 Mid$(temp_selfil_line, 75, 30) = StrDup(30, Chr(255))
             Else
+                Mid$(temp_selfil_line, 75, 30) = StrDup(30, vbNullChar)
                 Mid$(temp_selfil_line, 75, 30) = txt_selfil_high_value.Text
             End If
         End If
@@ -61,7 +62,7 @@ Partial Public Class Form2c
             txt_selfil_nr_of_finds.Text = "All"
             Mid$(temp_selfil_line, 301, 2) = Chr(0) & Chr(0)
         Else
-            Mid$(temp_selfil_line, 301, 2) = Convert_String_to_Integer(txt_selfil_nr_of_finds.Text)
+            Mid$(temp_selfil_line, 301, 2) = Convert_Integer_to_String(CShort(txt_selfil_nr_of_finds.Text))
         End If
     End Sub
 
