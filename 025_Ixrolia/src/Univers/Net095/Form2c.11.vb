@@ -102,6 +102,9 @@ Partial Public Class Form2c
     ''' MainMenu so open modules reload their lists, and closes; incomplete search lines keep it open.
     ''' </summary>
     Private Sub Button_OK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_OK.Click
+        ' Enter (AcceptButton) leaves the focus in the box being typed in; moving it runs that box's
+        ' Leave, which puts its value into temp_selfil_line, as a click on OK does.
+        Button_OK.Focus()
         chk_for_unchecked_srch_fields()
         If flash_error Then Exit Sub
         form1.selfilLines.indexRec(sltext) = Mid(form1.selfilLines.indexRec(sltext), 1, 4) & temp_selfil_line
