@@ -1,4 +1,4 @@
-Namespace Garmevex.Net134
+Namespace Univers.Net134
 Partial Class ReportRuntime
     Inherits System.Windows.Forms.Form
 

@@ -10,11 +10,33 @@ Partial Public Class ReportRuntime
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        ReDim univers_data(999)
+        univers_data_max_compiled = 999
+        ReDim univers_calc_data(200), univers_calc_factor(200), univers_calc_format(200)
+        ReDim univers_addition_data(199)
+        univers_addition_max_compiled = 199
+        ReDim selfil_card_type(4), selfil_card_nr(12)
+        ReDim selfil_srch_card_type(4), selfil_srch_item_nr(4), selfil_srch_condition(4), selfil_srch_relation(4), selfil_srch_string(4)
+        ReDim sketch_lines_x1(99), sketch_lines_y1(99), sketch_lines_x2(99), sketch_lines_y2(99)
+        ReDim area_name(99)
+        ReDim uit_pointer(29), uit_row_count(29), uit_row_hdr_type(29), uit_row_hdr_lgth(29), uit_row_search_method(29), uit_row_desc(29)
+        ReDim uit_col_count(29), uit_col_hdr_type(29), uit_col_hdr_lgth(29), uit_col_search_method(29), uit_col_desc(29)
+        ReDim uit_cell_rcd_lgth(29), uit_cell_element_count(29)
+        ReDim uit_cell_element_start_position(29, 9), uit_cell_element_type(29, 9), uit_cell_element_desc(29, 9)
+        ReDim uit_row_hdr_value(29, 98), uit_col_hdr_value(29, 98)
+        ReDim uit_element(29, 98, 98, 9)
+        blackPen = New Pen(Color.Black)
+        sketch_blackPen = New Pen(Color.Black)
+        sketch_whitePen = New Pen(Color.White)
+        sketch_clearPen = New Pen(Color.Transparent)
+        _brush = Brushes.Black
+        sketch_margin = 20
+        display_program_name = "Report Generator"
         _routines = uv
         _currentRecordIndex = idx
         _selectionData = New Selfil(uv, s) ' pass s Structure to Selfil constructor
 
-        previewDlg = New Ixrolia.Univers.Net134.UniversPreview
+        previewDlg = New Ixrolia.Univers.UniversPreview
 
         ' UNIVERS.INI is read from the working directory at construction time, not from data_path.
         MyPath = CurDir()
@@ -22,11 +44,11 @@ Partial Public Class ReportRuntime
         exe_path = _routines.z_exe_path
 
         'Configure logging on this form
-        My.Application.Log.DefaultFileLogWriter.CustomLocation = data_path + "\Logs"
+        Global.Ixrolia.My.Application.Log.DefaultFileLogWriter.CustomLocation = data_path + "\Logs"
         ' These settings change the application's shared log writer, not one owned by this form.
         ' It writes one file per day under data_path\Logs.
-        My.Application.Log.DefaultFileLogWriter.LogFileCreationSchedule = Logging.LogFileCreationScheduleOption.Daily
-        My.Application.Log.DefaultFileLogWriter.BaseFileName = "UV134"
+        Global.Ixrolia.My.Application.Log.DefaultFileLogWriter.LogFileCreationSchedule = Logging.LogFileCreationScheduleOption.Daily
+        Global.Ixrolia.My.Application.Log.DefaultFileLogWriter.BaseFileName = "UV134"
 
         'open Index file U133NXvvv
         _lineSequenceNumber = _routines.z_lsn   'get line sequence number
@@ -281,7 +303,7 @@ Partial Public Class ReportRuntime
             _sourceReader.Close()
 
         Catch ex As Exception
-            My.Application.Log.WriteException(ex, TraceEventType.Error, "Reading GFX001.DAT (line " & line_nr & ")")
+            Global.Ixrolia.My.Application.Log.WriteException(ex, TraceEventType.Error, "Reading GFX001.DAT (line " & line_nr & ")")
         End Try
 
     End Sub

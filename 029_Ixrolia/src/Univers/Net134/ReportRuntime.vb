@@ -9,7 +9,7 @@ Imports System.Drawing
 Imports System.Drawing.Text
 Imports Ixrolia.Univers.Net134.Routines
 Imports Ixrolia.Univers.Net134.Selfil
-Imports Ixrolia.Univers.Net134.UniversPreview
+Imports Ixrolia.Univers.UniversPreview
 
 Namespace Univers.Net134
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
