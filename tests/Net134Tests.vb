@@ -49,6 +49,7 @@ Public Class Net134Tests
         IO.File.AppendAllText(IO.Path.Combine(ws, "UNIVERS.INI"), ini)
         Dim uv As Routines = TestData.Workstation(ws)
         WriteReport(uv, lines, calcs)
+        WriteValueTable(uv)
         Dim sel As New Selfil(uv, "001")
         Dim run As New ReportRuntime(uv, 1, sel.selfil_mods)
         run.Show()
@@ -56,6 +57,21 @@ Public Class Net134Tests
         Return run
     End Function
 
+    ''' <summary>
+    ''' Value table 050 as Net202 writes it: header file U202N050.USR (168 bytes, then 24 bytes per
+    ''' row and column header) and cell file U202N050; rows STYLE 1-3, one column, one 12-char name.
+    ''' </summary>
+    Private Shared Sub WriteValueTable(ByVal uv As Routines)
+        Dim h As String = Chr(3) & Chr(1) & Chr(2) & Chr(0) & LSet("STYLE", 8) & Chr(1) & Chr(1) & Chr(2) & Chr(0) & LSet("NAME", 8) &
+            Chr(12) & Chr(1) & Chr(1) & Chr(112) & StrDup(18, Chr(0)) & StrDup(2, Chr(0)) & LSet("NAME", 12) & StrDup(108, Chr(0))
+        For Each v As Short In {1, 2, 3, 1}
+            h &= Routines.Convert_Short_To_2Bytes(v) & StrDup(22, Chr(0))
+        Next
+        IO.File.WriteAllText(uv.z_data_path & "U202N050" & uv.z_user, h, Text.Encoding.GetEncoding(1252))
+        IO.File.WriteAllText(uv.z_data_path & "U202N050", LSet("RANCH", 12) & LSet("COLONIAL", 12) & LSet("CAPE COD", 12), Text.Encoding.GetEncoding(1252))
+    End Sub
+
+    ''' <summary>The report the tests run: every kind of line but eject.</summary>
     Private Shared ReadOnly Sheet() As String = {
         ReportLine(1, 1, 1, "C", "PARCEL SHEET"),
         ReportLine(2, 2, 1, "F", "C-Type 01 Item 002 NAME"),
@@ -66,14 +82,116 @@ Public Class Net134Tests
         ReportLine(7, 5, 1, "C", "90 PCT"),
         ReportLine(8, 5, 15, "T", "T-Calc 001"),
         ReportLine(9, 6, 1, "A", "ADD-012"),
-        ReportLine(10, 7, 1, "S", "Line-# 01 ")}
+        ReportLine(10, 7, 1, "C", "STYLE"),
+        ReportLine(11, 7, 15, "V", "C-Type 03 Item 005 V-Tbl 050 000 000 000"),
+        ReportLine(12, 8, 1, "Z", "Print Zero Values Mode Off"),
+        ReportLine(13, 9, 1, "S", "Line-# 01 ")}
+    ''' <summary>Calc 1: TOTAL_VALUE x 0.9, rounded to hundreds.</summary>
     Private Shared ReadOnly SheetCalcs() As String = {
         CalcLine(1, "90 PCT", "##,###,###", 1, 18, 3, 67, 0, 0, 0.9, 2)}
 
+    ''' <summary>Closes the preview once it has made its pages (its wait cursor is gone), and keeps their count.</summary>
+    Private Shared Function PreviewPages(ByVal start As Action) As Integer
+        Dim pages As Integer = -1
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   Dim pv As UniversPreview = TryCast(f, UniversPreview)
+                                   If pv IsNot Nothing AndAlso pv.PageCount > 0 AndAlso pv.Cursor Is Cursors.Default Then
+                                       t.Stop()
+                                       pages = pv.PageCount
+                                       pv.Close()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        start()
+        t.Dispose()
+        Return pages
+    End Function
+
+    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
+    Private Class PageCounter
+        Inherits Drawing.Printing.PrintController
+        Public Pages As Integer
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Pages += 1
+            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
+        End Function
+    End Class
+
     <Fact>
-    Public Sub TrialPrintsToPdf()
-        Dim run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs, "PRC_PREVIEW=NO" & vbCrLf)
-        Shell("import -window root /tmp/net134-setup.png", AppWinStyle.Hide, True)
-        run.Process_Start(False)
+    Public Sub ShowsTheReportsLinesCalculationsOptionsAndSelection()
+        Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs)
+            Assert.Equal(13, run.ListBox1.Items.Count)
+            Assert.Equal(" 011  007  015    V  C-Type 03 Item 005 V-Tbl 050 000 000 000", RTrim(CStr(run.ListBox1.Items(10))))
+            Assert.Single(run.ListBox3.Items)
+            Assert.StartsWith("001 90 PCT", CStr(run.ListBox3.Items(0)))
+            ' The options as the Report Generator's Options form saves them (lpi as a character code).
+            Assert.True(run.cb_cpi_10.Checked)
+            Assert.True(run.cb_lpi_6.Checked)
+            Assert.Equal(11D, run.num_ipp.Value)
+            Assert.Equal("3 RBLD", run.txt_sketch_card.Text)
+            Assert.Equal("3 RBLD", run.txt_addition_card.Text)
+            Assert.Equal("Report Generator Data, Selection = 001 Parcel Sheet", run.gb_report_generator_selection.Text)
+            Assert.Equal("Selfil Selection = 001 All Parcels", run.gb_selfil_selection.Text)
+            Assert.True(run.cb_ct3.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartPreviewsOnePagePerSelectedRecord()
+        Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs)
+            Assert.True(run.CheckBoxPreview.Checked)
+            ' Selfil 001 reads the eight parcels, the two with a second series twice.
+            Assert.Equal(10, PreviewPages(Sub() run.Button_Start.PerformClick()))
+            Assert.True(run.IsDisposed)
+        End Using
+    End Sub
+
+    ''' <summary>PRC_PREVIEW=NO prints straight to the default printer, CUPS' PDF printer here.</summary>
+    <Fact>
+    Public Sub StartPrintsValuesCalculationsAdditionsValueTableAndSketch()
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs, "PRC_PREVIEW=NO" & vbCrLf)
+            run.Button_Start.PerformClick()
+        End Using
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim text As String = Nothing
+        For i As Integer = 1 To 60
+            Threading.Thread.Sleep(500)
+            For Each pdf As String In IO.Directory.GetFiles(pdfDir, "*.pdf").Where(Function(f) IO.File.GetLastWriteTime(f) > started)
+                Dim p As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+                p.Start()
+                Dim t As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If t.Contains("PARCEL SHEET") AndAlso t.Contains("0202-003") Then text = t
+            Next
+            If text IsNot Nothing Then Exit For
+        Next
+        Assert.NotNull(text)
+        Dim page1() As String = text.Split(Chr(12))(0).Split(New Char() {ChrW(10)}).Select(Function(l) RTrim(l)).ToArray()
+        Assert.Equal("Parcel_Id     0101-001", page1(1))
+        Assert.Equal("SMITH JOHN & MARY", page1(2))
+        Assert.Equal("TOTAL VALUE     $210,000", page1(3))
+        Assert.Equal("90 PCT            189,000", page1(4))
+        Assert.Equal("ONE STORY FRAME", page1(5))
+        Assert.Equal("STYLE         CAPE COD", page1(6))
+        ' The sketch: the house's areas named from CAT\GFX001.DAT, and its dimensions.
+        Assert.Contains(page1, Function(l) l.Contains("1S FR"))
+        Assert.Contains(page1, Function(l) l.Contains("GAR"))
+        Assert.Contains(page1, Function(l) l.Trim = "40")
+    End Sub
+
+    <Fact>
+    Public Sub EjectContinuesTheSameRecordOnANewPage()
+        Dim lines() As String = {ReportLine(1, 1, 1, "D", "C-Type 01 Item 002 "), ReportLine(2, 2, 1, "E", ""), ReportLine(3, 1, 1, "D", "C-Type 01 Item 003 ")}
+        Using run As ReportRuntime = OpenRuntime(lines, {}, "PRC_PREVIEW=NO" & vbCrLf)
+            Dim counter As New PageCounter
+            run.PrintDocument1.PrintController = counter
+            run.Button_Start.PerformClick()
+            Assert.Equal(20, counter.Pages)
+        End Using
     End Sub
 End Class

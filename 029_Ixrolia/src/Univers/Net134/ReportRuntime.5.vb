@@ -78,9 +78,7 @@ Partial Public Class ReportRuntime
         ' numeric field holds its value as the character code.
         ud_opt_page_in_corner = Asc(Mid(tblIdx.indexRec(_currentRecordIndex), 44, 1))
         ud_opt_cpi = Asc(Mid(tblIdx.indexRec(_currentRecordIndex), 47, 1))
-        ' This field is converted from its text rather than its code, so "6" gives 6. A non-digit
-        ' character throws on the Byte conversion.
-        ud_opt_lpi = Mid(tblIdx.indexRec(_currentRecordIndex), 48, 1)
+        ud_opt_lpi = Asc(Mid(tblIdx.indexRec(_currentRecordIndex), 48, 1))
         ud_opt_ipp = Routines.WipeOut(Mid(tblIdx.indexRec(_currentRecordIndex), 49, 4))
         ud_opt_rpp = Asc(Mid(tblIdx.indexRec(_currentRecordIndex), 53, 1))
         ud_opt_print_landscape = Mid(tblIdx.indexRec(_currentRecordIndex), 54, 1)
