@@ -504,7 +504,6 @@ Partial Public Class ReportRuntime
             txt_sketch_lines.Text = CStr(ud_opt_sketch_lines)
             txt_addition_lines.Text = CStr(ud_opt_addition_lines)
 
-            ' The card number from the options record is used as the card_names index as is.
             txt_sketch_card.Text = CStr(ud_opt_sketch_card) & " " & _selectionData.card_names(ud_opt_sketch_card - 1)
             txt_sketch_item.Text = CStr(ud_opt_sketch_item)
             txt_addition_card.Text = CStr(ud_opt_addition_card) & " " & _selectionData.card_names(ud_opt_addition_card - 1)
