@@ -153,23 +153,11 @@ Public Class Net134Tests
     ''' <summary>PRC_PREVIEW=NO prints straight to the default printer, CUPS' PDF printer here.</summary>
     <Fact>
     Public Sub StartPrintsValuesCalculationsAdditionsValueTableAndSketch()
-        Dim started As Date = Date.Now.AddSeconds(-1)
-        Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs, "PRC_PREVIEW=NO" & vbCrLf)
-            run.Button_Start.PerformClick()
-        End Using
-        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim text As String = Nothing
-        For i As Integer = 1 To 60
-            Threading.Thread.Sleep(500)
-            For Each pdf As String In IO.Directory.GetFiles(pdfDir, "*.pdf").Where(Function(f) IO.File.GetLastWriteTime(f) > started)
-                Dim p As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
-                p.Start()
-                Dim t As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If t.Contains("PARCEL SHEET") AndAlso t.Contains("0202-003") Then text = t
-            Next
-            If text IsNot Nothing Then Exit For
-        Next
+        Dim text As String = TestData.PdfText(TestData.Printout(Sub()
+                                                   Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs, "PRC_PREVIEW=NO" & vbCrLf)
+                                                       run.Button_Start.PerformClick()
+                                                   End Using
+                                               End Sub))
         Assert.NotNull(text)
         Dim page1() As String = text.Split(Chr(12))(0).Split(New Char() {ChrW(10)}).Select(Function(l) RTrim(l)).ToArray()
         Assert.Equal("Parcel_Id     0101-001", page1(1))

@@ -191,8 +191,6 @@ Public Class Net242Tests
     Public Sub PrintedReportGoesToThePrinter()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim parms As Selfil.SelfilParms = MakeTable(uv, 5)
-        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim started As Date = Date.Now.AddSeconds(-1)
         Dim t As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                Dim ok As Windows.Forms.Button = Nothing
@@ -205,25 +203,11 @@ Public Class Net242Tests
                                End If
                            End Sub
         t.Start()
-        Dim f As Form1 = Start(uv, parms, False)
-        t.Dispose()
-        f.Close()
-        Dim pdf As String = Nothing
-        For i As Integer = 1 To 60
-            Threading.Thread.Sleep(500)
-            If IO.Directory.Exists(pdfDir) Then
-                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").FirstOrDefault(Function(p) IO.File.GetLastWriteTime(p) > started)
-            End If
-            If pdf IsNot Nothing Then Exit For
-        Next
-        Assert.NotNull(pdf)
-        ' cups-pdf may still be writing it: wait until its size holds.
-        Dim size As Long = -1
-        For i As Integer = 1 To 20
-            Threading.Thread.Sleep(500)
-            If New IO.FileInfo(pdf).Length = size Then Exit For
-            size = New IO.FileInfo(pdf).Length
-        Next
+        Dim pdf As String = TestData.Printout(Sub()
+                                                   Dim f As Form1 = Start(uv, parms, False)
+                                                   t.Dispose()
+                                                   f.Close()
+                                               End Sub)
         Dim content As String = System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf))
         Assert.Equal(10, System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count)
     End Sub

@@ -44,35 +44,8 @@ Public Class PreviewTests
     <Fact>
     Public Sub PrintFilePrintsTheReportToTheDefaultPrinter()
         Dim file As String = Report()
-        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        ' Earlier tests' printouts go to the same PDF file name: let CUPS finish them first.
-        For i As Integer = 1 To 60
-            Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim queued As String = lpstat.StandardOutput.ReadToEnd()
-            lpstat.WaitForExit()
-            If queued.Trim().Length = 0 Then Exit For
-            Threading.Thread.Sleep(500)
-        Next
-        Threading.Thread.Sleep(1000)
-        Dim started As Date = Date.Now.AddSeconds(-1)
-        Call New PrintFile("/PRINT", "/VALGEN=" & file).Process_Print()
+        Dim pdf As String = TestData.Printout(Sub() Call New PrintFile("/PRINT", "/VALGEN=" & file).Process_Print())
         Assert.False(IO.File.Exists(file))
-        Dim pdf As String = Nothing
-        For i As Integer = 1 To 60
-            Threading.Thread.Sleep(500)
-            If IO.Directory.Exists(pdfDir) Then
-                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").FirstOrDefault(Function(p) IO.File.GetLastWriteTime(p) > started)
-            End If
-            If pdf IsNot Nothing Then Exit For
-        Next
-        Assert.NotNull(pdf)
-        ' cups-pdf may still be writing it: wait until its size holds.
-        Dim size As Long = -1
-        For i As Integer = 1 To 20
-            Threading.Thread.Sleep(500)
-            If New IO.FileInfo(pdf).Length = size Then Exit For
-            size = New IO.FileInfo(pdf).Length
-        Next
         Dim content As String = System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf))
         Assert.Equal(3, System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count)
     End Sub

@@ -43,6 +43,46 @@ Public Module TestData
         uv.Get_Common_Block_File()
         Return uv
     End Function
+    Private Function Queued() As Boolean
+        Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim jobs As String = lpstat.StandardOutput.ReadToEnd()
+        lpstat.WaitForExit()
+        Return jobs.Trim().Length > 0
+    End Function
+
+    ''' <summary>
+    ''' Runs a print job to the default printer (CUPS' PDF printer, which writes each printout to ~/PDF under one
+    ''' name) and returns its PDF file: earlier jobs leave the queue first, then this one.
+    ''' </summary>
+    Public Function Printout(ByVal print As Action) As String
+        For i As Integer = 1 To 60
+            If Not Queued() Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(1000)
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        print()
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdf As String = Nothing
+        For i As Integer = 1 To 60
+            Threading.Thread.Sleep(500)
+            If IO.Directory.Exists(pdfDir) AndAlso Not Queued() Then
+                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").FirstOrDefault(Function(p) IO.File.GetLastWriteTime(p) > started)
+            End If
+            If pdf IsNot Nothing Then Exit For
+        Next
+        Threading.Thread.Sleep(1000)
+        Return pdf
+    End Function
+
+    ''' <summary>The text of a PDF, a form feed between pages.</summary>
+    Public Function PdfText(ByVal pdf As String) As String
+        Dim p2t As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+        p2t.Start()
+        Dim text As String = p2t.StandardOutput.ReadToEnd()
+        p2t.WaitForExit()
+        Return text
+    End Function
 End Module
 
 ''' <summary>
