@@ -16,7 +16,7 @@ Public Class Net242Tests
     ''' market estimate 1/31, weighted estimate 1/33; output device; 4 comps; distance 999; the subject
     ''' is the sale whose parcel id's 8 characters match; Euclidean) and U241N001.DAT from Selfil 001.
     ''' </summary>
-    Private Shared Function MakeTable(ByVal uv As Routines, ByVal device As Integer) As Selfil.SelfilParms
+    Private Shared Function MakeTable(ByVal uv As Routines, ByVal device As Integer, Optional ByVal groups As Boolean = False) As Selfil.SelfilParms
         Dim idx As New TableIndex(uv.z_data_path & "U241NX" & uv.z_ver & uv.z_user, 46, CByte(uv.z_lsn))
         idx.lockIndex()
         idx.addEntry("001", "SINGLE FAMILY")
@@ -25,6 +25,7 @@ Public Class Net242Tests
         For r As Integer = 1 To 17 : rec(r) = StrDup(48, Chr(0)) : Next
         Mid(rec(4), 1, 16) = Chr(1) & Chr(7) & Chr(1) & Chr(0) & Chr(1) & Chr(1) & Chr(2) & Chr(5) & Chr(32) & Chr(0) & Chr(31) & Chr(33) &
             Chr(device) & Chr(4) & Routines.Convert_Integer_to_String(999)
+        If groups Then Mid(rec(4), 4, 1) = Chr(1) : Mid(rec(4), 10, 1) = Chr(12)
         Mid(rec(4), 22, 5) = Routines.Convert_Integer_to_String(8) & "  2"
         For s As Integer = 0 To Slots.GetLength(0) - 1
             Mid(rec(5), s + 1, 1) = Chr(Slots(s, 0))
@@ -42,6 +43,7 @@ Public Class Net242Tests
         Dim parms As Selfil.SelfilParms = sel.selfil_mods
         Dim done, max As Integer
         Dim sales As New List(Of String)
+        Dim nbhd As New SortedDictionary(Of String, List(Of Integer))(StringComparer.Ordinal)
         Do Until sel.Read(done, max)
             If sel.getLongField(7, 5) > 0 Then
                 Dim r As String = ""
@@ -51,12 +53,27 @@ Public Class Net242Tests
                     r &= data
                 Next
                 sales.Add(r & sel.buffCopy(1, 2) & sel.buffCopy(7, 5) & sel.buffCopy(1, 32))
+                If Not nbhd.ContainsKey(sel.buffCopy(1, 12)) Then nbhd.Add(sel.buffCopy(1, 12), New List(Of Integer))
+                nbhd(sel.buffCopy(1, 12)).Add(sales.Count + 1)
             End If
         Loop
         sel.Close()
         Dim len As Integer = sales(0).Length
         Put(uv.z_data_path & "U241N001.DAT", Routines.Convert_True_Integer_to_String(sales.Count) & Routines.Convert_Integer_to_String(len) &
             LSet("07-01-2024", len - 6) & String.Join("", sales))
+        ' by neighbourhood (card 1 item 12, 1 byte): header, group records (key, first pointer record, count), pointers
+        If groups Then
+            Dim ndx As String = Routines.Convert_Integer_to_String(nbhd.Count) & Routines.Convert_Integer_to_String(1) & Space(5)
+            Dim ptrs As String = "", first As Integer = nbhd.Count + 2
+            For Each g As String In nbhd.Keys
+                ndx &= g & Routines.Convert_True_Integer_to_String(first) & Routines.Convert_True_Integer_to_String(nbhd(g).Count)
+                first += nbhd(g).Count
+                For Each n As Integer In nbhd(g)
+                    ptrs &= g & Routines.Convert_True_Integer_to_String(n) & Routines.Convert_True_Integer_to_String(0)
+                Next
+            Next
+            Put(uv.z_data_path & "U241N001.NDX", ndx & ptrs)
+        End If
         Return parms
     End Function
 
@@ -124,6 +141,27 @@ Public Class Net242Tests
         Assert.Equal("Mkt Estimate:    204,900    F.C.C.:  3", lines(20).TrimEnd)
         cs.Close()
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NeighbourhoodGroupIsSearchedFirstThenTheOtherGroups()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim parms As Selfil.SelfilParms = MakeTable(uv, 0, True)
+        Using f As New Form1(uv, 1, parms)
+            f.Show()
+            Using cs As New CompSelection(uv, f)
+                cs.initializeAndSetup()
+                Assert.Matches("Parcels: 9 +Neighborhood Groups: 3", Screen(cs))
+            End Using
+        End Using
+        Dim rf As Form1 = Start(uv, parms, False)
+        Dim cs2 As CompSelection = Run()
+        Dim lines() As String = Split(Screen(cs2), vbLf)
+        ' fewer than 10 comps in 0101-001's group (DOWNTOWN: 0101-002 twice, 0201-010), so the others are searched too
+        Assert.Equal("Parcel ID:  0101-001      0102-005      0101-002      0101-002      0102-006", lines(2).TrimEnd)
+        Assert.Equal("Comp. Distance:                    172           324           326           472", lines(14).TrimEnd)
+        cs2.Close()
+        rf.Close()
     End Sub
 
     <Fact>
