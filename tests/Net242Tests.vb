@@ -131,6 +131,7 @@ Public Class Net242Tests
         Assert.Equal("Comp. Distance:                    172           324           326           472", lines(14).TrimEnd)
         Assert.Equal("Adjusted Sale Price:           182,500       258,500       258,000       194,500", lines(17).TrimEnd)
         Assert.Equal("Style       3-CAPE COD    2-TWO STORY   1-RANCH       2-TWO STORY   2-TWO STORY", lines(6).TrimEnd)
+        Assert.Equal("Sale_Price  245,000       189,500       262,000       262,000       212,000", lines(10).TrimEnd)
         Assert.Equal("Mkt Estimate:    223,400    F.C.C.:  3", lines(20).TrimEnd)
         cs.Button_Step.PerformClick()
         cs.Button_Step.PerformClick()
@@ -222,7 +223,7 @@ Public Class Net242Tests
         ' report format 2: every subject, its comparables' sale prices (a 4-byte integer field) and estimates
         Assert.Equal(10, System.Text.RegularExpressions.Regex.Matches(report, "COMPARABLE SALES ANALYSIS REPORT").Count)
         Assert.Matches("Parcel ID: +0101-001 +0102-005 +0101-002 +0101-002 +0102-006", report)
-        Assert.Matches("Sale_Price +0 +189,500 +262,000 +262,000 +212,000", report)
+        Assert.Matches("Sale_Price +245,000 +189,500 +262,000 +262,000 +212,000", report)
         Assert.Matches("Market Estim +223,400", report)
     End Sub
     <Fact>

@@ -340,6 +340,8 @@ Field_Not_Empty:
 									' number, padded to the field width.
 									w = Asc(gen_data)
 									S_FAC(x) = LSet(w.ToString, form1.sel.nf_size(gen_card - 1, gen_item - 1))
+								Case 9
+									S_FAC(x) = Routines.Convert_String_to_True_Integer(gen_data).ToString
 							End Select
 						End If
 					Else
