@@ -226,27 +226,9 @@ Public Class Net242Tests
         Assert.Matches("Sale_Price +245,000 +189,500 +262,000 +262,000 +212,000", report)
         Assert.Matches("Market Estim +223,400", report)
     End Sub
-    <Fact>
-    Public Sub PrintedReportGoesToThePrinter()
-        Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        Dim parms As Selfil.SelfilParms = MakeTable(uv, 5)
+    ''' <summary>The pages of the PDF the CUPS PDF printer (the default printer) writes to ~/PDF after started.</summary>
+    Private Shared Function PdfPages(ByVal started As Date) As Integer
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim started As Date = Date.Now.AddSeconds(-1)
-        Dim t As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim ok As Windows.Forms.Button = Nothing
-                               For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms
-                                   If w.Text = "Print" Then ok = w.Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.Text = "OK")
-                               Next
-                               If ok IsNot Nothing Then
-                                   t.Stop()
-                                   ok.PerformClick()
-                               End If
-                           End Sub
-        t.Start()
-        Dim f As Form1 = Start(uv, parms, False)
-        t.Dispose()
-        f.Close()
         Dim pdf As String = Nothing
         For i As Integer = 1 To 60
             Threading.Thread.Sleep(500)
@@ -264,6 +246,61 @@ Public Class Net242Tests
             size = New IO.FileInfo(pdf).Length
         Next
         Dim content As String = System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf))
-        Assert.Equal(10, System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count)
+        Return System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count
+    End Function
+
+    <Fact>
+    Public Sub PrintedReportGoesToThePrinter()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim parms As Selfil.SelfilParms = MakeTable(uv, 5)
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim ok As Windows.Forms.Button = Nothing
+                               For Each w As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                   If w.Text = "Print" Then ok = w.Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.Text = "OK")
+                               Next
+                               If ok IsNot Nothing Then
+                                   t.Stop()
+                                   ok.PerformClick()
+                               End If
+                           End Sub
+        t.Start()
+        Dim f As Form1 = Start(uv, parms, False)
+        t.Dispose()
+        f.Close()
+        Assert.Equal(10, PdfPages(started))
+    End Sub
+    <Fact>
+    Public Sub PreviewPrintsAfterSavingAsText()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim parms As Selfil.SelfilParms = MakeTable(uv, 5)
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Dim saved As Boolean
+        Dim t As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               Dim pv As UniversPreview = Windows.Forms.Application.OpenForms.OfType(Of UniversPreview).FirstOrDefault()
+                               If pv IsNot Nothing AndAlso pv.PageCount > 0 AndAlso pv.Cursor IsNot Windows.Forms.Cursors.WaitCursor Then
+                                   t.Stop()
+                                   pv.SaveAsText(IO.Path.Combine(TestData.NewFolder(), "comps.txt"))
+                                   saved = True
+                                   pv.Controls.OfType(Of Windows.Forms.ToolStrip).First().Items(0).PerformClick()
+                                   pv.Close()
+                               End If
+                           End Sub
+        ' the preview's Print asks the print dialog (another timer: the first is busy in its click)
+        Dim t2 As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t2.Tick, Sub()
+                                Dim ok As Windows.Forms.Button = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(w) w.Text = "Print").
+                                    SelectMany(Function(w) w.Controls.OfType(Of Windows.Forms.Button)).FirstOrDefault(Function(b) b.Text = "OK")
+                                If saved AndAlso ok IsNot Nothing Then t2.Stop() : ok.PerformClick()
+                            End Sub
+        t.Start()
+        t2.Start()
+        Dim f As Form1 = Start(uv, parms, True)
+        t.Dispose()
+        t2.Dispose()
+        f.Close()
+        Assert.Equal(10, PdfPages(started))
     End Sub
 End Class

@@ -384,6 +384,8 @@ jump0104:
         Catch ex As Exception
 
         Finally
+            ' the report's next printing goes to the printer again
+            printToText = False
             FileClose()
             Form1.sel.Close()
             If _txtStream IsNot Nothing Then
