@@ -159,7 +159,7 @@ next_clust:
 700:		NO_COMP = Val(PARM(15))
 			starting_remark = 18
 			If Printer <> 0 Then
-				If form1.runParms.ud_parm_output_device = 1 Then
+				If form1.runParms.ud_parm_output_device = 4 Then
 					Hdr2temp = Space(88)
 				Else
 					Hdr2temp = Space(40)
