@@ -94,6 +94,7 @@ Partial Public Class SalesRatioRuntime
             sales_ratio_data_pathfile = data_path & sales_ratio_data_file_id
             sales_ratio_break_file_id = "U471T" & Format(u011_sales_ratio_report, "000")
             sales_ratio_break_pathfile = data_path & sales_ratio_break_file_id
+            Load_Table()
             Load_Data_Table()
             Populate_lb_sales_ratio_report()
             Populate_Selfil_Info()
