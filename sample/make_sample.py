@@ -85,7 +85,7 @@ CARDS = [
     card('SALE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'SALE_DATE', D, 8, DATE),
          (5, 'SALE_PRICE', L, 4, MONEY), (6, 'SALE_TYPE', C, 1, NUM, 'SALE TYPE'), (7, 'GRANTOR', T, 30),
          (8, 'GRANTEE', T, 30), (9, 'DEED_BOOK_PAGE', T, 12), (10, 'PRIOR_SALE_DATE', D, 8, DATE),
-         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY)),
+         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY), (12, 'SALE_AMOUNT', D, 8, MONEY)),
     card('NOTE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'NOTE_1', T, 60), (5, 'NOTE_2', T, 60)),
     card('VALU', (1, 'KEY', 0, 6), *run(2, nums('COMP_PARCEL_ID_', 1, 5), T, 30),
          *run(7, nums('COMP_LOCATION_', 1, 5), T, 30), *run(12, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE),
@@ -269,7 +269,7 @@ def cards():
                 recs[6].append(record(6, ppn, s, COBY_CODE_1='PV', COBY_VALUE_1=30000, AREA_CODE_1='10', AREA_CODE_2='CN',
                                       AREA_TEXT_1='MAIN FLOOR', AREA_TEXT_2='CANOPY', VECTOR_1=SHOP[0],
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
-        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_TYPE=1 if price else 0,
+        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
                               DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
