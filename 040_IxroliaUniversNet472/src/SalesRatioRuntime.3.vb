@@ -222,6 +222,15 @@ Partial Public Class SalesRatioRuntime
 
         Load_Break_Table()
 
+        ' Each rendering (the preview's, then printing from it) starts with empty work files.
+        FileClose(13, 12, 16)
+        System.IO.File.Delete(sales_ratio_temp_pathfile)
+        System.IO.File.Delete(sales_ratio_temp_break_pathfile)
+        System.IO.File.Delete(sales_ratio_chi_pathfile)
+        FileOpen(13, sales_ratio_temp_pathfile, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
+        FileOpen(12, sales_ratio_temp_break_pathfile, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
+        FileOpen(16, sales_ratio_chi_pathfile, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
+
         print_page_count = 1
         line_count = 1
         what_page_am_i_on = 1
@@ -516,14 +525,13 @@ Print_Counter:
                 If srd_card_type = 51 Then
                     assessed_work = Mid(sel.DBuf(1), sel.nf_pos(0, selected_assessed_value - 1), sel.nf_size(0, selected_assessed_value - 1))
                     assessed_value = Routines.Convert_String_to_Double(assessed_work)
-                    TotalAssessedValue = TotalAssessedValue + assessed_value
 
                     sale_price_work = Mid(sel.DBuf(7), sel.nf_pos(6, selected_sales_price - 1), sel.nf_size(6, selected_sales_price - 1))
                     dd = Routines.Convert_String_to_Double(sale_price_work)
                     TotalSalePrice = TotalSalePrice + dd
                     RecordCount = RecordCount + 1
                     ' A zero sale price gives no ratio. The column prints 0.00, the record counts
-                    ' as invalid, and it adds nothing to the ratio sums or to file 16.
+                    ' as invalid, and it adds nothing to the assessed total, the ratio sums or file 16.
                     If dd = 0 Then
                         formatted_numeric_item = Format(0, "###0.00")
                         line = line & Prep_Size(formatted_numeric_item, srd_data_field_size) & " "
@@ -539,6 +547,7 @@ Print_Counter:
                         ' Example: an assessed value of 90,000 and a sale price of 100,000 give a
                         ' ratio of 0.90, which is counted below 1.
                         ratio = CSng(assessed_value / dd)
+                        TotalAssessedValue = TotalAssessedValue + assessed_value
                         formatted_numeric_item = Format(ratio, "###0.00")
                         line = line & Prep_Size(formatted_numeric_item, srd_data_field_size) & " "
                         SumRatios = SumRatios + ratio

@@ -20,6 +20,7 @@ Partial Public Class SalesRatioRuntime
             Dim Datum As String
 
             Dim SingleSalesRatio As Single
+            Dim AssessedInFile, PriceInFile As Double
 
             Dim CODeter As Integer
 
@@ -71,6 +72,10 @@ Partial Public Class SalesRatioRuntime
                     ' from byte 641.
                     Seek(13, (RecordNumber - 1) * 320 + 1)
                     FileGet(13, SingleSalesRatio)
+                    FileGet(13, AssessedInFile)
+                    FileGet(13, PriceInFile)
+                    ' Zero-price records are no sales of the study.
+                    If PriceInFile = 0 Then Continue For
                     ' Absolute deviations from the median are summed here and averaged below for
                     ' the coefficient of dispersion.
                     MeanStandardDeviation = MeanStandardDeviation + Math.Abs(SingleSalesRatio - Median)
@@ -83,8 +88,8 @@ Partial Public Class SalesRatioRuntime
                     MeanStandardDeviation = 0
                     NSTD = 0
                 Else
-                    MeanStandardDeviation = MeanStandardDeviation / (LOF(13) / 320)
-                    NSTD = NSTD / (LOF(13) / 320)
+                    MeanStandardDeviation = MeanStandardDeviation / (RecordCount - INV)
+                    NSTD = NSTD / (RecordCount - INV)
                 End If
 
 

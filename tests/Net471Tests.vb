@@ -1,0 +1,198 @@
+Imports System.Windows.Forms
+Imports Ixrolia.Univers.Net471
+
+''' <summary>
+''' Net471 sales ratio tables (add, edit lines and breaks, delete, print) and the run through
+''' Net472's SalesRatioRuntime, on the sample data.
+''' </summary>
+Public Class Net471Tests
+
+    Private Shared Function OpenList(ByVal uv As Routines) As Form1
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+        list.Show()
+        Return list
+    End Function
+
+    Private Shared Function DataFile(ByVal uv As Routines, ByVal name As String) As String
+        Return IO.File.ReadAllText(uv.z_data_path & name, Text.Encoding.GetEncoding(1252))
+    End Function
+
+    ''' <summary>
+    ''' Runs, on the topmost modal box the job raises, the next action (one that returns False is
+    ''' kept for a later box), and keeps the boxes' titles and texts.
+    ''' </summary>
+    Private Class Answerer
+        Implements IDisposable
+        Private WithEvents timer As New Timer With {.Interval = 50}
+        Private ReadOnly answers As Queue(Of Func(Of Form, Boolean))
+        Public ReadOnly Texts As New List(Of String)
+        Sub New(ByVal ParamArray answer() As Func(Of Form, Boolean))
+            answers = New Queue(Of Func(Of Form, Boolean))(answer)
+            timer.Start()
+        End Sub
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+            If answers.Count = 0 Then Exit Sub
+            Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
+            If f Is Nothing Then Exit Sub
+            timer.Stop()
+            If answers.Peek()(f) Then
+                answers.Dequeue()
+                Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
+            End If
+            timer.Start()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function Press(ByVal button As String) As Func(Of Form, Boolean)
+        Return Function(f) Click(f, button)
+    End Function
+
+    Private Shared Function Click(ByVal c As Control, ByVal button As String) As Boolean
+        For Each child As Control In c.Controls
+            If TypeOf child Is Button AndAlso child.Text.Replace("&", "") = button Then
+                c.FindForm.BeginInvoke(New MethodInvoker(AddressOf CType(child, Button).PerformClick))
+                Return True
+            End If
+            If Click(child, button) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Adds table num through Edit > Add and its dialog; closes the editor it opens.</summary>
+    Private Shared Sub AddTable(ByVal list As Form1, ByVal num As String, ByVal descr As String)
+        Using New Answerer(Function(f)
+                               Dim d As NewSalesRatioDialog = TryCast(f, NewSalesRatioDialog)
+                               If d Is Nothing Then Return False
+                               d.add_table_number.Text = num
+                               d.add_table_description.Text = descr
+                               d.BeginInvoke(New MethodInvoker(AddressOf d.OK_Button.PerformClick))
+                               Return True
+                           End Function)
+            list.AddMenuItem.PerformClick()
+        End Using
+        list.editorForm.something_changed = False
+        list.editorForm.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Table 001 with the columns parcel id, CURRENT_TOTAL, SALE_AMOUNT and the ratio, broken on
+    ''' NEIGHBORHOOD at 1, 2, 3.
+    ''' </summary>
+    Private Shared Sub SalesTable(ByVal list As Form1)
+        AddTable(list, "001", "Residential ratios")
+        Dim editor As New Form2(list)
+        editor.Load_Table()
+        Dim cols = {New Object() {1, 106, "ASSESSED", "###,###,##0", 11}, New Object() {7, 12, "SALE PRICE", "###,###,##0", 11},
+                    New Object() {51, 1, "RATIO", "####.##", 7}}
+        For i = 0 To 2
+            editor.srd = i + 2
+            editor.srd_card_type = cols(i)(0) : editor.srd_item_nr = cols(i)(1) : editor.srd_item_name = cols(i)(2)
+            editor.srd_data_format = cols(i)(3) : editor.srd_data_field_size = cols(i)(4) : editor.srd_data_starting_pos = 0
+            editor.Update_SRD_Items_To_Table()
+        Next
+        editor.Unload_Table()
+        Dim rec As String = "01012" & LSet("1", 30) & LSet("2", 30) & LSet("3", 30) & StrDup(240, Chr(0)) & LSet("NO", 30)
+        IO.File.WriteAllText(list.data_path & "U471T001", rec, Text.Encoding.GetEncoding(1252))
+    End Sub
+
+    ''' <summary>The report's printout, read back from the PDF printer (CUPS writes each printout to ~/PDF).</summary>
+    Private Shared Function PrintedReport(ByVal started As Date) As String
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        For i As Integer = 1 To 120
+            Threading.Thread.Sleep(250)
+            If Not IO.Directory.Exists(pdfDir) Then Continue For
+            For Each pdf As String In IO.Directory.GetFiles(pdfDir, "*.pdf")
+                If IO.File.GetLastWriteTime(pdf) < started Then Continue For
+                Dim copy As String = IO.Path.Combine(TestData.NewFolder(), "report.pdf")
+                Try
+                    IO.File.Copy(pdf, copy, True)
+                Catch ex As IO.IOException
+                    Continue For
+                End Try
+                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout " & copy & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim text As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If text.Contains("SALES RATIO REPORT") AndAlso text.Contains("Kruskal-Wallis") Then Return text
+            Next
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Opens the runtime on table 001 from the list's Run, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT.</summary>
+    Private Shared Function OpenRun(ByVal list As Form1) As Ixrolia.Univers.Net472.SalesRatioRuntime
+        list.SelfilComboBox.ComboBox.SelectedIndex = 0 ' 001 all parcels
+        list.ListBox1.SelectedIndex = 0
+        list.Button_Run.PerformClick()
+        Dim run = CType(list.OwnedForms.First(Function(f) CStr(f.Tag) = "Net472"), Ixrolia.Univers.Net472.SalesRatioRuntime)
+        run.lb_srch_item_nr1.SelectedIndex = 105
+        run.lb_srch_item_nr2.SelectedIndex = 11
+        Return run
+    End Function
+
+    <Fact>
+    Public Sub RunPrintsDetailLinesStatisticsAndBreakPages()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using list As Form1 = OpenList(uv)
+            SalesTable(list)
+            Dim run = OpenRun(list)
+            Assert.Contains("Residential Ratios", run.gb_sales_ratio_report_selection.Text)
+            run.CheckBoxPreview.Checked = False
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+            Assert.True(run.IsDisposed)
+        End Using
+        Dim report As String = PrintedReport(started).Replace(ChrW(&HFB03), "ffi")
+        ' one line per record the Selfil reads; the parcel without a sale prints 0
+        Assert.Matches("0101-001 +210,000 +245,000 +0\.86", report)
+        Assert.Matches("0101-003 +158,000 +0 +0\.00", report)
+        Assert.Matches("Sales in Study +9\b", report)
+        Assert.Matches("Total Assessed Value +\$6,474,000", report)
+        Assert.Matches("Weighted Mean % +97\.20", report)
+        Assert.Matches("Mean Ratio % +96\.23", report)
+        Assert.Matches("Median % +94\.46", report)
+        Assert.Matches("Coefficient of Dispersion - Median % +9\.22", report)
+        ' the break on NEIGHBORHOOD at 1, 2, 3: four, two and three valid sales
+        Assert.Contains("BREAK TOTALS BY BASE Neighborhood", report)
+        Assert.Matches("1 - 2 +4 +\$1,812,000 +\$2,019,000 +89\.75 +96\.61", report)
+        Assert.Matches("2 - 3 +2 +\$367,000 +\$401,500", report)
+        Assert.Matches("3 \+ +3 +\$4,295,000 +\$4,240,000", report)
+        Assert.False(IO.File.Exists(uv.z_start_in_path & "\UV472TMP.001"))
+    End Sub
+
+    <Fact>
+    Public Sub RunPreviewShowsTheReportAndPrintsItFromThere()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim pages As Integer
+        Dim started As Date
+        Using list As Form1 = OpenList(uv)
+            SalesTable(list)
+            Dim run = OpenRun(list)
+            Using New Answerer(Function(f)
+                                   Dim pv As UniversPreview = TryCast(f, UniversPreview)
+                                   If pv Is Nothing OrElse pv.PageCount = 0 Then Return False
+                                   pages = pv.PageCount
+                                   started = Date.Now.AddSeconds(-1)
+                                   Dim print As ToolStripItem = pv.Controls.OfType(Of ToolStrip).First.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print")
+                                   pv.BeginInvoke(New MethodInvoker(AddressOf print.PerformClick))
+                                   Return True
+                               End Function, Press("OK"), Function(f)
+                                                             If TypeOf f IsNot UniversPreview Then Return False
+                                                             f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                                             Return True
+                                                         End Function)
+                run.Button_Start.PerformClick()
+            End Using
+        End Using
+        Assert.Equal(3, pages) ' detail, statistical summary, one break page
+        Dim report As String = PrintedReport(started)
+        Assert.Matches("Sales in Study +9\b", report)
+        Assert.Matches("Median % +94\.46", report)
+        Assert.Matches("1 - 2 +4 +\$1,812,000", report)
+    End Sub
+End Class
