@@ -195,4 +195,117 @@ Public Class Net471Tests
         Assert.Matches("Median % +94\.46", report)
         Assert.Matches("1 - 2 +4 +\$1,812,000", report)
     End Sub
+    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
+    Private Class PageCounter
+        Inherits Drawing.Printing.PrintController
+        Public Pages As Integer
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Pages += 1
+            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub AddEditsTheLinesAndBreaksThenPrintsAndDeletesTheTable()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "004", "Ratios by area")
+            Assert.Contains("Ratios by area", list.ListBox1.Items(0).ToString)
+            Dim index As String = DataFile(uv, "U471NX70.USR")
+            Assert.Equal(92, index.Length)
+            Assert.Equal(Chr(1) & Chr(1) & Chr(0), Mid(index, 1, 3)) ' locked by station 1, one entry
+            Assert.Equal("004Ratios by area", RTrim(Mid(index, 48, 43)))
+            Assert.Equal(Chr(1) & Chr(2) & "PARCEL ID", RTrim(Mid(DataFile(uv, "U471N004"), 49, 11)))
+
+            ' the line editor: the sales ratio column before the parcel id
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = list.editorForm
+            editor.ListBox1.SelectedIndex = 0
+            editor.Button_Insert.PerformClick()
+            editor.cbo_card_type.SelectedIndex = 9
+            editor.cbo_item_nr.SelectedIndex = 0
+            editor.Button_Done.PerformClick()
+            Using New Answerer(Press("OK"))
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+            Dim lines As String = DataFile(uv, "U471N004")
+            Assert.Equal(48 * 3, lines.Length)
+            Assert.Equal(Chr(51) & Chr(1) & "SALES RATIO", RTrim(Mid(lines, 49, 13)))
+            Assert.Equal("####.##", RTrim(Mid(lines, 71, 21)))
+            Assert.Equal(Chr(7) & Chr(0) & Chr(1) & Chr(0), Mid(lines, 92, 4))
+            Assert.Equal(Chr(20) & Chr(0) & Chr(9) & Chr(0), Mid(lines, 140, 4))
+
+            ' the break editor: NEIGHBORHOOD at 1 and 2
+            list.ListBox1.SelectedIndex = 0
+            list.Button_Total.PerformClick()
+            Dim breaks As Form3 = list.totalsForm
+            breaks.Button_Insert.PerformClick()
+            breaks.cbo_card_type.SelectedIndex = 0
+            breaks.cbo_item_nr.SelectedIndex = 11
+            breaks.txt_data_format.Text = "1" & vbCrLf & "2"
+            breaks.Button_Done.PerformClick()
+            Using New Answerer(Press("OK"))
+                breaks.Button_Save.PerformClick()
+            End Using
+            breaks.Close()
+            Dim brk As String = DataFile(uv, "U471T004")
+            Assert.Equal(365, brk.Length)
+            Assert.Equal("01012" & LSet("1", 30) & LSet("2", 30) & Chr(0), Mid(brk, 1, 66))
+            Assert.Equal(LSet("NO", 30), Mid(brk, 336))
+
+            ' printouts: the list of tables, and table 004's lines and breaks
+            Dim listing As New PageCounter
+            list.PrintDocument1.PrintController = listing
+            list.ListBox1.SelectedIndex = -1
+            Using a As New Answerer(Press("Yes"))
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Single(a.Texts)
+            End Using
+            Assert.Equal(1, listing.Pages)
+            Dim definition As New PageCounter
+            list.PrintDocument2.PrintController = definition
+            list.ListBox1.SelectedIndex = 0
+            Using a As New Answerer(Press("Yes"))
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Single(a.Texts)
+            End Using
+            Assert.Equal(1, definition.Pages)
+
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer(Press("Yes"))
+                list.DeleteMenuItem.PerformClick()
+            End Using
+            Assert.Equal(0, list.ListBox1.Items.Count)
+            Assert.False(IO.File.Exists(uv.z_data_path & "U471N004"))
+            list.Close()
+        End Using
+        Assert.Equal(Chr(0) & Chr(0) & Chr(0), Mid(DataFile(uv, "U471NX70.USR"), 1, 3)) ' unlocked, no entries
+    End Sub
+
+    <Fact>
+    Public Sub RunRefusesATableIndexAnotherStationHoldsAndLeavesItsLock()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            SalesTable(list)
+        End Using
+        FileOpen(9, uv.z_data_path & "U471NX70.USR", OpenMode.Binary)
+        FilePut(9, CByte(5), 1) ' station 5 holds the index
+        FileClose(9)
+        Dim sel As New Selfil(uv)
+        sel.SetSelection(0)
+        Dim run As New Ixrolia.Univers.Net472.SalesRatioRuntime(uv, 1, sel.selfil_mods)
+        Using a As New Answerer(Press("OK"))
+            run.Show()
+            For i = 1 To 40
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+                If run.IsDisposed Then Exit For
+            Next
+            Assert.Contains("in use by station nr 5", a.Texts.Single)
+        End Using
+        Assert.True(run.IsDisposed)
+        Assert.Equal(5, AscW(DataFile(uv, "U471NX70.USR")(0)))
+    End Sub
 End Class

@@ -46,10 +46,10 @@ Partial Public Class SalesRatioRuntime
     End Sub
 
     ''' <summary>
-    ''' This runs on every close, including the one posted from Load when the report is in use.
+    ''' A station that failed to get the lock must not clear it, or it would free another station's lock.
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Unlock_Sales_Ratio_Index()
+        If Not sales_ratio_in_use_flag Then Unlock_Sales_Ratio_Index()
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -100,8 +100,7 @@ Partial Public Class SalesRatioRuntime
             Populate_Selfil_Info()
             If sales_ratio_in_use_flag Then
                 ' Close is posted rather than called so that Load finishes first. Exit Sub skips
-                ' filling the search lists, and the close still raises FormClosing, which calls
-                ' Unlock_Sales_Ratio_Index.
+                ' filling the search lists; FormClosing leaves the other station's lock.
                 Me.BeginInvoke(New MethodInvoker(AddressOf Close))
                 Exit Sub
             End If
