@@ -323,6 +323,22 @@ def comparables():
     write('U241N001.USR', b''.join(recs))
 
 
+def salesratio():
+    """Sales ratio table 001 (U471NX70.USR, U471N001, U471T001: Net471's layouts as its editors write them): the
+    lines parcel id, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT and the sales ratio column (card 51),
+    broken on NEIGHBORHOOD at 1, 2, 3. Run opens the runtime Net472 on it."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U471NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Sales ratios by neighborhood', 40, b' ') + date2)
+    lines = [(1, 2, 'PARCEL ID', 'LEFT JUSTIFIED', 20), (1, 106, 'ASSESSED VALUE', '###,###,##0', 11),
+             (7, 12, 'SALE PRICE', '###,###,##0', 11), (51, 1, 'SALES RATIO', '####.##', 7)]
+    recs, pos = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' ')], 1
+    for c, i, n, f, sz in lines:
+        recs.append(bytes([c, i]) + pad(n, 20, b' ') + pad(f, 21, b' ') + struct.pack('<hh', sz, pos) + bytes(1))
+        pos += sz + 1
+    write('U471N001', b''.join(recs))
+    write('U471T001', b'01012' + b''.join(pad(v, 30, b' ') for v in '123') + bytes(8 * 30) + pad('NO', 30, b' '))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -338,3 +354,4 @@ if __name__ == '__main__':
     valuation()
     market()
     comparables()
+    salesratio()

@@ -78,27 +78,6 @@ Public Class Net471Tests
         list.editorForm.Close()
     End Sub
 
-    ''' <summary>
-    ''' Table 001 with the columns parcel id, CURRENT_TOTAL, SALE_AMOUNT and the ratio, broken on
-    ''' NEIGHBORHOOD at 1, 2, 3.
-    ''' </summary>
-    Private Shared Sub SalesTable(ByVal list As Form1)
-        AddTable(list, "001", "Residential ratios")
-        Dim editor As New Form2(list)
-        editor.Load_Table()
-        Dim cols = {New Object() {1, 106, "ASSESSED", "###,###,##0", 11}, New Object() {7, 12, "SALE PRICE", "###,###,##0", 11},
-                    New Object() {51, 1, "RATIO", "####.##", 7}}
-        For i = 0 To 2
-            editor.srd = i + 2
-            editor.srd_card_type = cols(i)(0) : editor.srd_item_nr = cols(i)(1) : editor.srd_item_name = cols(i)(2)
-            editor.srd_data_format = cols(i)(3) : editor.srd_data_field_size = cols(i)(4) : editor.srd_data_starting_pos = 0
-            editor.Update_SRD_Items_To_Table()
-        Next
-        editor.Unload_Table()
-        Dim rec As String = "01012" & LSet("1", 30) & LSet("2", 30) & LSet("3", 30) & StrDup(240, Chr(0)) & LSet("NO", 30)
-        IO.File.WriteAllText(list.data_path & "U471T001", rec, Text.Encoding.GetEncoding(1252))
-    End Sub
-
     ''' <summary>The report's printout, read back from the PDF printer (CUPS writes each printout to ~/PDF).</summary>
     Private Shared Function PrintedReport(ByVal started As Date) As String
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
@@ -122,7 +101,7 @@ Public Class Net471Tests
         Return ""
     End Function
 
-    ''' <summary>Opens the runtime on table 001 from the list's Run, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT.</summary>
+    ''' <summary>Opens the runtime on the sample's table 001 from the list's Run, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT.</summary>
     Private Shared Function OpenRun(ByVal list As Form1) As Ixrolia.Univers.Net472.SalesRatioRuntime
         list.SelfilComboBox.ComboBox.SelectedIndex = 0 ' 001 all parcels
         list.ListBox1.SelectedIndex = 0
@@ -138,9 +117,8 @@ Public Class Net471Tests
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim started As Date = Date.Now.AddSeconds(-1)
         Using list As Form1 = OpenList(uv)
-            SalesTable(list)
             Dim run = OpenRun(list)
-            Assert.Contains("Residential Ratios", run.gb_sales_ratio_report_selection.Text)
+            Assert.Contains("Sales Ratios By Neighborhood", run.gb_sales_ratio_report_selection.Text)
             run.CheckBoxPreview.Checked = False
             Using New Answerer(Press("OK"))
                 run.Button_Start.PerformClick()
@@ -171,7 +149,6 @@ Public Class Net471Tests
         Dim pages As Integer
         Dim started As Date
         Using list As Form1 = OpenList(uv)
-            SalesTable(list)
             Dim run = OpenRun(list)
             Using New Answerer(Function(f)
                                    Dim pv As UniversPreview = TryCast(f, UniversPreview)
@@ -210,15 +187,15 @@ Public Class Net471Tests
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddTable(list, "004", "Ratios by area")
-            Assert.Contains("Ratios by area", list.ListBox1.Items(0).ToString)
+            Assert.Contains("Ratios by area", list.ListBox1.Items(1).ToString)
             Dim index As String = DataFile(uv, "U471NX70.USR")
-            Assert.Equal(92, index.Length)
-            Assert.Equal(Chr(1) & Chr(1) & Chr(0), Mid(index, 1, 3)) ' locked by station 1, one entry
-            Assert.Equal("004Ratios by area", RTrim(Mid(index, 48, 43)))
+            Assert.Equal(138, index.Length)
+            Assert.Equal(Chr(1) & Chr(2) & Chr(0), Mid(index, 1, 3)) ' locked by station 1, two entries
+            Assert.Equal("004Ratios by area", RTrim(Mid(index, 94, 43)))
             Assert.Equal(Chr(1) & Chr(2) & "PARCEL ID", RTrim(Mid(DataFile(uv, "U471N004"), 49, 11)))
 
             ' the line editor: the sales ratio column before the parcel id
-            list.ListBox1.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
             list.ModifyMenuItem.PerformClick()
             Dim editor As Form2 = list.editorForm
             editor.ListBox1.SelectedIndex = 0
@@ -238,7 +215,7 @@ Public Class Net471Tests
             Assert.Equal(Chr(20) & Chr(0) & Chr(9) & Chr(0), Mid(lines, 140, 4))
 
             ' the break editor: NEIGHBORHOOD at 1 and 2
-            list.ListBox1.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
             list.Button_Total.PerformClick()
             Dim breaks As Form3 = list.totalsForm
             breaks.Button_Insert.PerformClick()
@@ -266,30 +243,27 @@ Public Class Net471Tests
             Assert.Equal(1, listing.Pages)
             Dim definition As New PageCounter
             list.PrintDocument2.PrintController = definition
-            list.ListBox1.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
             Using a As New Answerer(Press("Yes"))
                 list.PrintToolStripMenuItem.PerformClick()
                 Assert.Single(a.Texts)
             End Using
             Assert.Equal(1, definition.Pages)
 
-            list.ListBox1.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
             Using New Answerer(Press("Yes"))
                 list.DeleteMenuItem.PerformClick()
             End Using
-            Assert.Equal(0, list.ListBox1.Items.Count)
+            Assert.Equal(1, list.ListBox1.Items.Count)
             Assert.False(IO.File.Exists(uv.z_data_path & "U471N004"))
             list.Close()
         End Using
-        Assert.Equal(Chr(0) & Chr(0) & Chr(0), Mid(DataFile(uv, "U471NX70.USR"), 1, 3)) ' unlocked, no entries
+        Assert.Equal(Chr(0) & Chr(1) & Chr(0), Mid(DataFile(uv, "U471NX70.USR"), 1, 3)) ' unlocked, table 001 left
     End Sub
 
     <Fact>
     Public Sub RunRefusesATableIndexAnotherStationHoldsAndLeavesItsLock()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        Using list As Form1 = OpenList(uv)
-            SalesTable(list)
-        End Using
         FileOpen(9, uv.z_data_path & "U471NX70.USR", OpenMode.Binary)
         FilePut(9, CByte(5), 1) ' station 5 holds the index
         FileClose(9)
