@@ -78,10 +78,13 @@ Public Class Net471Tests
         list.editorForm.Close()
     End Sub
 
-    ''' <summary>The report's printout, read back from the PDF printer (CUPS writes each printout to ~/PDF).</summary>
-    Private Shared Function PrintedReport(ByVal started As Date) As String
+    ''' <summary>
+    ''' The report's printout, read back from the PDF printer (CUPS writes each printout to ~/PDF, under one
+    ''' name for all): the first since started that shows the given break title.
+    ''' </summary>
+    Private Shared Function PrintedReport(ByVal started As Date, ByVal breakTitle As String) As String
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        For i As Integer = 1 To 120
+        For i As Integer = 1 To 240
             Threading.Thread.Sleep(250)
             If Not IO.Directory.Exists(pdfDir) Then Continue For
             For Each pdf As String In IO.Directory.GetFiles(pdfDir, "*.pdf")
@@ -95,7 +98,7 @@ Public Class Net471Tests
                 Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout " & copy & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 Dim text As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
-                If text.Contains("SALES RATIO REPORT") AndAlso text.Contains("Kruskal-Wallis") Then Return text
+                If text.Contains("SALES RATIO REPORT") AndAlso text.Contains(breakTitle) Then Return text
             Next
         Next
         Return ""
@@ -125,7 +128,7 @@ Public Class Net471Tests
             End Using
             Assert.True(run.IsDisposed)
         End Using
-        Dim report As String = PrintedReport(started).Replace(ChrW(&HFB03), "ffi")
+        Dim report As String = PrintedReport(started, "BREAK TOTALS BY BASE Neighborhood").Replace(ChrW(&HFB03), "ffi")
         ' one line per record the Selfil reads; the parcel without a sale prints 0
         Assert.Matches("0101-001 +210,000 +245,000 +0\.86", report)
         Assert.Matches("0101-003 +158,000 +0 +0\.00", report)
@@ -167,7 +170,7 @@ Public Class Net471Tests
             End Using
         End Using
         Assert.Equal(3, pages) ' detail, statistical summary, one break page
-        Dim report As String = PrintedReport(started)
+        Dim report As String = PrintedReport(started, "BREAK TOTALS BY BASE Neighborhood")
         Assert.Matches("Sales in Study +9\b", report)
         Assert.Matches("Median % +94\.46", report)
         Assert.Matches("1 - 2 +4 +\$1,812,000", report)
@@ -281,5 +284,23 @@ Public Class Net471Tests
         End Using
         Assert.True(run.IsDisposed)
         Assert.Equal(5, AscW(DataFile(uv, "U471NX70.USR")(0)))
+    End Sub
+    <Fact>
+    Public Sub RunDerivesTheBreakPointsFromTheSalesWhenTheBreakIsAll()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        ' break on LCI (text), All = Yes: the ranges come from the sorted values of the sales
+        IO.File.WriteAllText(uv.z_data_path & "U471T001", "01117" & StrDup(330, Chr(0)) & LSet("YES", 30), Text.Encoding.GetEncoding(1252))
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using list As Form1 = OpenList(uv)
+            Dim run = OpenRun(list)
+            run.CheckBoxPreview.Checked = False
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+        End Using
+        Dim report As String = PrintedReport(started, "BREAK TOTALS BY BASE Lci")
+        Assert.Matches("C - R +4 +\$5,325,000 +\$5,490,000", report)
+        Assert.Matches("R \+ +5 +\$1,149,000 +\$1,170,500", report)
+        Assert.Contains("Mann-Whitney", report)
     End Sub
 End Class
