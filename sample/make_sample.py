@@ -85,7 +85,7 @@ CARDS = [
     card('SALE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'SALE_DATE', D, 8, DATE),
          (5, 'SALE_PRICE', L, 4, MONEY), (6, 'SALE_TYPE', C, 1, NUM, 'SALE TYPE'), (7, 'GRANTOR', T, 30),
          (8, 'GRANTEE', T, 30), (9, 'DEED_BOOK_PAGE', T, 12), (10, 'PRIOR_SALE_DATE', D, 8, DATE),
-         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY)),
+         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY), (12, 'SALE_AMOUNT', D, 8, MONEY)),
     card('NOTE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'NOTE_1', T, 60), (5, 'NOTE_2', T, 60)),
     card('VALU', (1, 'KEY', 0, 6), *run(2, nums('COMP_PARCEL_ID_', 1, 5), T, 30),
          *run(7, nums('COMP_LOCATION_', 1, 5), T, 30), *run(12, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE),
@@ -269,7 +269,7 @@ def cards():
                 recs[6].append(record(6, ppn, s, COBY_CODE_1='PV', COBY_VALUE_1=30000, AREA_CODE_1='10', AREA_CODE_2='CN',
                                       AREA_TEXT_1='MAIN FLOOR', AREA_TEXT_2='CANOPY', VECTOR_1=SHOP[0],
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
-        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_TYPE=1 if price else 0,
+        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
                               DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
@@ -323,6 +323,22 @@ def comparables():
     write('U241N001.USR', b''.join(recs))
 
 
+def salesratio():
+    """Sales ratio table 001 (U471NX70.USR, U471N001, U471T001: Net471's layouts as its editors write them): the
+    lines parcel id, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT and the sales ratio column (card 51),
+    broken on NEIGHBORHOOD at 1, 2, 3. Run opens the runtime Net472 on it."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U471NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Sales ratios by neighborhood', 40, b' ') + date2)
+    lines = [(1, 2, 'PARCEL ID', 'LEFT JUSTIFIED', 20), (1, 106, 'ASSESSED VALUE', '###,###,##0', 11),
+             (7, 12, 'SALE PRICE', '###,###,##0', 11), (51, 1, 'SALES RATIO', '####.##', 7)]
+    recs, pos = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' ')], 1
+    for c, i, n, f, sz in lines:
+        recs.append(bytes([c, i]) + pad(n, 20, b' ') + pad(f, 21, b' ') + struct.pack('<hh', sz, pos) + bytes(1))
+        pos += sz + 1
+    write('U471N001', b''.join(recs))
+    write('U471T001', b'01012' + b''.join(pad(v, 30, b' ') for v in '123') + bytes(8 * 30) + pad('NO', 30, b' '))
+
+
 if __name__ == '__main__':
     if sys.argv[1:] == ['--list']:      # the dictionary: card, item, name, type, size, position
         for c, (name, lay, reclen) in enumerate(LAYOUT):
@@ -338,3 +354,4 @@ if __name__ == '__main__':
     valuation()
     market()
     comparables()
+    salesratio()
