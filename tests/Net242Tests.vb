@@ -232,7 +232,7 @@ Public Class Net242Tests
         Dim pdf As String = Nothing
         For i As Integer = 1 To 60
             Threading.Thread.Sleep(500)
-            If IO.Directory.Exists(pdfDir) Then
+            If IO.Directory.Exists(pdfDir) AndAlso Not TestData.Queued() Then
                 pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").FirstOrDefault(Function(p) IO.File.GetLastWriteTime(p) > started)
             End If
             If pdf IsNot Nothing Then Exit For

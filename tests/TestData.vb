@@ -43,7 +43,7 @@ Public Module TestData
         uv.Get_Common_Block_File()
         Return uv
     End Function
-    Private Function Queued() As Boolean
+    Public Function Queued() As Boolean
         Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim jobs As String = lpstat.StandardOutput.ReadToEnd()
         lpstat.WaitForExit()
