@@ -177,12 +177,10 @@ Partial Public Class Form4
     End Sub
 
     ''' <summary>
-    ''' Every running total and counter is reset here. Without this, a second run would add onto the
-    ''' totals of the previous run.
+    ''' Every running total and counter is reset here, as each print pass begins. Without this, a second run,
+    ''' or printing from the preview, would add onto the totals of the pass before.
     ''' </summary>
-    Public Sub Process_Start_Button()
-        Try
-
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
             'Initialize "Total" Variables
             KS = 0
             VF12 = 0
@@ -213,6 +211,16 @@ Partial Public Class Form4
             PH3 = 0
             PctPrintCount = 0
 
+            print_page_count = 1
+            line_count = 1
+            what_page_am_i_on = 1
+            do_i_print_this_page = True
+            time_to_do_final_totals = False
+    End Sub
+
+    Public Sub Process_Start_Button()
+        Try
+
             'Assume true to start
             allow_update = True
 
@@ -231,12 +239,6 @@ Partial Public Class Form4
                     allow_update = False
                 End If
             End If
-
-            print_page_count = 1
-            line_count = 1
-            what_page_am_i_on = 1
-            do_i_print_this_page = True
-            time_to_do_final_totals = False
 
             ' Enables the page range in the dialog. PrintPage reads that range from FromPage and
             ' ToPage.
@@ -733,6 +735,11 @@ PrintFooter:
 
         Try
 
+            'Here The PND Indicator for DIFF Value in line
+            PND = ""
+            PPND = ""
+            PDIF = 0
+
             '****_____Assemble FC() Fields_____****
             '    Assemble all the Factor Values and then go on to
             '    do Boolean Select Statement tests to see if we are
@@ -872,10 +879,6 @@ PrintFooter:
                 End If
 
                 '*************************
-
-                'Here The PND Indicator for DIFF Value in line
-                PND = ""
-                PPND = ""
 
                 '<><><><> ABS DEVIATION #(#)(#) <><><><>
                 'These if/then tests figure out which absolute deviation that iteration
