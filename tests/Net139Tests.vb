@@ -123,9 +123,11 @@ Public Class Net139Tests
     Private Class PageCounter
         Inherits Drawing.Printing.PrintController
         Public Pages As Integer
+        ' Held here: a page bitmap the collector takes while its Graphics draws crashes Mono.
+        Private ReadOnly page As New Drawing.Bitmap(850, 1100)
         Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
             Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
+            Return Drawing.Graphics.FromImage(page)
         End Function
     End Class
 
