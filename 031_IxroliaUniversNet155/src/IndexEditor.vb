@@ -145,6 +145,9 @@ Public Class IndexEditor
         ' Setting SelectedIndex raises SelectedIndexChanged, which points sel at that selfil and
         ' writes the section back to the menu.
         SelfilComboBox.ComboBox.SelectedIndex = indexForm.UniversMenu.SelfilSection
+        ' The desktop's strip holds the list's merged menu; Mono merges one strip at a time, so that merge is
+        ' reverted first (closing merges the list's back).
+        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip)
         ToolStripManager.Merge(Me.MenuStrip1, indexForm.UniversMenu.menuStrip)
     End Sub
 
@@ -168,18 +171,19 @@ Public Class IndexEditor
         indexForm.Activate()
         indexForm.Populate_List_Box()
         indexForm.ListBox1.SelectedIndex = indexForm.return_ul
+        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip)
         ToolStripManager.Merge(indexForm.menuStrip, indexForm.UniversMenu.menuStrip)
         Return
     End Sub
 
 
-    Private Sub OptionsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OptionsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionsToolStripMenuItem.Click
         indexForm.UniversMenu.OptionsDialog()
     End Sub
 
 
-    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
-        Me.MdiParent.Close()
+    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
+        indexForm.UniversMenu.Close()
     End Sub
 
     Private Sub SelfilComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SelfilComboBox.SelectedIndexChanged
@@ -578,7 +582,18 @@ Public Class IndexEditor
     Private Sub DataGridView1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         dirty = True
         UndoToolStripMenuItem.Enabled = True
+        ' Mono's grid raises no CurrentCellDirtyStateChanged: there a card or factor picked in the cell being
+        ' edited fills the row here, as it is committed.
+        If OnMono AndAlso DataGridView1.IsCurrentCellInEditMode AndAlso e.RowIndex = DataGridView1.CurrentCell.RowIndex _
+            AndAlso e.ColumnIndex = DataGridView1.CurrentCell.ColumnIndex Then
+            monoCommit = True
+            DataGridView1_CurrentCellDirtyStateChanged(sender, e)
+            monoCommit = False
+        End If
     End Sub
+
+    Private ReadOnly OnMono As Boolean = System.Type.GetType("Mono.Runtime") IsNot Nothing
+    Private monoCommit As Boolean
 
     Private Sub DataGridView1_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged
         'Since it's inline a user might change the card or factor.
@@ -586,7 +601,7 @@ Public Class IndexEditor
 
         'In both cases the type, length, and format become invalid and must be reset.
 
-        If DataGridView1.IsCurrentCellDirty Then
+        If DataGridView1.IsCurrentCellDirty OrElse monoCommit Then
             Select Case selectedColumn
                 Case 0 'Card name
                     ' A new card makes item, factor, type, format and length meaningless, so all
