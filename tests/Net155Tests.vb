@@ -55,8 +55,9 @@ Public Class Net155Tests
                 For Each c As Control In All(f)
                     If answer.StartsWith("=") AndAlso TypeOf c Is TextBox Then c.Text = answer.Substring(1) : answer = "OK"
                 Next
+                ' A box that the generation's worker thread shows is pressed on that thread.
                 For Each c As Control In All(f)
-                    If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = answer Then CType(c, Button).PerformClick() : Exit For
+                    If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = answer Then f.BeginInvoke(New MethodInvoker(AddressOf CType(c, Button).PerformClick)) : Exit For
                 Next
                 Exit For
             Next
@@ -185,6 +186,15 @@ Public Class Net155Tests
         Assert.Equal("6,3,2,4,5,1,8,7", ReadThrough(uv, 20))
         Assert.Equal(1S, Routines.Convert_String_to_Integer(Mid(Rec(list, "020"), 398, 2)))
         ed.Close()
+        list.ListBox1.SelectedIndex = 0
+        Using New Boxes("21|Copy")
+            list.CopyMenuItem.PerformClick()
+        End Using
+        ' The copy keeps the definition and criteria with the generated file.
+        Assert.Equal(3, Editor(list).DataGridView1.Rows.Count)
+        Assert.Equal("Static Index Generated and In Use", Editor(list).lbl_generate_error.Text)
+        Editor(list).Close()
+        Assert.Equal("6,3,2,4,5,1,8,7", ReadThrough(uv, 21))
         list.UniversMenu.Close()
     End Sub
 

@@ -128,7 +128,10 @@ Public Class IndexEditor
     Private Sub Form_Load(ByVal sender As Object, e As EventArgs) Handles MyBase.Load
         ' ud must be set first, since every record offset below is read from indexRec(ud).
         ud = indexForm.ul
+        ' Mono's grid raises CellValueChanged for the rows loaded here, which are no change.
+        Dim update As Boolean = dirty
         Update_UD_Items_From_Table()
+        dirty = update
         ' An all-null high value is what Button_OK leaves after a changed definition, so it marks
         ' the index as not generated.
         If ud_sf_high_value = StrDup(30, Chr(0)) Or ud_sf_high_value = Nothing Then

@@ -436,6 +436,8 @@ Public Class StaticIndexList
          ' The source number was read from the selection above before this step. After
          ' repopulating, the selection moves to the new entry.
          tblIdx.addEntry(ultext, descr)
+         ' The copy takes the definition and criteria (bytes 47 on) of the original's record.
+         tblIdx.indexRec(ultext) = Mid(tblIdx.indexRec(ultext), 1, 46) & Mid(tblIdx.indexRec(original_table_id), 47)
          '
          '   Populate the list to display new index
          '
