@@ -235,7 +235,7 @@ Public Class Form1
             ultext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             ul = CInt(ultext)
             return_ul = ListBox1.SelectedIndex
-            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 40))
+            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40))
             Me.AddOwnedForm(editorForm)
             editorForm.Show()
         Else
@@ -500,7 +500,7 @@ Public Class Form1
             ul = CInt(ultext)
             return_ul = ListBox1.SelectedIndex
             ' The current description, trimmed, is offered as the default text.
-            oldDescr = RTrim(Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 40)))
+            oldDescr = RTrim(Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)))
             newDescr = InputBox("Enter a new description for Export Table number " & ultext, "Rename Export Specification", oldDescr)
             ' InputBox returns an empty string on Cancel. Cancel and an empty entry both leave the
             ' name unchanged.
@@ -726,7 +726,7 @@ Public Class Form1
             yPos = topMargin + (pictureCount * printFont.GetHeight(e.Graphics))
             e.Graphics.DrawLine(blackPen, leftMargin, yPos, leftMargin + 500, yPos)
             pictureCount += 1
-            printLine = "  " & Format(ul, "000") & "  -  " & Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 40)) & Space(27) & "Page " & Format(print_page_count_2, "##")
+            printLine = "  " & Format(ul, "000") & "  -  " & Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)) & Space(27) & "Page " & Format(print_page_count_2, "##")
             print_page_count_2 += 1
             yPos = topMargin + (pictureCount * printFont.GetHeight(e.Graphics))
             e.Graphics.DrawString(printLine, printFont, System.Drawing.Brushes.Black, leftMargin, yPos, New StringFormat)
@@ -758,6 +758,147 @@ Public Class Form1
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' One table's lines, from the editorForm.ud cursor on, which carries across pages; the list
+    ''' ends at the first empty slot. With a page range, pages before FromPage are laid out undrawn.
+    ''' </summary>
+    Public Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
+        Dim linesPerPage As Single
+        Dim count As Integer
+        Dim blackPen As New Pen(Color.Black, 1)
+        Dim topMargin As Single = 50
+        Dim leftMargin As Single = 10
+        Dim card_name As String
+
+        Try
+            Do
+                e.HasMorePages = False
+                count = 0
+                linesPerPage = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
+                what_page_to_print()
+                Print_Top_Header(e, count, leftMargin, topMargin, blackPen, RTrim(univers_user_name) & "  DATA EXPORT LISTING")
+
+                Print_Row(e, count, leftMargin, topMargin, " Line   Card     Item   Name                    Format               Size  Position")
+                Print_Rule(e, count, leftMargin, topMargin, blackPen)
+
+                While count < linesPerPage - 3
+                    If editorForm.ud > editorForm.ud_max_compiled OrElse editorForm.univers_data(editorForm.ud) = Nothing Then
+                        line = Nothing
+                        Exit While
+                    End If
+                    editorForm.Update_UD_Items_From_Table()
+                    If editorForm.ud_card_type > 0 And editorForm.ud_card_type < 10 Then
+                        card_name = sel.card_names(editorForm.ud_card_type - 1)
+                    Else
+                        card_name = Space(4)
+                    End If
+                    line = Space(2) & Format(editorForm.ud, "00") & Space(4) & Format(editorForm.ud_card_type, "00") & "=" & card_name & Space(3) & _
+                        Format(editorForm.ud_item_nr, "000") & Space(3) & LSet(editorForm.ud_item_name, 20) & Space(4) & _
+                        LSet(editorForm.ud_data_format, 21) & Space(1) & Format(editorForm.ud_data_field_size, "00") & Space(6) & Format(editorForm.ud_data_starting_pos, "000")
+                    Print_Row(e, count, leftMargin, topMargin, line)
+                    editorForm.ud += 1
+                End While
+
+                ' Decided before the footer: line is Nothing once the table has ended.
+                e.HasMorePages = line IsNot Nothing
+                count = 80
+                Print_Rule(e, count, leftMargin, topMargin, blackPen)
+                Print_Row(e, count, leftMargin, topMargin, "  " & Format(ul, "000") & "  -  " & LSet(Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)), 40) & _
+                    Space(75) & "Page " & Format(print_page_count, "##0"))
+                If Not Next_Page(e) Then Exit Do
+            Loop
+
+        Catch ex As Exception
+            MsgBox("Print_Detail rtn failed: " & ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The table index list, one entry a row, from entry ul (1 = the first) on.
+    ''' </summary>
+    Public Sub Print_Summary(ByRef sender As Object, ByRef e As Object)
+        Dim linesPerPage As Single
+        Dim count As Integer
+        Dim blackPen As New Pen(Color.Black, 1)
+        Dim topMargin As Single = 50
+        Dim leftMargin As Single = 10
+        Dim aa() As String
+
+        Try
+            aa = tblIdx.indexList
+            Do
+                e.HasMorePages = False
+                count = 0
+                linesPerPage = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
+                what_page_to_print()
+                Print_Top_Header(e, count, leftMargin, topMargin, blackPen, RTrim(univers_user_name))
+
+                Print_Row(e, count, leftMargin, topMargin, "Table Description                            Creation Date")
+                Print_Rule(e, count, leftMargin, topMargin, blackPen)
+
+                While count < linesPerPage - 3
+                    If ul > aa.Length Then
+                        line = Nothing
+                        Exit While
+                    End If
+                    line = aa(ul - 1)
+                    Print_Row(e, count, leftMargin, topMargin, line)
+                    ul += 1
+                End While
+
+                e.HasMorePages = line IsNot Nothing
+                count = 80
+                Print_Rule(e, count, leftMargin, topMargin, blackPen)
+                Print_Row(e, count, leftMargin, topMargin, "DATA EXPORT SUMMARY         " & Space(83) & "Page " & Format(print_page_count, "##"))
+                If Not Next_Page(e) Then Exit Do
+            Loop
+
+        Catch ex As Exception
+            MsgBox("Print_Summary rtn failed: " & ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub Print_Row(ByVal e As Object, ByRef count As Integer, ByVal leftMargin As Single, ByVal topMargin As Single, ByVal text As String)
+        If do_i_print_this_page Then
+            e.Graphics.DrawString(text, printFont, System.Drawing.Brushes.Black, leftMargin, topMargin + (count * printFont.GetHeight(e.Graphics)), New StringFormat)
+        End If
+        count += 1
+    End Sub
+
+    Private Sub Print_Rule(ByVal e As Object, ByRef count As Integer, ByVal leftMargin As Single, ByVal topMargin As Single, ByVal blackPen As Pen)
+        Dim yPos As Single = topMargin + (count * printFont.GetHeight(e.Graphics))
+        If do_i_print_this_page Then
+            e.Graphics.DrawLine(blackPen, leftMargin, yPos, leftMargin + 775, yPos)
+        End If
+        count += 1
+    End Sub
+
+    ''' <summary>
+    ''' Title line, date and time around the centred title, a blank row and a rule.
+    ''' </summary>
+    Private Sub Print_Top_Header(ByVal e As Object, ByRef count As Integer, ByVal leftMargin As Single, ByVal topMargin As Single, ByVal blackPen As Pen, ByVal top_title As String)
+        Dim pad_len As Integer = Math.Max(0, (109 - Len(top_title)) \ 2)
+        Print_Row(e, count, leftMargin, topMargin, Space(30) & "C O N T O S O   U N I V E R S   S Y S T E M (c) 2017" & Space(8) & "Ver " & rtn.z_rpt_version)
+        Print_Row(e, count, leftMargin, topMargin, DateString() & Space(pad_len) & top_title & Space(pad_len) & TimeString)
+        count += 1
+        Print_Rule(e, count, leftMargin, topMargin, blackPen)
+    End Sub
+
+    ''' <summary>
+    ''' Counts the page just laid out. False ends this PrintPage call (no range chosen, past ToPage,
+    ''' or the first wanted page done); True lays out the next page undrawn while before FromPage.
+    ''' </summary>
+    Private Function Next_Page(ByVal e As Object) As Boolean
+        what_page_am_i_on = what_page_am_i_on + 1
+        print_page_count = print_page_count + 1
+        If PrintDialog1.PrinterSettings.FromPage = 0 Then Return False
+        If PrintDialog1.PrinterSettings.ToPage < print_page_count Then
+            e.HasMorePages = False
+            Return False
+        End If
+        Return what_page_am_i_on <= PrintDialog1.PrinterSettings.FromPage And e.HasMorePages
+    End Function
 
     ''' <summary>
     ''' A FromPage of 0 means no range was chosen. Otherwise a page prints only when FromPage &lt;=

@@ -139,7 +139,7 @@ Public Class Form3
 
             gb_export_data_selection.Text = "Export Data Selection = " & _
             Format(form1.ul, "000") & " " & _
-            StrConv(Mid(form1.tblIdx.get_indexRec(form1.ul), 5, 40), VbStrConv.ProperCase)
+            StrConv(Mid(form1.tblIdx.indexRec(form1.ul), 5, 40), VbStrConv.ProperCase)
 
             export_file_opened = False
 
