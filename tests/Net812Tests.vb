@@ -190,9 +190,11 @@ Public Class Net812Tests
             AddTable(list, "001", "Land values")
             AddField(list, 1, 16, "LAND_VALUE", "#,###,##0", 9)
             AddField(list, 1, 15, "TOTAL_ACRES", "##0.00", 6)
+            AddField(list, 3, 64, "GROUND_FLOOR_AREA", "#,##0.00", 8)
             Dim lines = RunExport(list, Sub(run) run.cb_include_fieldnames.Checked = True)
-            Assert.Equal("""PARCEL ID"",""LAND_VALUE"",""TOTAL_ACRES""", lines(0))
-            Assert.Equal("""0101-001"",42,000,.25", lines(1))
+            Assert.Equal("""PARCEL ID"",""LAND_VALUE"",""TOTAL_ACRES"",""GROUND_FLOOR_AREA""", lines(0))
+            ' Real numbers lose their picture's leading and trailing zeros and its thousands commas.
+            Assert.Equal("""0101-001"",42,000,.25,1120", lines(1))
         End Using
     End Sub
 
@@ -201,9 +203,10 @@ Public Class Net812Tests
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddTable(list, "001", "Land values")
-            AddField(list, 1, 16, "LAND_VALUE", "########", 8)
+            AddField(list, 1, 16, "LAND_VALUE", "###,###,###", 11)
             Dim lines = RunExport(list, Sub(run) run.rb_none.Checked = True)
-            Assert.Equal("0101-001" & Space(12) & "00042000", lines(0))
+            ' Numbers are zero-filled to their size, without the picture's commas.
+            Assert.Equal("0101-001" & Space(12) & "00000042000", lines(0))
         End Using
         ' The choice is kept in the table's header byte 46.
         Assert.Equal(Chr(6), Mid(TableFile(uv, "001"), 46, 1))

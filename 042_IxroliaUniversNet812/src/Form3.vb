@@ -462,10 +462,11 @@ Public Class Form3
                 If Not rb_none.Checked Then  'with delimiters
                     ' In delimited output real numbers go through Val and Str, which drops leading
                     ' zeros and trailing decimal zeros. Example: "0012.50" becomes "12.5". Trim
-                    ' removes the leading space Str puts before a positive number.
+                    ' removes the leading space Str puts before a positive number. Thousands commas
+                    ' are dropped first, since Val stops at a comma ("1,120.00" would give 1).
                     If sel.nf_type(face_card - 1, back_card - 1) = 3 Or sel.nf_type(face_card - 1, back_card - 1) = 4 Then
                         'remove leading zeros from real numbers
-                        temp_field = Trim(Str(Val(temp_field)))
+                        temp_field = Trim(Str(Val(Replace(temp_field, ",", ""))))
                     End If
                     work_field = work_field & temp_field & export_delimiter
                 Else
@@ -494,7 +495,8 @@ Public Class Form3
                             work_field = work_field & LSet(Mid(temp_field, 1, size), size)
                         Case Else
                             Dim new_val As String
-                            'Remove any periods "." inserted by Format function
+                            'Remove any periods "." and thousands commas inserted by Format function
+                            temp_field = Replace(temp_field, ",", "")
                             Do
                                 delim_size = InStr(temp_field, ".")
                                 If delim_size > 0 Then
