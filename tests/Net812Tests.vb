@@ -169,6 +169,32 @@ Public Class Net812Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PrintingATableWhileItsEditorIsOpenKeepsTheEditorsUnsavedLines()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            list.tblIdx.lockIndex()
+            list.ultext = "001"
+            list.ul = 1
+            list.Process_Add_Table("Edited")
+            list.tblIdx.unlockIndex()
+            Dim editor As Form2 = list.editorForm
+            editor.ListBox1.SelectedIndex = 0
+            editor.Button_Insert.PerformClick()
+            editor.Button_Done.PerformClick()
+            list.PrintDocument1.PrintController = New PageCounter
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("Yes", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+            End Using
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Assert.Equal(48 * 3, TableFile(uv, "001").Length)
+    End Sub
+
     ''' <summary>Runs table 001 over Selfil 001 (all parcels) from Form1's Execute, returning the output lines.</summary>
     Private Shared Function RunExport(ByVal list As Form1, ByVal setup As Action(Of Form3)) As String()
         list.SelfilComboBox.ComboBox.SelectedIndex = 0

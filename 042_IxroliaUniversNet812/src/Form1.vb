@@ -6,6 +6,7 @@ Public Class Form1
     Friend rtn As Routines
     Friend tblIdx As TableIndex
     Friend editorForm As Form2
+    Friend printForm As Form2
     Friend runForm As Form3
     Friend sel As Selfil
 
@@ -526,15 +527,13 @@ Public Class Form1
 
     ''' <summary>
     ''' With no selection, every listing is printed in summary mode ("s"). With a selection, that
-    ''' table's file is loaded into editorForm and printed in detail mode ("d").
+    ''' table's file is loaded into printForm, never the open editor, and printed in detail mode ("d").
     ''' </summary>
     Private Sub Process_Print_Button()
         Dim status As MsgBoxResult
         Try
             'get a handle on the Export table indexed
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me)
-            End If
+            printForm = New Form2(Me)
             'let user know if printing one item or whole list
             If ListBox1.SelectedItem = Nothing Then
                 status = MsgBox("You have selected Print All Table Listings", MsgBoxStyle.YesNo, "Print Selection")
@@ -553,10 +552,10 @@ Public Class Form1
                     return_ul = ListBox1.SelectedIndex
                     doing_multi_pages_2 = False
                     which_to_print = "d"
-                    editorForm.univers_data_file_id = "U812N" & Format(ul, "000")
-                    editorForm.univers_data_pathfile = data_path & editorForm.univers_data_file_id
-                    editorForm.Load_Table()
-                    editorForm.ud = 1
+                    printForm.univers_data_file_id = "U812N" & Format(ul, "000")
+                    printForm.univers_data_pathfile = data_path & printForm.univers_data_file_id
+                    printForm.Load_Table()
+                    printForm.ud = 1
                 Else
                     Exit Sub
                 End If
@@ -760,7 +759,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' One table's lines, from the editorForm.ud cursor on, which carries across pages; the list
+    ''' One table's lines, from the printForm.ud cursor on, which carries across pages; the list
     ''' ends at the first empty slot. With a page range, pages before FromPage are laid out undrawn.
     ''' </summary>
     Public Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
@@ -783,21 +782,21 @@ Public Class Form1
                 Print_Rule(e, count, leftMargin, topMargin, blackPen)
 
                 While count < linesPerPage - 3
-                    If editorForm.ud > editorForm.ud_max_compiled OrElse editorForm.univers_data(editorForm.ud) = Nothing Then
+                    If printForm.ud > printForm.ud_max_compiled OrElse printForm.univers_data(printForm.ud) = Nothing Then
                         line = Nothing
                         Exit While
                     End If
-                    editorForm.Update_UD_Items_From_Table()
-                    If editorForm.ud_card_type > 0 And editorForm.ud_card_type < 10 Then
-                        card_name = sel.card_names(editorForm.ud_card_type - 1)
+                    printForm.Update_UD_Items_From_Table()
+                    If printForm.ud_card_type > 0 And printForm.ud_card_type < 10 Then
+                        card_name = sel.card_names(printForm.ud_card_type - 1)
                     Else
                         card_name = Space(4)
                     End If
-                    line = Space(2) & Format(editorForm.ud, "00") & Space(4) & Format(editorForm.ud_card_type, "00") & "=" & card_name & Space(3) & _
-                        Format(editorForm.ud_item_nr, "000") & Space(3) & LSet(editorForm.ud_item_name, 20) & Space(4) & _
-                        LSet(editorForm.ud_data_format, 21) & Space(1) & Format(editorForm.ud_data_field_size, "00") & Space(6) & Format(editorForm.ud_data_starting_pos, "000")
+                    line = Space(2) & Format(printForm.ud, "00") & Space(4) & Format(printForm.ud_card_type, "00") & "=" & card_name & Space(3) & _
+                        Format(printForm.ud_item_nr, "000") & Space(3) & LSet(printForm.ud_item_name, 20) & Space(4) & _
+                        LSet(printForm.ud_data_format, 21) & Space(1) & Format(printForm.ud_data_field_size, "00") & Space(6) & Format(printForm.ud_data_starting_pos, "000")
                     Print_Row(e, count, leftMargin, topMargin, line)
-                    editorForm.ud += 1
+                    printForm.ud += 1
                 End While
 
                 ' Decided before the footer: line is Nothing once the table has ended.
