@@ -563,6 +563,8 @@ Public Class Panel
 
             ' data_max is the index of the last kept line; an empty file gives -1.
             data_max = x - 1
+            ' The slot after it may still hold the last line read, already merged above.
+            data_collection(x) = Nothing
 
         Catch ex As Exception
             MsgBox("Process_Data_Collection rtn failed: " & ex.ToString)
@@ -622,8 +624,8 @@ Public Class Panel
         Dim current_code As String
         Try
             ProgressBar1.Value = 0
-            current_code = Mid(data_collection(1), 1, 9)
-            first_sort_sub = 1
+            current_code = Mid(data_collection(0), 1, 9)
+            first_sort_sub = 0
             I_loop = False
             Do
                 made_a_switch = True
@@ -1441,9 +1443,9 @@ write_data:
             Do
 
                 ' data_sub = 0 marks a report not yet started or just finished; the detail then
-                ' begins at index 3.
+                ' begins at index 0.
                 If data_sub = 0 Then
-                    data_sub = 3
+                    data_sub = 0
                     current_code = Mid(data_collection(data_sub), 1, 9)
                     tot_current_count = 0
                     tot_current_qty = 0
@@ -1462,12 +1464,12 @@ write_data:
                     Dim temp_type As String = Mid(current_code, 5, 1)
                     If temp_type = "L" Then
                         ' Land codes are read as level rows. "ALNDL3   " is row 3 of the segment
-                        ' in field slot (1, 11), "ALNDS2   " is row 2 of slot (1, 91), and "ALND07
+                        ' in field slot (1, 91), "ALNDS2   " is row 2 of slot (1, 11), and "ALND07
                         ' " is row 7 of slot (1, 32). Level segments are stored 1-based, hence the
                         ' - 1.
-                        temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
-                    ElseIf temp_type = "S" Then
                         temp_cat = Me.nl_name(Me.nf_level_seg(1, 91) - 1, Mid(current_code, 6, 1))
+                    ElseIf temp_type = "S" Then
+                        temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
                     Else
                         temp_cat = Me.nl_name(Me.nf_level_seg(1, 32) - 1, Mid(current_code, 5, 2))
                     End If
@@ -1751,9 +1753,9 @@ write_data:
         Try
             Do
 
-                ' The summary begins at index 2.
+                ' The summary begins at index 0.
                 If data_sub = 0 Then
-                    data_sub = 2
+                    data_sub = 0
                     current_code = Mid(data_collection(data_sub), 1, 9)
                     tot_current_count = 0
                     tot_current_qty = 0
@@ -1804,9 +1806,9 @@ write_data:
                             If Mid(current_code, 1, 4) = "ALND" Then
                                 Dim temp_type As String = Mid(current_code, 5, 1)
                                 If temp_type = "L" Then
-                                    temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
-                                ElseIf temp_type = "S" Then
                                     temp_cat = Me.nl_name(Me.nf_level_seg(1, 91) - 1, Mid(current_code, 6, 1))
+                                ElseIf temp_type = "S" Then
+                                    temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
                                 Else
                                     temp_cat = Me.nl_name(Me.nf_level_seg(1, 32) - 1, Mid(current_code, 5, 2))
                                 End If
@@ -1838,9 +1840,9 @@ write_data:
                             If Mid(current_code, 1, 4) = "ALND" Then
                                 Dim temp_type As String = Mid(current_code, 5, 1)
                                 If temp_type = "L" Then
-                                    temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
-                                ElseIf temp_type = "S" Then
                                     temp_cat = Me.nl_name(Me.nf_level_seg(1, 91) - 1, Mid(current_code, 6, 1))
+                                ElseIf temp_type = "S" Then
+                                    temp_cat = Me.nl_name(Me.nf_level_seg(1, 11) - 1, Mid(current_code, 6, 1))
                                 Else
                                     temp_cat = Me.nl_name(Me.nf_level_seg(1, 32) - 1, Mid(current_code, 5, 2))
                                 End If
