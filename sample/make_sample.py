@@ -70,7 +70,7 @@ CARDS = [
          *run(73, nums('VECTOR_', 1, 15), T, 20), *run(88, nums('ADDITION_', 1, 15), T, 20),
          *run(103, nums('AREA_', 0, 34), S), (138, 'TOTAL_LIVING_AREA', S), (178, 'TRUE_GFA', F, 4, DEC),
          (179, 'TRUE_TLA', F, 4, DEC), (187, 'PPN_2', L), (188, 'SERIES_CARD', S), *run(198, nums('AREA_', 35, 37), S)),
-    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), F, 4, DEC),
+    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), S),
          *run(86, nums('OBY_VALUE_', 1, 7), L, 4, MONEY), (93, 'PPN_2', L), (94, 'SERIES_CARD', S)),
     card('CBLD', (1, 'KEY', 0, 6), (2, 'OCCUPANCY', C, 1, NUM, 'OCCUPANCY'), (3, 'YEAR_BUILT', S),
          (4, 'GRADE', C, 1, NUM, 'GRADE'), (5, 'USE_CODE', T, 3), (6, 'STORIES', F, 4, DEC), (7, 'GROSS_AREA', L),
@@ -257,7 +257,7 @@ def cards():
                                       GROUND_FLOOR_AREA=1120.0, RES_VALUE=bv - 12000, VECTOR_1=HOUSE[0], VECTOR_2=HOUSE[1],
                                       ADDITION_1='  10    ', ADDITION_2='  31    ', AREA_0=1120, AREA_1=192,
                                       TOTAL_LIVING_AREA=1120))
-                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1.0, OBY_VALUE_1=12000))
+                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1, OBY_VALUE_1=12000))
             else:
                 recs[5].append(record(5, ppn, s, OCCUPANCY=[4, 3, 5][ppn % 3], YEAR_BUILT=1970 + ppn + s, GRADE=4,
                                       USE_CODE=['300', '310', '320'][ppn % 3], STORIES=1.0, GROSS_AREA=4800,
