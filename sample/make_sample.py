@@ -57,7 +57,10 @@ CARDS = [
          (22, 'MAX_LAND_CARD', S), (23, 'MAX_RES_CARD', S), (24, 'MAX_OBY_CARD', S), (25, 'MAX_CBLD_CARD', S),
          (26, 'MAP_LOT', T, 20), (27, 'LAST_UPDATE', D, 8, DATE), (28, 'MAP_ROUTE', T, 10), (29, 'STATE_CLASS', T, 4),
          (30, 'MAX_COBY_CARD', S), (31, 'MARKET_VALUE', L, 4, MONEY), (32, 'MRA_VALUE', L, 4, MONEY),
-         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', L), (39, 'RES_AREAS', B), (117, 'LCI', T, 1)),
+         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', T, 4), (39, 'RES_AREAS', B),
+         *run(104, ['CURRENT_LAND', 'CURRENT_BLDG', 'CURRENT_TOTAL', 'COST_LAND'], D, 8, MONEY), (117, 'LCI', T, 1),
+         *run(123, ['MRA_ESTIMATE', 'WEIGHTED_EST', 'MARKET_ESTIMATE'], D, 8, MONEY), (155, 'ACRES', F, 4, DEC),
+         *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY)),
     card('LAND', (1, 'KEY', 0, 6), (2, 'LAND_TYPE', C, 1, NUM, 'LAND CODE'), (3, 'FRONTAGE', S), (4, 'DEPTH', S),
          (5, 'ACRES', F, 4, DEC), (6, 'UNIT_PRICE', F, 4, DEC), (7, 'LAND_VALUE', L, 4, MONEY),
          *run(33, nums('LAND_CODE_', 1, 6), C, 1, NUM, 'LAND CODE'), *run(69, nums('LAND_VALUE_', 1, 6), L, 4, MONEY),
@@ -82,17 +85,17 @@ CARDS = [
     card('SALE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'SALE_DATE', D, 8, DATE),
          (5, 'SALE_PRICE', L, 4, MONEY), (6, 'SALE_TYPE', C, 1, NUM, 'SALE TYPE'), (7, 'GRANTOR', T, 30),
          (8, 'GRANTEE', T, 30), (9, 'DEED_BOOK_PAGE', T, 12), (10, 'PRIOR_SALE_DATE', D, 8, DATE),
-         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY)),
+         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY), (12, 'SALE_AMOUNT', D, 8, MONEY)),
     card('NOTE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'NOTE_1', T, 60), (5, 'NOTE_2', T, 60)),
-    card('VALU', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'COST_VALUE', L, 4, MONEY),
-         (5, 'MRKT_VAL', L, 4, MONEY), (6, 'MRA_VAL', L, 4, MONEY), (7, 'WEIGHTED_ESTIMATE', L, 4, MONEY),
-         *run(8, nums('COMP_PARCEL_ID_', 1, 5), T, 30), *run(13, nums('COMP_LOCATION_', 1, 5), T, 30),
-         *run(18, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE), *run(23, nums('COMP_SALE_PRICE_', 1, 5), L, 4, MONEY),
-         *run(28, nums('COMP_TLA_', 1, 5), S), *run(33, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'),
-         *run(38, nums('COMP_GRADE_', 1, 5), C, 1, NUM, 'GRADE'), *run(43, nums('COMP_YEAR_BUILT_', 1, 5), S),
-         *run(48, nums('COMP_BEDROOMS_', 1, 5), B), *run(53, nums('COMP_FULL_BATHS_', 1, 5), B),
-         *run(58, nums('COMP_HALF_BATHS_', 1, 5), B), *run(63, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
-         *run(68, nums('COMP_ADJ_SP_', 1, 5), L, 4, MONEY)),
+    card('VALU', (1, 'KEY', 0, 6), *run(2, nums('COMP_PARCEL_ID_', 1, 5), T, 30),
+         *run(7, nums('COMP_LOCATION_', 1, 5), T, 30), *run(12, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE),
+         *run(17, nums('COMP_ADJ_SP_', 1, 5), D, 8, MONEY), *run(22, nums('COMP_TLA_', 1, 5), F, 4, DEC),
+         *run(27, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'), *run(32, nums('COMP_GRADE_', 1, 5), T, 15),
+         *run(37, nums('COMP_YEAR_BUILT_', 1, 5), S), *run(42, nums('COMP_BEDROOMS_', 1, 5), B),
+         *run(47, nums('COMP_FULL_BATHS_', 1, 5), B), *run(52, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
+         (57, 'COST_VALUE', L, 4, MONEY), (58, 'MRKT_VAL', L, 4, MONEY), (59, 'MRA_VAL', L, 4, MONEY),
+         (60, 'WEIGHTED_ESTIMATE', L, 4, MONEY), *run(105, nums('COMP_HALF_BATHS_', 1, 5), B), (110, 'PPN_2', L),
+         (111, 'SERIES_CARD', S)),
 ]
 KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attributes (1 duplicates, 2 modifiable)
 
@@ -170,7 +173,7 @@ def selection():
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
     for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
-                         ('U203NX', 46), ('U232NX', 46), ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
+                         ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
 
@@ -243,7 +246,8 @@ def cards():
                               MAX_RES_CARD=nser if res else 0, MAX_OBY_CARD=nser if res else 0,
                               MAX_CBLD_CARD=0 if res else nser, MAX_COBY_CARD=0 if res else nser,
                               MAP_LOT=pid.replace('-', '-00-'), LAST_UPDATE='2024-07-01', MAP_ROUTE='R%s' % pid[:2],
-                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci))
+                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci, CURRENT_LAND=float(land),
+                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres))
         for s in range(1, nser + 1):
             share = land // nser
             recs[2].append(record(2, ppn, s, LAND_TYPE=1 if res else 3, FRONTAGE=80, DEPTH=int(acres * 43560 / 80 / nser),
@@ -265,13 +269,74 @@ def cards():
                 recs[6].append(record(6, ppn, s, COBY_CODE_1='PV', COBY_VALUE_1=30000, AREA_CODE_1='10', AREA_CODE_2='CN',
                                       AREA_TEXT_1='MAIN FLOOR', AREA_TEXT_2='CANOPY', VECTOR_1=SHOP[0],
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
-        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_TYPE=1 if price else 0,
+        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
                               DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
         recs[9].append(record(9, ppn, 1, COST_VALUE=land + bldg, MRKT_VAL=price or land + bldg))
     for c in range(1, 10):
         cardfile(c, recs[c])
+
+
+def valuation():
+    """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
+    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    and a print line per parcel."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
+    lines = ['! LAND VALUE = TOTAL ACRES X THE RATE OF THE LAND USE (TABLE 001)', '( 001', 'L 010', 'g 090',
+             't 001 003 1013 a1 a1 010', 'A 002 1015 * 003', 'A 1016 002 + a0', 'P 1002 12 256', 'P 1016 00 002',
+             'P 1002 00 258 >S01', 'T 010', 'L 090', 'Q']
+    write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
+    head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
+    head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202N001.USR', head)
+    write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
+
+
+def market():
+    """Market extract format 001 (U232NX70.USR, U232N001; Net232 writes its extract of the selected parcels to
+    DATA\\mdsada.dat, which Net243 hands to masp76): parcel ID as text 1-30, then the numbers sale price, sale date,
+    total acres, total value and total living area."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U232NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('MARKET VALUATION', 40) + date2)
+    recs = [(1, 2, 'PARCEL_ID', b'T', 0, 30, 1), (7, 5, 'SALE_PRICE', b'N', 1, 4, 1), (7, 4, 'SALE_DATE', b'N', 1, 4, 2),
+            (1, 15, 'TOTAL_ACRES', b'N', 1, 4, 3), (1, 18, 'TOTAL_VALUE', b'N', 1, 4, 4), (3, 138, 'TOTAL_LIVING_AREA', b'N', 1, 4, 5)]
+    write('U232N001', pad(SIG.replace(b'70', b'76'), 32) + b''.join(bytes([c, i]) + pad(n, 20) + t + bytes([f]) +
+                                                               struct.pack('<hh', sz, ps) + bytes(4) for c, i, n, t, f, sz, ps in recs))
+
+
+def comparables():
+    """Comparable sales table 001 (U241NX70.USR, U241N001.USR: 48-byte records, Net241's editor layout): header,
+    run parameters in record 4 (parcel id 1/2, sale price 7/5, MRA 1/32, neighbourhood 1/12; screen format 1,
+    4 comparables, distance 999, lambda 2), lines 1-3 YEAR_BUILT, GROUND_FLOOR_AREA, TOTAL_ACRES and a remark line 4
+    (records 5-17, field by field), the remark in record 18. Generate makes its sales set U241N001.DAT/.NDX."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U241NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Residential comparables', 40) + date2)
+    recs = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' '), bytes(48), bytes(48)]
+    recs.append(pad(bytes([1, 7, 1, 1, 0, 0, 2, 5, 32, 12, 0, 0, 0, 4]) + struct.pack('<h', 999) + bytes(7) + b'  2', 48))
+    lines = [(3, 3, 1.0, 0.0, 1, 1, 0), (3, 64, 2.5, 35.0, 1, 1, 1), (1, 15, 1.0, 0.0, 0, 1, 0), (254, 18, 0.0, 0.0, 0, 0, 0)]
+    field = lambda k: pad(bytes(l[k] for l in lines), 48)
+    singles = lambda k: [pad(b''.join(struct.pack('<f', l[k]) for l in lines), 48)] + [bytes(48)] * 3
+    recs += [field(0), field(1)] + singles(2) + singles(3) + [field(4), field(5), field(6)]
+    recs.append(pad('Residential sales 2020-2024', 48, b' '))
+    write('U241N001.USR', b''.join(recs))
+
+
+def salesratio():
+    """Sales ratio table 001 (U471NX70.USR, U471N001, U471T001: Net471's layouts as its editors write them): the
+    lines parcel id, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT and the sales ratio column (card 51),
+    broken on NEIGHBORHOOD at 1, 2, 3. Run opens the runtime Net472 on it."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U471NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Sales ratios by neighborhood', 40, b' ') + date2)
+    lines = [(1, 2, 'PARCEL ID', 'LEFT JUSTIFIED', 20), (1, 106, 'ASSESSED VALUE', '###,###,##0', 11),
+             (7, 12, 'SALE PRICE', '###,###,##0', 11), (51, 1, 'SALES RATIO', '####.##', 7)]
+    recs, pos = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' ')], 1
+    for c, i, n, f, sz in lines:
+        recs.append(bytes([c, i]) + pad(n, 20, b' ') + pad(f, 21, b' ') + struct.pack('<hh', sz, pos) + bytes(1))
+        pos += sz + 1
+    write('U471N001', b''.join(recs))
+    write('U471T001', b'01012' + b''.join(pad(v, 30, b' ') for v in '123') + bytes(8 * 30) + pad('NO', 30, b' '))
 
 
 if __name__ == '__main__':
@@ -286,3 +351,7 @@ if __name__ == '__main__':
     selection()
     indexes()
     cards()
+    valuation()
+    market()
+    comparables()
+    salesratio()
