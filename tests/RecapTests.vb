@@ -41,6 +41,11 @@ Public Class RecapTests
                 f.BeginInvoke(act, f)
                 Return
             End If
+            If TypeOf f Is UniversPreview AndAlso CType(f, UniversPreview).PageCount > 0 Then
+                pages.Add(CType(f, UniversPreview).PageCount)
+                f.Close()
+                Return
+            End If
             If TypeOf f Is Forms.PrintPreviewDialog Then
                 Dim made As Array = GetType(Forms.PrintPreviewControl).GetField("page_infos", Hidden).GetValue(CType(f, Forms.PrintPreviewDialog).PrintPreviewControl)
                 If made IsNot Nothing Then
