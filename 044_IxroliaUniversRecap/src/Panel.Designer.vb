@@ -27,7 +27,7 @@ Partial Class Panel
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
         Me.PrintDocument2 = New System.Drawing.Printing.PrintDocument
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
-        Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
+        Me.PrintPreviewDialog1 = New UniversPreview
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.lbl_max_records = New System.Windows.Forms.Label
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
@@ -172,7 +172,7 @@ Partial Class Panel
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
-    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents PrintPreviewDialog1 As UniversPreview
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents lbl_max_records As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
