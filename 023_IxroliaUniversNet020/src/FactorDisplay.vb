@@ -114,7 +114,7 @@ Public Class FactorDisplay
                 ct = Space(14)
                 For j = pos To pos + i - 1
                     FileGet(2, ct, j, True)
-                    cats.DataGridView1.Rows.Add(New String() {n.ToString(), Mid(ct, 3), Convert_String_to_Integer(Mid(ct, 1, 2)).ToString})
+                    cats.DataGridView1.Rows.Add(New String() {n.ToString(), Mid(ct, 3), Routines.Convert_String_to_Integer(Mid(ct, 1, 2)).ToString})
                     n = n + 1
                 Next
             End If

@@ -8,36 +8,36 @@ Partial Public Class Form1
 
     Dim do_i_print_this_page As Boolean = True
 
-    Dim u011_file_id As String  'UV SYSPARM record's file id (for automatic re-opening)
-    Dim data_path As String
+    Friend u011_file_id As String  'UV SYSPARM record's file id (for automatic re-opening)
+    Friend data_path As String
     Dim WindowMinimized As Boolean = False
 
-    Dim nf_pathfile As String
-    Dim nr_pathfile As String
-    Dim nc_pathfile As String
-    Dim na_pathfile As String
-    Dim nv_pathfile As String
-    Dim nl_pathfile As String
+    Friend nf_pathfile As String
+    Friend nr_pathfile As String
+    Friend nc_pathfile As String
+    Friend na_pathfile As String
+    Friend nv_pathfile As String
+    Friend nl_pathfile As String
 
     Dim what_page_am_i_on As Int32 = 1
 
-    Dim nf_factor(8, 255) As Short
-    Dim nf_name(8, 255) As String
-    Dim nf_format(8, 255) As Byte
-    Dim nf_size(8, 255) As Byte
-    Dim nf_position(8, 255) As Short
-    Dim nf_level_seg(8, 255) As Short
-    Dim nf_cat_levels(8, 255) As Byte
-    Dim nf_type(8, 255) As Byte
-    Dim nf_dept_sec(8, 255) As Byte
-    Dim nf_r_w_sec(8, 255) As Byte
-    Dim nf_reserve(8, 255) As Byte
+    Friend nf_factor(8, 255) As Short
+    Friend nf_name(8, 255) As String
+    Friend nf_format(8, 255) As Byte
+    Friend nf_size(8, 255) As Byte
+    Friend nf_position(8, 255) As Short
+    Friend nf_level_seg(8, 255) As Short
+    Friend nf_cat_levels(8, 255) As Byte
+    Friend nf_type(8, 255) As Byte
+    Friend nf_dept_sec(8, 255) As Byte
+    Friend nf_r_w_sec(8, 255) As Byte
+    Friend nf_reserve(8, 255) As Byte
 
-    Dim nr_max_formats As Short
-    Dim nr_format(256) As String
+    Friend nr_max_formats As Short
+    Friend nr_format(256) As String
 
-    Dim nl_value(98, 98) As Short           ' field values
-    Dim nl_name(98, 98) As String           ' name of each field value
+    Friend nl_value(98, 98) As Short           ' field values
+    Friend nl_name(98, 98) As String           ' name of each field value
 
     Public nc_key_items(7) As Byte                  'table A pointers for indexes
     Public nc_key_length(7) As Byte                 'length of each index key(no dupes)
@@ -51,11 +51,11 @@ Partial Public Class Form1
     Public nc_nr_of_unused_bytes(8) As Short
     Public nc_card_name(8) As String
 
-    Dim ppn_2(8) As Byte                'record file key does not contain card num
-    Dim series_card(8) As Byte          'this card uses Sequence # from Series Card
-    Dim sequence_number(8) As Byte      'is part of the PPN key of this card
+    Friend ppn_2(8) As Byte                'record file key does not contain card num
+    Friend series_card(8) As Byte          'this card uses Sequence # from Series Card
+    Friend sequence_number(8) As Byte      'is part of the PPN key of this card
 
-    Dim nc_reserved As String           'from record A for alignment of nc_rcd_length
+    Friend nc_reserved As String           'from record A for alignment of nc_rcd_length
 
     Public Sub New(ByVal uv As Routines, ByVal menu As MainMenu)
 

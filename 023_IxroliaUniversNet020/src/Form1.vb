@@ -80,7 +80,7 @@ Partial Public Class Form1
     ''' WithEvents means that assigning a new menu object moves any Handles-bound event handlers
     ''' from the old instance to the new one.
     ''' </summary>
-    Friend WithEvents UniversMenu As MainMenu_Net.MainMenu
+    Friend WithEvents UniversMenu As MainMenu
 
     ''' <summary>
     ''' These class-level counters keep their values between calls, unlike locals, and start at 0.

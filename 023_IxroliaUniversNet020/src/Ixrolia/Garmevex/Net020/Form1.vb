@@ -3,23 +3,8 @@ Imports GarmevexRtns.Routines
 Imports System.Math
 Imports System.Data.SqlClient
 Imports GarmevexRtns.AFunctions
-Namespace Global.Ixrolia.Garmevex.Net020
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
-
-    Public rtn As Routines
-    Friend nr_format() As String
-
-    Private printFont As Font
-
-    Private print_page_count As Integer
-
-    Private line As String
-    Private what_page_am_i_on
-
-    Private do_i_print_this_page As Boolean
-
-    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
 
     Public Sub Print_Formats(ByRef sender As System.Object, ByRef e As System.Object)
         Dim linecnt As Integer
@@ -178,4 +163,3 @@ Partial Public Class Form1
         End Try
     End Sub
 End Class
-End Namespace
