@@ -159,9 +159,9 @@ Partial Public Class Form1
 
             FileGet(1, nc_total_card_types_created)
 
-            ' This reads 7 bytes, so the header totals 16+8+8+8+2+7 = 49 bytes and card rows start
-            ' at byte 50.
-            nc_reserved = Space(14 / 2)
+            ' This reads 6 bytes, so the header totals 16+8+8+8+2+6 = 48 bytes and card rows start
+            ' at byte 49.
+            nc_reserved = Space(6)
             FileGet(1, nc_reserved)
 
             ' Each card row is 16 bytes (2+1+3+3+1+2+4), and 9 rows are read.
