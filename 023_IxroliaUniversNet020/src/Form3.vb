@@ -220,14 +220,14 @@ Public Class Form3
             Next j
             FileClose(1)
 
-            If File.Exists(main_form.data_path + "cat\format.dat") Then
-                File.Delete(main_form.data_path + "cat\format.dat")
+            If File.Exists(main_form.data_path + "CAT\format.dat") Then
+                File.Delete(main_form.data_path + "CAT\format.dat")
             End If
-            If File.Exists(main_form.data_path + "cat\format.txt") Then
-                File.Delete(main_form.data_path + "cat\format.txt")
+            If File.Exists(main_form.data_path + "CAT\format.txt") Then
+                File.Delete(main_form.data_path + "CAT\format.txt")
             End If
 
-            sw = New StreamWriter(main_form.data_path + "cat\format.dat")
+            sw = New StreamWriter(main_form.data_path + "CAT\format.dat")
             For j = 1 To i
                 If main_form.nr_format(j) = Nothing Then
                     sw.WriteLine(Space(32))
@@ -238,7 +238,7 @@ Public Class Form3
             Next j
             sw.Close()
 
-            sw = New StreamWriter(main_form.data_path + "cat\format.txt")
+            sw = New StreamWriter(main_form.data_path + "CAT\format.txt")
             For j = 1 To i
                 If main_form.nr_format(j) = Nothing Then
                     sw.WriteLine(Space(32))

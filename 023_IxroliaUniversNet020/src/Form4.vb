@@ -411,6 +411,7 @@ Public Class Form4
         Label9.Visible = True
 
         Button_Insert_Level.Visible = True
+        Button_Delete_Level.Visible = True
         Button_Repeat_Level.Visible = True
         Button_Repeat_Level.Enabled = False
         Button_Done_Level.Visible = True
@@ -672,7 +673,7 @@ Public Class Form4
             '...the nl_value passed from the array (holding area for NL pointer) 
             '...represents the first unavailable position in NL file or the 
             '...first NOT-YET-USED position in NL file...
-            main_form.u011_pathfile = main_form.data_path + main_form.u011_file_id
+            main_form.u011_pathfile = main_form.u011_file_id
             ' seg still holds the category count here (the first empty index, or 99), written as a
             ' Short at byte 65. This must happen before seg is reused below.
             If File.Exists(main_form.u011_pathfile) Then
@@ -731,7 +732,7 @@ itchy:
 
 
             '...  NOW erase any old (dated or derelict) category files
-            df = New System.IO.DirectoryInfo(main_form.data_path + "cat")
+            df = New System.IO.DirectoryInfo(main_form.data_path + "CAT")
             ' Every file in the cat folder whose name starts with CAT, in any case, is removed, so
             ' listings for categories that no longer exist do not remain. GetFiles throws if the
             ' folder is missing.
@@ -741,7 +742,7 @@ itchy:
             For Each f In fi
                 '... if old cat file, delete it.
                 If Mid(f.Name, 1, 3).ToUpper = "CAT" Then
-                    If File.Exists(main_form.data_path + "cat\" + f.Name) Then File.Delete(main_form.data_path + "cat\" + f.Name)
+                    If File.Exists(main_form.data_path + "CAT\" + f.Name) Then File.Delete(main_form.data_path + "CAT\" + f.Name)
                 End If
             Next f
 
@@ -753,7 +754,7 @@ itchy:
 
                 ' Files are numbered from 1 with three digits: seg 0 writes cat001.dat, seg 11
                 ' writes cat012.dat. There is one line per level, padded to 12.
-                stream_write1 = New StreamWriter(main_form.data_path + "cat\cat" + Format(CInt(seg + 1), "000") + ".dat")
+                stream_write1 = New StreamWriter(main_form.data_path + "CAT\cat" + Format(CInt(seg + 1), "000") + ".dat")
 
                 ' Write to the stream.
                 For x = 0 To 98
@@ -775,7 +776,7 @@ itchy:
                     Exit Sub
                 End If
 
-                stream_write1 = New StreamWriter(main_form.data_path + "cat\cat" + Format(CInt(seg + 1), "000") + ".txt")
+                stream_write1 = New StreamWriter(main_form.data_path + "CAT\cat" + Format(CInt(seg + 1), "000") + ".txt")
 
                 ' Write to the stream.
                 For x = 0 To 98
