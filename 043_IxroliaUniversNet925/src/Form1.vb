@@ -193,9 +193,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        'If User is closing and system lock is used, then UNLOCK
+        'If User is closing and system lock is used by this station, then UNLOCK
         'Otherwise System will remain locked and require "Higher Authority"
-        If LockSystem > 0 Then
+        If LockSystem = NetSta Then
             ' Read-modify-write of the 4-byte block at offset 49. Only the lock byte changes, so
             ' the user count in the first byte is kept.
             FileOpen(3, u011_pathfile, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.Shared)
@@ -1004,7 +1004,7 @@ nxt_pg:
                 If univers_index_line(ul) <> Nothing Then
 
                     line = " " & Mid(univers_index_line(ul), 1, 3) & Space(5) & Mid(univers_index_line(ul), 4, 3) & _
-                                Space(4) & Mid(univers_index_line(ul), 8)
+                                Space(4) & Mid(univers_index_line(ul), 7)
 
                     yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
