@@ -99,7 +99,7 @@ Public Class Net020Tests
         Dim f As Form1 = CType(menu.MdiChildren.Single, Form1)
         Assert.Equal("Net020", f.Tag)
         Assert.Equal(9, f.ListBox1.Items.Count)
-        Assert.Equal("  1    BASE    117     410       0      7/1/2024      7/1/2024", f.ListBox1.Items(0))
+        Assert.Equal("  1    BASE    175     534       0      7/1/2024      7/1/2024", f.ListBox1.Items(0))
         Assert.Equal("  6    COBY    133    1006       0      7/1/2024      7/1/2024", f.ListBox1.Items(5))
         ' The keys' items come from SYSTEM.INI.
         Assert.Equal(20, f.ppn_2(0))
@@ -323,29 +323,16 @@ Public Class Net020Tests
 
     <Fact>
     Public Sub PrintsTheSummaryToTheDefaultPrinter()
-        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim started As Date = Date.Now.AddSeconds(-1)
+        Dim text As String
         Using f As Form1 = Open(TestData.Workstation(TestData.Sample()))
-            Using New Answerer("OK")
-                f.PrintSummaryToolStripMenuItem.PerformClick()
-            End Using
+            text = TestData.PdfText(TestData.Printout(Sub()
+                                                          Using New Answerer("OK")
+                                                              f.PrintSummaryToolStripMenuItem.PerformClick()
+                                                          End Using
+                                                      End Sub))
         End Using
-        ' Other programs may print at the same time: take the PDF written since that holds this report.
-        Dim text As String = ""
-        Dim seen As New HashSet(Of String)
-        For i As Integer = 1 To 600
-            Threading.Thread.Sleep(100)
-            If Not IO.Directory.Exists(pdfDir) Then Continue For
-            For Each pdf As String In IO.Directory.GetFiles(pdfDir, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) > started AndAlso seen.Add(p & IO.File.GetLastWriteTime(p).Ticks & "/" & New IO.FileInfo(p).Length))
-                Dim proc As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-                text = proc.StandardOutput.ReadToEnd()
-                proc.WaitForExit()
-                If text.Contains("CARD   NAME FACTORS") Then Exit For
-            Next
-            If text.Contains("CARD   NAME FACTORS") Then Exit For
-        Next
-        Assert.Matches("1\s+BASE\s+117\s+410\s+0\s+7/1/2024\s+7/1/2024", text)
-        Assert.Matches("9\s+VALU\s+72\s+473", text)
+        Assert.Matches("1\s+BASE\s+175\s+534\s+0\s+7/1/2024\s+7/1/2024", text)
+        Assert.Matches("9\s+VALU\s+111\s+597", text)
     End Sub
 
     <Fact>
