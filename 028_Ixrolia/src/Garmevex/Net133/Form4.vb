@@ -1,4 +1,4 @@
-Namespace Garmevex.Net133
+Namespace Univers.Net133
 ''' <summary>
 ''' Dialog for the report-generator defaults held in one fixed-layout index record. The record is
 ''' read once on load into the ud_opt_ fields, edited through those fields, and written back whole
@@ -368,7 +368,7 @@ Public Class Form4
     ''' position for position.
     ''' </summary>
     Sub Update_UD_Opt_Items_To_Table()
-        Dim working_value As String = main_form.tblIdx.get_indexRec(main_form.ul)
+        Dim working_value As String = main_form.tblIdx.indexRec(main_form.ul)
 
         Mid(working_value, 44, 1) = Chr(ud_opt_page_in_corner)
         Mid(working_value, 47, 1) = Chr(ud_opt_cpi)
@@ -391,7 +391,7 @@ Public Class Form4
         Mid(working_value, 70, 1) = Chr(ud_opt_addition_item)
         Mid(working_value, 71, 1) = Chr(ud_opt_addition_lines)
 
-        main_form.tblIdx.set_indexRec(main_form.ul, working_value)
+        main_form.tblIdx.indexRec(main_form.ul) = working_value
 
     End Sub
 
@@ -400,23 +400,23 @@ Public Class Form4
     ''' reads as 12. Positions 45 and 46 are not used by this form.
     ''' </summary>
     Sub Update_UD_Opt_Items_From_Table()
-        ud_opt_page_in_corner = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 44, 1))       'For the Report Generator.
-        ud_opt_cpi = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 47, 1))
-        ud_opt_lpi = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 48, 1))
-        ud_opt_ipp = WipeOut(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 49, 4))
-        ud_opt_rpp = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 53, 1))
-        ud_opt_print_landscape = Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 54, 1)           'Y or N or 1 or 2, Landscape or Paper sz
-        ud_opt_date_in_corner = Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 55, 1)            'Y or N 
-        ud_opt_print_duplex = Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 56, 1)              'L or S or N for Duplex (Long or Short binding)
-        ud_opt_sketch_card = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 57, 1))          'Default Sketch card.
-        ud_opt_sketch_item = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 58, 1))          'Default Sketch item.
-        ud_opt_sketch_lines = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 59, 1))         'Default Sketch lines.
-        ud_opt_sketch_width = WipeOut(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 60, 4))
-        ud_opt_sketch_height = WipeOut(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 64, 4))
-        ud_opt_display_sketch_errors = Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 68, 1)
-        ud_opt_addition_card = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 69, 1))        'Default Addition card.
-        ud_opt_addition_item = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 70, 1))        'Default Addition item.
-        ud_opt_addition_lines = Asc(Mid$(main_form.tblIdx.get_indexRec(main_form.ul), 71, 1))       'Default Addition lines.
+        ud_opt_page_in_corner = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 44, 1))       'For the Report Generator.
+        ud_opt_cpi = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 47, 1))
+        ud_opt_lpi = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 48, 1))
+        ud_opt_ipp = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 49, 4))
+        ud_opt_rpp = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 53, 1))
+        ud_opt_print_landscape = Mid$(main_form.tblIdx.indexRec(main_form.ul), 54, 1)           'Y or N or 1 or 2, Landscape or Paper sz
+        ud_opt_date_in_corner = Mid$(main_form.tblIdx.indexRec(main_form.ul), 55, 1)            'Y or N 
+        ud_opt_print_duplex = Mid$(main_form.tblIdx.indexRec(main_form.ul), 56, 1)              'L or S or N for Duplex (Long or Short binding)
+        ud_opt_sketch_card = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 57, 1))          'Default Sketch card.
+        ud_opt_sketch_item = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 58, 1))          'Default Sketch item.
+        ud_opt_sketch_lines = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 59, 1))         'Default Sketch lines.
+        ud_opt_sketch_width = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 60, 4))
+        ud_opt_sketch_height = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 64, 4))
+        ud_opt_display_sketch_errors = Mid$(main_form.tblIdx.indexRec(main_form.ul), 68, 1)
+        ud_opt_addition_card = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 69, 1))        'Default Addition card.
+        ud_opt_addition_item = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 70, 1))        'Default Addition item.
+        ud_opt_addition_lines = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 71, 1))       'Default Addition lines.
     End Sub
 
     Public Sub chk_for_unchecked_fields()

@@ -1,4 +1,4 @@
-Namespace Garmevex.Net133
+Namespace Univers.Net133
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormF
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Namespace Garmevex.Net133
+Namespace Univers.Net133
 ''' <summary>
 ''' Edits one ud_data entry of Form2, reading and writing that form's fields directly.
 ''' </summary>

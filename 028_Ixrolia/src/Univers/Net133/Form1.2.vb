@@ -7,8 +7,8 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     'Workspace Items
-    Dim rtn As Routines                     '1. Load In Routines
-    Dim sel As Selfil
+    Friend rtn As Routines                     '1. Load In Routines
+    Friend sel As Selfil
     Dim file_data_path As String            '2. Universe File Path 
     Public ReadOnly Property Filename() As String
         Get
@@ -21,7 +21,7 @@ Partial Public Class Form1
             ' The current directory is read only on first use. Later changes to it do not alter
             ' the value returned.
             If defaultPath Is Nothing Then
-                defaultPath = My.Computer.FileSystem.CurrentDirectory
+                defaultPath = Global.Ixrolia.My.Computer.FileSystem.CurrentDirectory
             End If
             Return defaultPath
         End Get
@@ -32,7 +32,7 @@ Partial Public Class Form1
 
 
     '3. Table Index
-    Dim lsn As Integer
+    Friend lsn As Integer
 
 #Region " Initialize Form  "
 
@@ -237,7 +237,7 @@ Partial Public Class Form1
 
                 ' The window title adds characters 5 to 43 of that report's index record to the
                 ' report number.
-                runForm.Text = runForm.Text + " - " + ultext + " " + Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 39))
+                runForm.Text = runForm.Text + " - " + ultext + " " + Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 39))
                 runForm.Tag = runchoice
                 runForm.Show()
             Else

@@ -32,9 +32,9 @@ Partial Public Class Form1
                 editorForm = New Form2(Me, dirty)
                 ' Index record positions 79-80 hold the data record count and 81-82 the
                 ' calculation record count; 5-43 hold the description.
-                univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 79, 2))
-                univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 81, 2))
-                editorForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 39))
+                univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 79, 2))
+                univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 81, 2))
+                editorForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 39))
                 Me.AddOwnedForm(editorForm) '  Add Form2 as an owned form of this form
                 editorForm.Show()
             Else
@@ -136,9 +136,9 @@ Partial Public Class Form1
             ultext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             ul = CInt(ultext)
             calcsForm = New Form3(Me)
-            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ultext), 79, 2))
-            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ultext), 81, 2))
-            calcsForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.get_indexRec(ultext), 5, 39))
+            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ultext), 79, 2))
+            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ultext), 81, 2))
+            calcsForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.indexRec(ultext), 5, 39))
             Me.AddOwnedForm(calcsForm)
             calcsForm.Show()
         Else
@@ -152,7 +152,7 @@ Partial Public Class Form1
         ul = CInt(ultext)
         If formNotOpen("Form4") Then
             optionsForm = New Form4(Me)
-            optionsForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.get_indexRec(ul), 5, 39))
+            optionsForm.Label2.Text = "Table : " + ultext + "   " + Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 39))
             Me.AddOwnedForm(optionsForm)
             optionsForm.Show()
         Else
@@ -192,7 +192,7 @@ Partial Public Class Form1
         Me.Populate_List_Box()
         ' The selection must point at the new entry before showEditor at the end, because
         ' showEditor takes the entry number from the selected list item.
-        ListBox1.SelectedIndex = tblIdx.get_ptr(ultext)
+        ListBox1.SelectedIndex = tblIdx.ptr(ultext)
         'Set up Edit form fields but do not show it; write the first record
         'with the "Report Generator" text so the new table file exists.
 
@@ -250,7 +250,7 @@ Partial Public Class Form1
             tblIdx.addEntry(ultext, descr)
             Me.Populate_List_Box()
             'Select New Item In Sorted Table
-            ListBox1.SelectedIndex = tblIdx.get_ptr(ultext)
+            ListBox1.SelectedIndex = tblIdx.ptr(ultext)
             'Copy disk file
             input_fname = "U133N" + ul_text
             output_fname = data_path + input_fname
@@ -272,7 +272,7 @@ Partial Public Class Form1
             ultext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             ul = CInt(ultext)
             return_ul = ListBox1.SelectedIndex
-            old_descrip = RTrim(Routines.WipeOut(Mid(tblIdx.get_indexRec(ultext), 5, 39)))
+            old_descrip = RTrim(Routines.WipeOut(Mid(tblIdx.indexRec(ultext), 5, 39)))
             new_descrip = InputBox("Enter a new description for Report number " + CStr(ul), _
                                     "Rename Report Specification", old_descrip)
             ' InputBox returns an empty string on Cancel, so an empty entry is also treated as no
@@ -340,8 +340,8 @@ Partial Public Class Form1
                 editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
             End If
             ul = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
-            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 79, 2))
-            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 81, 2))
+            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 79, 2))
+            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 81, 2))
             editorForm.univers_data_file_id = "U133N" + Format(ul, "000")
             editorForm.univers_data_pathfile = data_path + editorForm.univers_data_file_id
             editorForm.Load_Table()
@@ -358,7 +358,7 @@ Partial Public Class Form1
             FileOpen(1, univers_external_pathfile, OpenMode.Binary, OpenAccess.Write)
             FilePut(1, Chr(0))
             FilePut(1, Format(ul, "000"))
-            FilePut(1, Mid(tblIdx.get_indexRec(ul), 5))
+            FilePut(1, Mid(tblIdx.indexRec(ul), 5))
             FilePut(1, editorForm.univers_data_first_buffer)
             'Fill all other records
             Do While doing_export <= 999
@@ -448,15 +448,15 @@ Partial Public Class Form1
                 ' with the description.
                 tblIdx.addEntry(idx, Mid(bypass_buffer, 1, 40))
             End If
-            work_line = tblIdx.get_indexRec(idx)
+            work_line = tblIdx.indexRec(idx)
             ' The Mid statement overwrites from position 5 on with the imported header, keeping
             ' the first four characters of the local index record.
             Mid(work_line, 5) = bypass_buffer
-            tblIdx.set_indexRec(idx, work_line)
+            tblIdx.indexRec(idx) = work_line
             ' The counts are read after the overwrite, so they come from the imported header and
             ' bound the two read loops below.
-            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 79, 2))
-            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 81, 2))
+            univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 79, 2))
+            univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 81, 2))
 
             'Initialize Univers table arrays
             editorForm.univers_data_first_buffer = Space(48)
@@ -556,8 +556,8 @@ Partial Public Class Form1
                     printFont = New Font(print_font, 7)
 
                     ul = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
-                    univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 79, 2))
-                    univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.get_indexRec(ul), 81, 2))
+                    univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 79, 2))
+                    univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 81, 2))
                     return_ul = ListBox1.SelectedIndex
                     doing_multi_pages_2 = False
                     editorForm.univers_data_file_id = "U133N" + Format(ul, "000")

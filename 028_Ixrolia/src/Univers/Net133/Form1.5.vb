@@ -129,8 +129,8 @@ Partial Public Class Form1
                                 Case Else : opcode = "Unk"
                             End Select
 
-                            line = "  " & Right("  " & Format(editorForm.udc, "##0"), 3) & _
-                                   "    " & Right("  " & Format(calcsForm.ud_calc_nr, "##0"), 3) & _
+                            line = "  " & Strings.Right("  " & Format(editorForm.udc, "##0"), 3) & _
+                                   "    " & Strings.Right("  " & Format(calcsForm.ud_calc_nr, "##0"), 3) & _
                                    "  " & calcsForm.ud_calc_desc & _
                                    "   " & calcsForm.ud_calc_format & _
                                    " " & entered1 & _

@@ -173,15 +173,15 @@ Public Class FormN
 
             FileOpen(1, value_index_pathfile, OpenMode.Binary)
 
-            FileGet(1, value_index_lock, FilePos:=-1)               ' Read lock byte
-            FileGet(1, value_index_max_tables, FilePos:=-1)         ' Read number of tables
+            FileGet(1, value_index_lock, RecordNumber:=-1)               ' Read lock byte
+            FileGet(1, value_index_max_tables, RecordNumber:=-1)         ' Read number of tables
 
             value_index_first_buffer = Space(75)                    'int 52 + 23
             FileGet(1, value_index_first_buffer, -1, False)             'rest of first rec
 
             Do Until EOF(1) Or table_ct > value_index_max_tables
 
-                FileGet(1, value_index_lock, FilePos:=-1)               ' Read lock byte
+                FileGet(1, value_index_lock, RecordNumber:=-1)               ' Read lock byte
 
                 value_index_nr = Space(3)
                 FileGet(1, value_index_nr, -1, False)
