@@ -153,8 +153,8 @@ Public Class Form4
             ' NumericUpDown raises when the value is outside its range (ipp 1 to 22, rpp 1 to 99),
             ' so a stored 0 ends here and the catch skips every later step, including the card and
             ' item lists.
-            num_ipp.Value = ud_opt_ipp
-            num_rpp.Value = ud_opt_rpp
+            num_ipp.Value = Math.Max(ud_opt_ipp, num_ipp.Minimum)
+            num_rpp.Value = Math.Max(ud_opt_rpp, num_rpp.Minimum)
 
             Select Case ud_opt_print_landscape
                 Case "N"
@@ -403,7 +403,7 @@ Public Class Form4
         ud_opt_page_in_corner = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 44, 1))       'For the Report Generator.
         ud_opt_cpi = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 47, 1))
         ud_opt_lpi = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 48, 1))
-        ud_opt_ipp = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 49, 4))
+        ud_opt_ipp = Val(WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 49, 4)))
         ud_opt_rpp = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 53, 1))
         ud_opt_print_landscape = Mid$(main_form.tblIdx.indexRec(main_form.ul), 54, 1)           'Y or N or 1 or 2, Landscape or Paper sz
         ud_opt_date_in_corner = Mid$(main_form.tblIdx.indexRec(main_form.ul), 55, 1)            'Y or N 
@@ -411,8 +411,8 @@ Public Class Form4
         ud_opt_sketch_card = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 57, 1))          'Default Sketch card.
         ud_opt_sketch_item = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 58, 1))          'Default Sketch item.
         ud_opt_sketch_lines = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 59, 1))         'Default Sketch lines.
-        ud_opt_sketch_width = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 60, 4))
-        ud_opt_sketch_height = WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 64, 4))
+        ud_opt_sketch_width = Val(WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 60, 4)))
+        ud_opt_sketch_height = Val(WipeOut(Mid$(main_form.tblIdx.indexRec(main_form.ul), 64, 4)))
         ud_opt_display_sketch_errors = Mid$(main_form.tblIdx.indexRec(main_form.ul), 68, 1)
         ud_opt_addition_card = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 69, 1))        'Default Addition card.
         ud_opt_addition_item = Asc(Mid$(main_form.tblIdx.indexRec(main_form.ul), 70, 1))        'Default Addition item.

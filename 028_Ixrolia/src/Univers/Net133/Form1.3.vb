@@ -445,8 +445,10 @@ Partial Public Class Form1
                 End If
             Else
                 ' A new entry takes the first 40 characters of the imported header, which begin
-                ' with the description.
+                ' with the description. addEntry adds only under the index lock.
+                tblIdx.lockIndex()
                 tblIdx.addEntry(idx, Mid(bypass_buffer, 1, 40))
+                tblIdx.unlockIndex()
             End If
             work_line = tblIdx.indexRec(idx)
             ' The Mid statement overwrites from position 5 on with the imported header, keeping
