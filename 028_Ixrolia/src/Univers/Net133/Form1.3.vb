@@ -248,6 +248,11 @@ Partial Public Class Form1
             ul_text = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             'Add to table index
             tblIdx.addEntry(ultext, descr)
+            ' The copy keeps the source's options and line/calc counts (44, 47-82; 45-46 is the date).
+            Dim work_line As String = tblIdx.indexRec(ultext)
+            Mid(work_line, 44, 1) = Mid(tblIdx.indexRec(ul_text), 44, 1)
+            Mid(work_line, 47) = Mid(tblIdx.indexRec(ul_text), 47)
+            tblIdx.indexRec(ultext) = work_line
             Me.Populate_List_Box()
             'Select New Item In Sorted Table
             ListBox1.SelectedIndex = tblIdx.ptr(ultext)

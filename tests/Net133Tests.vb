@@ -1,0 +1,299 @@
+Imports System.Windows.Forms
+Imports Ixrolia.Univers.Net133
+
+''' <summary>
+''' Net133 Report Generator: the report list (add, copy, rename, delete), the line editor, the
+''' calculations and the options, export and import, the printouts and the run, on the sample data.
+''' </summary>
+Public Class Net133Tests
+
+    Private Shared Function OpenList(ByVal uv As Routines) As Form1
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+        list.Show()
+        Return list
+    End Function
+
+    Private Shared Function ReportFile(ByVal uv As Routines, ByVal name As String) As String
+        Return IO.File.ReadAllText(uv.z_data_path & name, Text.Encoding.GetEncoding(1252))
+    End Function
+
+    Private Shared Function Owned(Of T As Form)(ByVal list As Form1) As T
+        Return list.OwnedForms.OfType(Of T).Last
+    End Function
+
+    ''' <summary>Adds report num through Form1's own Add, closing the editor it opens.</summary>
+    Private Shared Sub AddReport(ByVal list As Form1, ByVal num As String, ByVal descr As String)
+        list.tblIdx.lockIndex()
+        list.ultext = num
+        list.ul = CInt(num)
+        list.Process_Add_Table(descr)
+        list.tblIdx.unlockIndex()
+        Dim editor As Form2 = Owned(Of Form2)(list)
+        editor.something_changed = False
+        editor.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Runs, on each modal window the job raises, the next action: a text names the button to
+    ''' press ("=text" fills the text box or file name first), a delegate works the window itself.
+    ''' </summary>
+    Private Class Driver
+        Implements IDisposable
+        Private WithEvents timer As New Timer With {.Interval = 50}
+        Private ReadOnly actions As Queue(Of Object)
+        Public ReadOnly Texts As New List(Of String)
+        Sub New(ByVal ParamArray action() As Object)
+            actions = New Queue(Of Object)(action)
+            timer.Start()
+        End Sub
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+            For Each f As Form In Application.OpenForms
+                If Not f.Modal OrElse Not f.Visible OrElse actions.Count = 0 Then Continue For
+                Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
+                Dim action As Object = actions.Dequeue()
+                If TypeOf action Is Action(Of Form) Then CType(action, Action(Of Form))(f) : Exit For
+                Dim answer As String = CStr(action)
+                For Each c As Control In All(f)
+                    If answer.StartsWith("=") AndAlso TypeOf c Is TextBox Then c.Text = answer.Substring(1) : answer = "OK"
+                Next
+                For Each c As Control In All(f)
+                    If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "") = answer Then CType(c, Button).PerformClick() : Exit For
+                Next
+                Exit For
+            Next
+        End Sub
+        Public Shared Function All(ByVal c As Control) As List(Of Control)
+            Dim l As New List(Of Control)
+            For Each child As Control In c.Controls
+                l.Add(child)
+                l.AddRange(All(child))
+            Next
+            Return l
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
+    Private Class PageCounter
+        Inherits Drawing.Printing.PrintController
+        Public Pages As Integer
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Pages += 1
+            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
+        End Function
+    End Class
+
+    ''' <summary>The open-file dialog: types the file name (the middle of its three boxes) and presses Open.</summary>
+    Private Shared Function OpenFile(ByVal path As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim boxes = Driver.All(f).OfType(Of ComboBox).OrderBy(Function(c) c.Top).ToList
+                   boxes(1).Text = path
+                   Driver.All(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>FormC: sets the constant text and presses Done.</summary>
+    Private Shared Function Constant(ByVal text As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim c As FormC = CType(f, FormC)
+                   c.ud_data_constant = text
+                   c.Button_Done.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Report 001 with a second line and one calculation, written through the editor and Form3.</summary>
+    Private Shared Sub TwoLinesAndACalc(ByVal list As Form1)
+        AddReport(list, "001", "Parcel sheet")
+        list.ListBox1.SelectedIndex = 0
+        list.ModifyMenuItem.PerformClick()
+        Dim editor As Form2 = Owned(Of Form2)(list)
+        editor.ListBox1.SelectedIndex = 0
+        Using New Driver(Constant("TOTAL VALUE"))
+            editor.Button_Insert.PerformClick()
+        End Using
+        Using New Driver("OK")
+            editor.Button_Save.PerformClick()
+        End Using
+        editor.Close()
+        list.ListBox1.SelectedIndex = 0
+        list.CalculationsMenuItem.PerformClick()
+        Dim calcs As Form3 = Owned(Of Form3)(list)
+        calcs.Button_Add.PerformClick()
+        calcs.txt_desc.Text = "90 PCT"
+        calcs.txt_card1.Text = "1" : calcs.txt_item1.Text = "18"
+        calcs.cbo_op.SelectedIndex = 2
+        calcs.txt_card2.Text = "C" : calcs.txt_const2.Text = "0.9"
+        calcs.Button_Done.PerformClick()
+        Using New Driver("OK")
+            calcs.Button_Save.PerformClick()
+        End Using
+        calcs.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AddCopyRenameAndDeleteReports()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "004", "Parcel sheet")
+            Assert.Contains("Parcel sheet", list.ListBox1.Items(0).ToString)
+            Dim report As String = ReportFile(uv, "U133N004")
+            Assert.Equal(96, report.Length)
+            Assert.Equal("C" & "Report Generator", Mid(report, 55, 17))
+
+            list.ListBox1.SelectedIndex = 0
+            list.tblIdx.lockIndex()
+            list.ultext = "009"
+            list.ul = 9
+            list.Process_Copy_Table("Copy of it")
+            list.tblIdx.unlockIndex()
+            Owned(Of Form2)(list).Close()
+            Assert.Equal(2, list.ListBox1.Items.Count)
+            Assert.Equal(report, ReportFile(uv, "U133N009"))
+
+            list.ListBox1.SelectedIndex = 1
+            Using New Driver("=New name")
+                list.RenameMenuItem.PerformClick()
+            End Using
+            Assert.Contains("New name", list.ListBox1.Items(1).ToString)
+
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("Yes")
+                list.DeleteMenuItem.PerformClick()
+            End Using
+            Assert.Single(list.ListBox1.Items)
+            Assert.False(IO.File.Exists(uv.z_data_path & "U133N004"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyKeepsTheLineAndCalculationCountsAndTheOptions()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            Dim entry As String = list.tblIdx.indexRec("001")
+            Mid(entry, 47, 1) = Chr(17)
+            list.tblIdx.indexRec("001") = entry
+            list.ListBox1.SelectedIndex = 0
+            list.tblIdx.lockIndex()
+            list.ultext = "009"
+            list.ul = 9
+            list.Process_Copy_Table("Copy of it")
+            list.tblIdx.unlockIndex()
+            Dim editor As Form2 = Owned(Of Form2)(list)
+            Assert.Equal(2, editor.ListBox1.Items.Count)
+            Assert.Equal(1, editor.univers_calc_data_max_tables)
+            editor.Close()
+            Dim copy As String = list.tblIdx.indexRec("009")
+            Assert.Equal(Mid(entry, 44, 1) & Mid(entry, 47), Mid(copy, 44, 1) & Mid(copy, 47))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorCalculationsAndOptionsSaveToTheReportAndItsIndexEntry()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            Dim report As String = ReportFile(uv, "U133N001")
+            Assert.Equal(48 * 4, report.Length)
+            Assert.Equal("C" & "TOTAL VALUE" & Chr(0), Mid(report, 103, 13))
+            Assert.Equal(Chr(1) & LSet("90 PCT", 10), Mid(report, 145, 11))
+            Assert.Equal(Chr(1) & Chr(18) & Chr(3) & "C", Mid(report, 170, 4))
+            Assert.Equal(0.9, Routines.Convert_String_to_Double(Mid(report, 183, 8)))
+            Dim entry As String = list.tblIdx.indexRec("001")
+            Assert.Equal(Chr(2) & Chr(0) & Chr(1) & Chr(0), Mid(entry, 79, 4))
+
+            list.ListBox1.SelectedIndex = 0
+            list.OptionsToolStripMenuItem.PerformClick()
+            Dim options As Form4 = Owned(Of Form4)(list)
+            options.ud_opt_cpi = 12
+            Using New Driver("OK")
+                options.Button_Save.PerformClick()
+            End Using
+            options.Close()
+            Assert.Equal(Chr(12), Mid(list.tblIdx.indexRec("001"), 47, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheExtFileAndImportBringsTheReportBack()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            Dim report As String = ReportFile(uv, "U133N001")
+            Dim entry As String = list.tblIdx.indexRec("001")
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("Yes", "OK")
+                list.ExportMenuItem.PerformClick()
+            End Using
+            Dim ext As String = ReportFile(uv, "U133N001.EXT")
+            Assert.Equal(Chr(0) & "001" & Mid(entry, 5) & report, ext)
+
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("Yes")
+                list.DeleteMenuItem.PerformClick()
+            End Using
+            Using d As New Driver(OpenFile(uv.z_data_path.Replace("\", "/") & "U133N001.EXT"), "OK")
+                list.ImportMenuItem.PerformClick()
+                Assert.EndsWith("Import completed successfully.", d.Texts.Last)
+            End Using
+            Assert.Single(list.ListBox1.Items)
+            Assert.Equal(report, ReportFile(uv, "U133N001"))
+            Assert.Equal(Mid(entry, 2), Mid(list.tblIdx.indexRec("001"), 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheSummaryAndOneReportsDefinition()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            Dim summary As New PageCounter
+            list.PrintDocument1.PrintController = summary
+            list.ListBox1.SelectedIndex = -1
+            Using d As New Driver("Yes", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Equal(2, d.Texts.Count)
+            End Using
+            Assert.Equal(1, summary.Pages)
+
+            Dim definition As New PageCounter
+            list.PrintDocument1.PrintController = definition
+            list.ListBox1.SelectedIndex = 0
+            Using d As New Driver("Yes", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+                Assert.Equal(2, d.Texts.Count)
+            End Using
+            Assert.Equal(3, definition.Pages) ' lines, calculations, options
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunOpensTheRuntimeForTheReportAndMarksTheStation()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "003", "Parcel sheet")
+            list.ListBox1.SelectedIndex = 0
+            list.OptionsToolStripMenuItem.PerformClick()
+            Dim options As Form4 = Owned(Of Form4)(list)
+            options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
+            options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
+            options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
+            Using New Driver("OK")
+                options.Button_Save.PerformClick()
+            End Using
+            options.Close()
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 0
+            list.Button_Run.PerformClick()
+            Dim run As Form = list.OwnedForms.Single(Function(f) CStr(f.Tag) = "Net134003")
+            Assert.IsType(Of Ixrolia.Univers.Net134.ReportRuntime)(run)
+            Assert.Contains("003 Parcel sheet", run.Text)
+            Dim sys As String = IO.File.ReadAllText(uv.SysParName, Text.Encoding.GetEncoding(1252))
+            Assert.Equal("!" & Chr(3) & Chr(0), Mid(sys, (uv.z_lsn * 50 + 50) * 4 + 1, 3))
+            run.Close()
+        End Using
+    End Sub
+End Class
