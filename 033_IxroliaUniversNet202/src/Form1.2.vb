@@ -10,13 +10,13 @@ Partial Public Class Form1
     ' These are module-level variables we always declare for every program.
     ' They should be available to the entire program.
     Public WindowMinimized As Boolean = False
-    Private rtn As Routines
+    Friend rtn As Routines
 
     ' Used for path names.
 
     ' This is the display name of the creating parent (normally menu) program.
     ' It appears on the title bar.
-    Private display_program_name As String = "Value Table"
+    Friend display_program_name As String = "Value Table"
 
     ' This is the array which passes variables to/from called subroutines.run process.
     Private cmdline(1) As Object
@@ -52,7 +52,7 @@ Partial Public Class Form1
     Private what_page_am_i_on As Integer = 1
     Private do_i_print_this_page As Boolean = True
 
-    Private data_path As String
+    Friend data_path As String
 
     Private fileName As String
     Private lsn As Integer

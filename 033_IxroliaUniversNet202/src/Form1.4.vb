@@ -2,6 +2,10 @@ Imports System.Drawing.Printing
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    ' Element and header type codes: 1 Int16, 2 Single (text is 100 + length).
+    Private Const DbType_Integer As Integer = 1
+    Private Const DbType_Single As Integer = 2
+
 
     ''' <summary>
     ''' Draws one printed page per pass of the loop below. The loop only repeats when a page range

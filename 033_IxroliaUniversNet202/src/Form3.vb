@@ -1058,4 +1058,40 @@ Public Class Form3
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The caller must set ud_row_hdr_type first. Integer to Single or back: the length becomes 2 or 4
+    ''' and each of the first ud_row_count values is converted; a value outside the Int16 range becomes 0.
+    ''' </summary>
+    Public Sub Conv_Row_To_Numeric()
+        Dim li As Integer
+        editorForm.ud_row_hdr_lgth = If(editorForm.ud_row_hdr_type = 1, 2, 4)
+        For li = 0 To editorForm.ud_row_count - 1
+            Try
+                If (editorForm.ud_row_hdr_type = 1) Then
+                    editorForm.ud_row_hdr_value(li) = CShort(editorForm.ud_row_hdr_value(li))
+                Else
+                    editorForm.ud_row_hdr_value(li) = CSng(editorForm.ud_row_hdr_value(li))
+                End If
+            Catch liverror As OverflowException
+                editorForm.ud_row_hdr_value(li) = CShort(0)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Conv_Col_To_Numeric()
+        Dim lj As Integer
+        editorForm.ud_col_hdr_lgth = If(editorForm.ud_col_hdr_type = 1, 2, 4)
+        For lj = 0 To editorForm.ud_col_count - 1
+            Try
+                If (editorForm.ud_col_hdr_type = 1) Then
+                    editorForm.ud_col_hdr_value(lj) = CShort(editorForm.ud_col_hdr_value(lj))
+                Else
+                    editorForm.ud_col_hdr_value(lj) = CSng(editorForm.ud_col_hdr_value(lj))
+                End If
+            Catch liverror As OverflowException
+                editorForm.ud_col_hdr_value(lj) = CShort(0)
+            End Try
+        Next
+    End Sub
+
 End Class

@@ -3,40 +3,9 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 
 
-Namespace Global.Ixrolia.Garmevex.Net202
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Friend rtn As Routines
-    Private editorForm As Form2
-    Private tblIdx As TableIndex
-    Public ul As Integer
-    Private printFont As Font
-    Private print_page_count As Integer
-    Friend WithEvents PrintDialog1 As PrintDialog
-    Private line As String
-    Private what_page_am_i_on As Integer
-    Private do_i_print_this_page As Boolean
-
-#Region "Values"
-
-    Dim RowFmt As String
-    Dim ColFmt As String
-    Dim ElmFmt As String
-    Dim EdFmt As String
-    Dim ColNbr As String
-    Dim RowNbr As String
-    Dim Dash As String
-    Dim UMargin As Integer
-    Dim NbrCols As Integer
-    Dim NbrRows As Integer
-    Dim CBase As Integer
-    Dim RBase As Integer
-    Dim Pg As Integer
-    Dim UIn As String
-    Dim LstElm As Integer
-
-#End Region
 
     Public Sub Prep_Detail_Print()
         ' Generates constand push/pop values used for adjusting print window around
@@ -307,4 +276,3 @@ Partial Public Class Form1
     End Sub
 
 End Class
-End Namespace
