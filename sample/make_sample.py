@@ -172,7 +172,7 @@ def selection():
 
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
-    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420),
                          ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
@@ -280,7 +280,7 @@ def cards():
 
 def valuation():
     """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
-    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    001 (U202NX70.USR entry, 78-byte records; U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
     and a print line per parcel."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
@@ -290,6 +290,7 @@ def valuation():
     write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
     head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
     head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(75) + bytes([0]) + b'001' + pad('Land rate per acre by land use', 40) + date2 + bytes(32))
     write('U202N001.USR', head)
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
 
