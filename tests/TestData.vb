@@ -59,15 +59,15 @@ Public Module TestData
             If Not Queued() Then Exit For
             Threading.Thread.Sleep(500)
         Next
-        Threading.Thread.Sleep(1000)
-        Dim started As Date = Date.Now.AddSeconds(-1)
+        Threading.Thread.Sleep(2000)
+        Dim started As Date = Date.Now
         print()
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim pdf As String = Nothing
         For i As Integer = 1 To 60
             Threading.Thread.Sleep(500)
             If IO.Directory.Exists(pdfDir) AndAlso Not Queued() Then
-                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").FirstOrDefault(Function(p) IO.File.GetLastWriteTime(p) > started)
+                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) > started).OrderByDescending(Function(p) IO.File.GetLastWriteTime(p)).FirstOrDefault()
             End If
             If pdf IsNot Nothing Then Exit For
         Next

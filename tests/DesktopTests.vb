@@ -255,7 +255,8 @@ Public Class DesktopTests
         Dim loader As Loader = Start(ws)
         Desktop().Close()
         Assert.True(loader.IsDisposed)
-        Assert.Equal({"UNIVERS.INI"}, IO.Directory.GetFiles(ws).Select(Function(f) IO.Path.GetFileName(f)))
+        ' The hand-off files are gone; the sample's own UNIVERS.INI and SketchViewer's vectors.001 stay.
+        Assert.Equal({"UNIVERS.INI", "vectors.001"}, IO.Directory.GetFiles(ws).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
         Dim sys As Byte() = U011(ws)
         Assert.Equal(0, sys(48))
         Assert.All(sys.Skip(400).Take(200), Sub(b) Assert.Equal(0, b))
