@@ -99,14 +99,46 @@ CARDS = [
 ]
 KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attributes (1 duplicates, 2 modifiable)
 
-# position of each item: fields follow one another from byte 1
-LAYOUT = []
-for name, items in CARDS:
-    pos, lay = 1, {}
-    for i, (nm, ty, sz, fmt, seg) in enumerate(items):
-        lay[nm] = (i + 1, ty, sz, pos)
-        pos += sz
-    LAYOUT.append((name, lay, pos - 1))
+# MunisUpd (009) reads fixed dictionary entries that the layout above gives other fields: card 1 items 4-12 (owner 2,
+# owner 3, address 1, city, state, zip, deed book, deed page, deed date) and 156 (address 2), card 7 items 2-161 (ten
+# sales and ten ownership slots), card 8 items 11-16 (notes 10-15). sample/munis/ holds this second layout: the same
+# cards but these, with card 1's moved fields and card 7's PPN_2/SERIES_CARD at spare numbers (munis/SYSTEM.INI).
+_base = CARDS[0][1]
+MUNIS_CARDS = list(CARDS)
+MUNIS_CARDS[0] = card('BASE', (1, 'PPN', 0, 3), (2, 'PARCEL_ID', T, 30), (3, 'OWNER_NAME', T, 30), (4, 'OWNER_NAME_2', T, 30),
+                      (5, 'OWNER_NAME_3', T, 30), (6, 'MAILING_ADDRESS', T, 30), (7, 'MAILING_CITY', T, 20),
+                      (8, 'MAILING_STATE', T, 2), (9, 'MAILING_ZIP', T, 10), (10, 'DEED_BOOK', T, 8), (11, 'DEED_PAGE', T, 8),
+                      (12, 'DEED_DATE', D, 8, DATE),
+                      *[(no, nm, ty, sz, fmt, seg) for no, (nm, ty, sz, fmt, seg) in enumerate(_base, 1)
+                        if 13 <= no < 156 and not nm.startswith('SPARE')],
+                      (156, 'MAILING_ADDRESS_2', T, 30), (157, 'PROPERTY_LOCATION', T, 30), (158, 'SORT_LOCATION', T, 30),
+                      (159, 'ACCOUNT_NUMBER', T, 30), (160, 'NEIGHBORHOOD', C, 1, NUM, 'NEIGHBORHOOD'),
+                      *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY))
+MUNIS_CARDS[6] = card('SALE', (1, 'KEY', 0, 6), *run(2, nums('SALE_DATE_', 1, 10), D, 8, DATE),
+                      *run(12, nums('SALE_TYPE_', 1, 10), C, 1, NUM, 'SALE TYPE'), *run(22, nums('SALE_PRICE_', 1, 10), D, 8, MONEY),
+                      *run(32, nums('SALE_SOURCE_', 1, 10), C, 1), *run(42, nums('SALE_VALIDITY_', 1, 10), T, 2),
+                      *run(52, nums('SALE_BOOK_PAGE_', 1, 10), T, 17), *run(102, nums('OWNER_1_', 1, 10), T, 40),
+                      *run(112, nums('OWNER_2_', 1, 10), T, 40), *run(122, nums('SALE_ASSESSMENT_', 1, 10), D, 8, MONEY),
+                      *run(142, nums('OWNER_DEED_DATE_', 1, 10), D, 8, DATE), *run(152, nums('OWNER_BOOK_PAGE_', 1, 10), T, 17),
+                      (162, 'PPN_2', L), (163, 'SERIES_CARD', S))
+MUNIS_CARDS[7] = card('NOTE', *[(no, nm, ty, sz) for no, (nm, ty, sz, fmt, seg) in enumerate(CARDS[7][1], 1)],
+                      *run(11, nums('NOTE_', 10, 15), T, 60))
+
+
+
+def layout(cards):
+    """position of each item: fields follow one another from byte 1"""
+    out = []
+    for name, items in cards:
+        pos, lay = 1, {}
+        for i, (nm, ty, sz, fmt, seg) in enumerate(items):
+            lay[nm] = (i + 1, ty, sz, pos)
+            pos += sz
+        out.append((name, lay, pos - 1))
+    return out
+
+
+LAYOUT = layout(CARDS)
 
 
 def pad(s, n, fill=b'\0'):
@@ -190,6 +222,8 @@ def record(c, ppn, series, **vals):
     if c > 1:
         vals.setdefault('SERIES_CARD', series)
     for nm, v in vals.items():
+        if nm not in lay:       # a field the other layout (MUNIS_CARDS) lacks
+            continue
         no, ty, sz, pos = lay[nm]
         if ty == T:
             b = pad(v, sz)
@@ -247,7 +281,9 @@ def cards():
                               MAX_CBLD_CARD=0 if res else nser, MAX_COBY_CARD=0 if res else nser,
                               MAP_LOT=pid.replace('-', '-00-'), LAST_UPDATE='2024-07-01', MAP_ROUTE='R%s' % pid[:2],
                               STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci, CURRENT_LAND=float(land),
-                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres))
+                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres,
+                              DEED_BOOK=str(400 + ppn) if price else '', DEED_PAGE=str(10 * ppn) if price else '',
+                              DEED_DATE=sdate or 0.0))
         for s in range(1, nser + 1):
             share = land // nser
             recs[2].append(record(2, ppn, s, LAND_TYPE=1 if res else 3, FRONTAGE=80, DEPTH=int(acres * 43560 / 80 / nser),
@@ -271,7 +307,9 @@ def cards():
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
         recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
-                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
+                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else '', SALE_DATE_1=sdate or 0.0,
+                              SALE_PRICE_1=float(price or 0), SALE_SOURCE_1=1 if price else 0,
+                              SALE_BOOK_PAGE_1='%d/%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
         recs[9].append(record(9, ppn, 1, COST_VALUE=land + bldg, MRKT_VAL=price or land + bldg))
     for c in range(1, 10):
@@ -355,3 +393,20 @@ if __name__ == '__main__':
     market()
     comparables()
     salesratio()
+    # sample/munis: the dictionary and the cards 1, 7, 8 in MunisUpd's layout, and SYSTEM.INI naming its items
+    CARDS, LAYOUT, DATA = MUNIS_CARDS, layout(MUNIS_CARDS), os.path.join(os.path.dirname(DATA), 'munis')
+    os.makedirs(DATA, exist_ok=True)
+    dictionary()
+    cards()
+    for f in ['U020NB%02d.MKD' % c for c in (2, 3, 4, 5, 6, 9)] + ['U020N%s70.USR' % n for n in ('R', 'L', 'V')]:
+        os.remove(os.path.join(DATA, f))     # as in data/
+    ini = open(os.path.join(os.path.dirname(DATA), 'exe', 'SYSTEM.INI'), newline='').read()
+    for sec, old, new in (('CARD_1', 'ACCOUNT_NUMBER=11', 'ACCOUNT_NUMBER=159'), ('CARD_1', 'PROPERTY_LOCATION=9', 'PROPERTY_LOCATION=157'),
+                          ('CARD_1', 'SORT_PROPERTY_LOCATION=10', 'SORT_PROPERTY_LOCATION=158'),
+                          ('CARD_7', 'PPN_2=2\r\nSERIES_CARD=3', 'PPN_2=162\r\nSERIES_CARD=163')):
+        head = '[%s]\r\n' % sec
+        i = ini.index(head)
+        j = ini.index(old, i)
+        ini = ini[:j] + new + ini[j + len(old):]
+    with open(os.path.join(DATA, 'SYSTEM.INI'), 'w', newline='') as f:
+        f.write(ini)
