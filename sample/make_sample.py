@@ -102,7 +102,8 @@ KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attrib
 # MunisUpd (009) reads fixed dictionary entries that the layout above gives other fields: card 1 items 4-12 (owner 2,
 # owner 3, address 1, city, state, zip, deed book, deed page, deed date) and 156 (address 2), card 7 items 2-161 (ten
 # sales and ten ownership slots), card 8 items 11-16 (notes 10-15). sample/munis/ holds this second layout: the same
-# cards but these, with card 1's moved fields and card 7's PPN_2/SERIES_CARD at spare numbers (munis/SYSTEM.INI).
+# cards but these, with card 1's moved fields and card 7's PPN_2/SERIES_CARD at spare numbers (munis/SYSTEM.INI, which
+# also has the [MUNIS] section MunisUpdForm reads).
 _base = CARDS[0][1]
 MUNIS_CARDS = list(CARDS)
 MUNIS_CARDS[0] = card('BASE', (1, 'PPN', 0, 3), (2, 'PARCEL_ID', T, 30), (3, 'OWNER_NAME', T, 30), (4, 'OWNER_NAME_2', T, 30),
@@ -409,4 +410,4 @@ if __name__ == '__main__':
         j = ini.index(old, i)
         ini = ini[:j] + new + ini[j + len(old):]
     with open(os.path.join(DATA, 'SYSTEM.INI'), 'w', newline='') as f:
-        f.write(ini)
+        f.write(ini + '\r\n[MUNIS]\r\nSERVER_NAME=MUNIS\r\n')     # records of 500 columns and LF
