@@ -73,7 +73,7 @@ CARDS = [
          *run(73, nums('VECTOR_', 1, 15), T, 20), *run(88, nums('ADDITION_', 1, 15), T, 20),
          *run(103, nums('AREA_', 0, 34), S), (138, 'TOTAL_LIVING_AREA', S), (178, 'TRUE_GFA', F, 4, DEC),
          (179, 'TRUE_TLA', F, 4, DEC), (187, 'PPN_2', L), (188, 'SERIES_CARD', S), *run(198, nums('AREA_', 35, 37), S)),
-    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), F, 4, DEC),
+    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), S),
          *run(86, nums('OBY_VALUE_', 1, 7), L, 4, MONEY), (93, 'PPN_2', L), (94, 'SERIES_CARD', S)),
     card('CBLD', (1, 'KEY', 0, 6), (2, 'OCCUPANCY', C, 1, NUM, 'OCCUPANCY'), (3, 'YEAR_BUILT', S),
          (4, 'GRADE', C, 1, NUM, 'GRADE'), (5, 'USE_CODE', T, 3), (6, 'STORIES', F, 4, DEC), (7, 'GROSS_AREA', L),
@@ -205,7 +205,7 @@ def selection():
 
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
-    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420),
                          ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
@@ -298,7 +298,7 @@ def cards():
                                       GROUND_FLOOR_AREA=1120.0, RES_VALUE=bv - 12000, VECTOR_1=HOUSE[0], VECTOR_2=HOUSE[1],
                                       ADDITION_1='  10    ', ADDITION_2='  31    ', AREA_0=1120, AREA_1=192,
                                       TOTAL_LIVING_AREA=1120))
-                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1.0, OBY_VALUE_1=12000))
+                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1, OBY_VALUE_1=12000))
             else:
                 recs[5].append(record(5, ppn, s, OCCUPANCY=[4, 3, 5][ppn % 3], YEAR_BUILT=1970 + ppn + s, GRADE=4,
                                       USE_CODE=['300', '310', '320'][ppn % 3], STORIES=1.0, GROSS_AREA=4800,
@@ -319,7 +319,7 @@ def cards():
 
 def valuation():
     """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
-    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    001 (U202NX70.USR entry, 78-byte records; U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
     and a print line per parcel."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
@@ -329,6 +329,7 @@ def valuation():
     write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
     head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
     head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(75) + bytes([0]) + b'001' + pad('Land rate per acre by land use', 40) + date2 + bytes(32))
     write('U202N001.USR', head)
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
 
