@@ -57,7 +57,10 @@ CARDS = [
          (22, 'MAX_LAND_CARD', S), (23, 'MAX_RES_CARD', S), (24, 'MAX_OBY_CARD', S), (25, 'MAX_CBLD_CARD', S),
          (26, 'MAP_LOT', T, 20), (27, 'LAST_UPDATE', D, 8, DATE), (28, 'MAP_ROUTE', T, 10), (29, 'STATE_CLASS', T, 4),
          (30, 'MAX_COBY_CARD', S), (31, 'MARKET_VALUE', L, 4, MONEY), (32, 'MRA_VALUE', L, 4, MONEY),
-         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', L), (39, 'RES_AREAS', B), (117, 'LCI', T, 1)),
+         (33, 'WEIGHTED_ESTIMATE', L, 4, MONEY), (34, 'PHOTO_INDEX', T, 4), (39, 'RES_AREAS', B),
+         *run(104, ['CURRENT_LAND', 'CURRENT_BLDG', 'CURRENT_TOTAL', 'COST_LAND'], D, 8, MONEY), (117, 'LCI', T, 1),
+         *run(123, ['MRA_ESTIMATE', 'WEIGHTED_EST', 'MARKET_ESTIMATE'], D, 8, MONEY), (155, 'ACRES', F, 4, DEC),
+         *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY)),
     card('LAND', (1, 'KEY', 0, 6), (2, 'LAND_TYPE', C, 1, NUM, 'LAND CODE'), (3, 'FRONTAGE', S), (4, 'DEPTH', S),
          (5, 'ACRES', F, 4, DEC), (6, 'UNIT_PRICE', F, 4, DEC), (7, 'LAND_VALUE', L, 4, MONEY),
          *run(33, nums('LAND_CODE_', 1, 6), C, 1, NUM, 'LAND CODE'), *run(69, nums('LAND_VALUE_', 1, 6), L, 4, MONEY),
@@ -70,7 +73,7 @@ CARDS = [
          *run(73, nums('VECTOR_', 1, 15), T, 20), *run(88, nums('ADDITION_', 1, 15), T, 20),
          *run(103, nums('AREA_', 0, 34), S), (138, 'TOTAL_LIVING_AREA', S), (178, 'TRUE_GFA', F, 4, DEC),
          (179, 'TRUE_TLA', F, 4, DEC), (187, 'PPN_2', L), (188, 'SERIES_CARD', S), *run(198, nums('AREA_', 35, 37), S)),
-    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), F, 4, DEC),
+    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), S),
          *run(86, nums('OBY_VALUE_', 1, 7), L, 4, MONEY), (93, 'PPN_2', L), (94, 'SERIES_CARD', S)),
     card('CBLD', (1, 'KEY', 0, 6), (2, 'OCCUPANCY', C, 1, NUM, 'OCCUPANCY'), (3, 'YEAR_BUILT', S),
          (4, 'GRADE', C, 1, NUM, 'GRADE'), (5, 'USE_CODE', T, 3), (6, 'STORIES', F, 4, DEC), (7, 'GROSS_AREA', L),
@@ -82,28 +85,61 @@ CARDS = [
     card('SALE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'SALE_DATE', D, 8, DATE),
          (5, 'SALE_PRICE', L, 4, MONEY), (6, 'SALE_TYPE', C, 1, NUM, 'SALE TYPE'), (7, 'GRANTOR', T, 30),
          (8, 'GRANTEE', T, 30), (9, 'DEED_BOOK_PAGE', T, 12), (10, 'PRIOR_SALE_DATE', D, 8, DATE),
-         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY)),
+         (11, 'PRIOR_SALE_PRICE', L, 4, MONEY), (12, 'SALE_AMOUNT', D, 8, MONEY)),
     card('NOTE', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'NOTE_1', T, 60), (5, 'NOTE_2', T, 60)),
-    card('VALU', (1, 'KEY', 0, 6), (2, 'PPN_2', L), (3, 'SERIES_CARD', S), (4, 'COST_VALUE', L, 4, MONEY),
-         (5, 'MRKT_VAL', L, 4, MONEY), (6, 'MRA_VAL', L, 4, MONEY), (7, 'WEIGHTED_ESTIMATE', L, 4, MONEY),
-         *run(8, nums('COMP_PARCEL_ID_', 1, 5), T, 30), *run(13, nums('COMP_LOCATION_', 1, 5), T, 30),
-         *run(18, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE), *run(23, nums('COMP_SALE_PRICE_', 1, 5), L, 4, MONEY),
-         *run(28, nums('COMP_TLA_', 1, 5), S), *run(33, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'),
-         *run(38, nums('COMP_GRADE_', 1, 5), C, 1, NUM, 'GRADE'), *run(43, nums('COMP_YEAR_BUILT_', 1, 5), S),
-         *run(48, nums('COMP_BEDROOMS_', 1, 5), B), *run(53, nums('COMP_FULL_BATHS_', 1, 5), B),
-         *run(58, nums('COMP_HALF_BATHS_', 1, 5), B), *run(63, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
-         *run(68, nums('COMP_ADJ_SP_', 1, 5), L, 4, MONEY)),
+    card('VALU', (1, 'KEY', 0, 6), *run(2, nums('COMP_PARCEL_ID_', 1, 5), T, 30),
+         *run(7, nums('COMP_LOCATION_', 1, 5), T, 30), *run(12, nums('COMP_SALE_DATE_', 1, 5), D, 8, DATE),
+         *run(17, nums('COMP_ADJ_SP_', 1, 5), D, 8, MONEY), *run(22, nums('COMP_TLA_', 1, 5), F, 4, DEC),
+         *run(27, nums('COMP_STYLE_', 1, 5), C, 1, NUM, 'STYLE'), *run(32, nums('COMP_GRADE_', 1, 5), T, 15),
+         *run(37, nums('COMP_YEAR_BUILT_', 1, 5), S), *run(42, nums('COMP_BEDROOMS_', 1, 5), B),
+         *run(47, nums('COMP_FULL_BATHS_', 1, 5), B), *run(52, nums('COMP_ACRES_', 1, 5), F, 4, DEC),
+         (57, 'COST_VALUE', L, 4, MONEY), (58, 'MRKT_VAL', L, 4, MONEY), (59, 'MRA_VAL', L, 4, MONEY),
+         (60, 'WEIGHTED_ESTIMATE', L, 4, MONEY), *run(105, nums('COMP_HALF_BATHS_', 1, 5), B), (110, 'PPN_2', L),
+         (111, 'SERIES_CARD', S)),
 ]
 KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attributes (1 duplicates, 2 modifiable)
 
-# position of each item: fields follow one another from byte 1
-LAYOUT = []
-for name, items in CARDS:
-    pos, lay = 1, {}
-    for i, (nm, ty, sz, fmt, seg) in enumerate(items):
-        lay[nm] = (i + 1, ty, sz, pos)
-        pos += sz
-    LAYOUT.append((name, lay, pos - 1))
+# MunisUpd (009) reads fixed dictionary entries that the layout above gives other fields: card 1 items 4-12 (owner 2,
+# owner 3, address 1, city, state, zip, deed book, deed page, deed date) and 156 (address 2), card 7 items 2-161 (ten
+# sales and ten ownership slots), card 8 items 11-16 (notes 10-15). sample/munis/ holds this second layout: the same
+# cards but these, with card 1's moved fields and card 7's PPN_2/SERIES_CARD at spare numbers (munis/SYSTEM.INI, which
+# also has the [MUNIS] section MunisUpdForm reads).
+_base = CARDS[0][1]
+MUNIS_CARDS = list(CARDS)
+MUNIS_CARDS[0] = card('BASE', (1, 'PPN', 0, 3), (2, 'PARCEL_ID', T, 30), (3, 'OWNER_NAME', T, 30), (4, 'OWNER_NAME_2', T, 30),
+                      (5, 'OWNER_NAME_3', T, 30), (6, 'MAILING_ADDRESS', T, 30), (7, 'MAILING_CITY', T, 20),
+                      (8, 'MAILING_STATE', T, 2), (9, 'MAILING_ZIP', T, 10), (10, 'DEED_BOOK', T, 8), (11, 'DEED_PAGE', T, 8),
+                      (12, 'DEED_DATE', D, 8, DATE),
+                      *[(no, nm, ty, sz, fmt, seg) for no, (nm, ty, sz, fmt, seg) in enumerate(_base, 1)
+                        if 13 <= no < 156 and not nm.startswith('SPARE')],
+                      (156, 'MAILING_ADDRESS_2', T, 30), (157, 'PROPERTY_LOCATION', T, 30), (158, 'SORT_LOCATION', T, 30),
+                      (159, 'ACCOUNT_NUMBER', T, 30), (160, 'NEIGHBORHOOD', C, 1, NUM, 'NEIGHBORHOOD'),
+                      *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY))
+MUNIS_CARDS[6] = card('SALE', (1, 'KEY', 0, 6), *run(2, nums('SALE_DATE_', 1, 10), D, 8, DATE),
+                      *run(12, nums('SALE_TYPE_', 1, 10), C, 1, NUM, 'SALE TYPE'), *run(22, nums('SALE_PRICE_', 1, 10), D, 8, MONEY),
+                      *run(32, nums('SALE_SOURCE_', 1, 10), C, 1), *run(42, nums('SALE_VALIDITY_', 1, 10), T, 2),
+                      *run(52, nums('SALE_BOOK_PAGE_', 1, 10), T, 17), *run(102, nums('OWNER_1_', 1, 10), T, 40),
+                      *run(112, nums('OWNER_2_', 1, 10), T, 40), *run(122, nums('SALE_ASSESSMENT_', 1, 10), D, 8, MONEY),
+                      *run(142, nums('OWNER_DEED_DATE_', 1, 10), D, 8, DATE), *run(152, nums('OWNER_BOOK_PAGE_', 1, 10), T, 17),
+                      (162, 'PPN_2', L), (163, 'SERIES_CARD', S))
+MUNIS_CARDS[7] = card('NOTE', *[(no, nm, ty, sz) for no, (nm, ty, sz, fmt, seg) in enumerate(CARDS[7][1], 1)],
+                      *run(11, nums('NOTE_', 10, 15), T, 60))
+
+
+
+def layout(cards):
+    """position of each item: fields follow one another from byte 1"""
+    out = []
+    for name, items in cards:
+        pos, lay = 1, {}
+        for i, (nm, ty, sz, fmt, seg) in enumerate(items):
+            lay[nm] = (i + 1, ty, sz, pos)
+            pos += sz
+        out.append((name, lay, pos - 1))
+    return out
+
+
+LAYOUT = layout(CARDS)
 
 
 def pad(s, n, fill=b'\0'):
@@ -169,8 +205,8 @@ def selection():
 
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
-    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
-                         ('U232NX', 46), ('U241NX', 46), ('U811NX', 46), ('U812NX', 46)):
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420),
+                         ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
 
@@ -187,6 +223,8 @@ def record(c, ppn, series, **vals):
     if c > 1:
         vals.setdefault('SERIES_CARD', series)
     for nm, v in vals.items():
+        if nm not in lay:       # a field the other layout (MUNIS_CARDS) lacks
+            continue
         no, ty, sz, pos = lay[nm]
         if ty == T:
             b = pad(v, sz)
@@ -243,7 +281,10 @@ def cards():
                               MAX_RES_CARD=nser if res else 0, MAX_OBY_CARD=nser if res else 0,
                               MAX_CBLD_CARD=0 if res else nser, MAX_COBY_CARD=0 if res else nser,
                               MAP_LOT=pid.replace('-', '-00-'), LAST_UPDATE='2024-07-01', MAP_ROUTE='R%s' % pid[:2],
-                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci))
+                              STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci, CURRENT_LAND=float(land),
+                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres,
+                              DEED_BOOK=str(400 + ppn) if price else '', DEED_PAGE=str(10 * ppn) if price else '',
+                              DEED_DATE=sdate or 0.0))
         for s in range(1, nser + 1):
             share = land // nser
             recs[2].append(record(2, ppn, s, LAND_TYPE=1 if res else 3, FRONTAGE=80, DEPTH=int(acres * 43560 / 80 / nser),
@@ -257,7 +298,7 @@ def cards():
                                       GROUND_FLOOR_AREA=1120.0, RES_VALUE=bv - 12000, VECTOR_1=HOUSE[0], VECTOR_2=HOUSE[1],
                                       ADDITION_1='  10    ', ADDITION_2='  31    ', AREA_0=1120, AREA_1=192,
                                       TOTAL_LIVING_AREA=1120))
-                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1.0, OBY_VALUE_1=12000))
+                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1, OBY_VALUE_1=12000))
             else:
                 recs[5].append(record(5, ppn, s, OCCUPANCY=[4, 3, 5][ppn % 3], YEAR_BUILT=1970 + ppn + s, GRADE=4,
                                       USE_CODE=['300', '310', '320'][ppn % 3], STORIES=1.0, GROSS_AREA=4800,
@@ -265,9 +306,11 @@ def cards():
                 recs[6].append(record(6, ppn, s, COBY_CODE_1='PV', COBY_VALUE_1=30000, AREA_CODE_1='10', AREA_CODE_2='CN',
                                       AREA_TEXT_1='MAIN FLOOR', AREA_TEXT_2='CANOPY', VECTOR_1=SHOP[0],
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
-        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_TYPE=1 if price else 0,
+        recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
-                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
+                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else '', SALE_DATE_1=sdate or 0.0,
+                              SALE_PRICE_1=float(price or 0), SALE_SOURCE_1=1 if price else 0,
+                              SALE_BOOK_PAGE_1='%d/%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
         recs[9].append(record(9, ppn, 1, COST_VALUE=land + bldg, MRKT_VAL=price or land + bldg))
     for c in range(1, 10):
@@ -276,7 +319,7 @@ def cards():
 
 def valuation():
     """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
-    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    001 (U202NX70.USR entry, 78-byte records; U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
     and a print line per parcel."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
@@ -286,8 +329,54 @@ def valuation():
     write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
     head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
     head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(75) + bytes([0]) + b'001' + pad('Land rate per acre by land use', 40) + date2 + bytes(32))
     write('U202N001.USR', head)
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
+
+
+def market():
+    """Market extract format 001 (U232NX70.USR, U232N001; Net232 writes its extract of the selected parcels to
+    DATA\\mdsada.dat, which Net243 hands to masp76): parcel ID as text 1-30, then the numbers sale price, sale date,
+    total acres, total value and total living area."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U232NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('MARKET VALUATION', 40) + date2)
+    recs = [(1, 2, 'PARCEL_ID', b'T', 0, 30, 1), (7, 5, 'SALE_PRICE', b'N', 1, 4, 1), (7, 4, 'SALE_DATE', b'N', 1, 4, 2),
+            (1, 15, 'TOTAL_ACRES', b'N', 1, 4, 3), (1, 18, 'TOTAL_VALUE', b'N', 1, 4, 4), (3, 138, 'TOTAL_LIVING_AREA', b'N', 1, 4, 5)]
+    write('U232N001', pad(SIG.replace(b'70', b'76'), 32) + b''.join(bytes([c, i]) + pad(n, 20) + t + bytes([f]) +
+                                                               struct.pack('<hh', sz, ps) + bytes(4) for c, i, n, t, f, sz, ps in recs))
+
+
+def comparables():
+    """Comparable sales table 001 (U241NX70.USR, U241N001.USR: 48-byte records, Net241's editor layout): header,
+    run parameters in record 4 (parcel id 1/2, sale price 7/5, MRA 1/32, neighbourhood 1/12; screen format 1,
+    4 comparables, distance 999, lambda 2), lines 1-3 YEAR_BUILT, GROUND_FLOOR_AREA, TOTAL_ACRES and a remark line 4
+    (records 5-17, field by field), the remark in record 18. Generate makes its sales set U241N001.DAT/.NDX."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U241NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Residential comparables', 40) + date2)
+    recs = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' '), bytes(48), bytes(48)]
+    recs.append(pad(bytes([1, 7, 1, 1, 0, 0, 2, 5, 32, 12, 0, 0, 0, 4]) + struct.pack('<h', 999) + bytes(7) + b'  2', 48))
+    lines = [(3, 3, 1.0, 0.0, 1, 1, 0), (3, 64, 2.5, 35.0, 1, 1, 1), (1, 15, 1.0, 0.0, 0, 1, 0), (254, 18, 0.0, 0.0, 0, 0, 0)]
+    field = lambda k: pad(bytes(l[k] for l in lines), 48)
+    singles = lambda k: [pad(b''.join(struct.pack('<f', l[k]) for l in lines), 48)] + [bytes(48)] * 3
+    recs += [field(0), field(1)] + singles(2) + singles(3) + [field(4), field(5), field(6)]
+    recs.append(pad('Residential sales 2020-2024', 48, b' '))
+    write('U241N001.USR', b''.join(recs))
+
+
+def salesratio():
+    """Sales ratio table 001 (U471NX70.USR, U471N001, U471T001: Net471's layouts as its editors write them): the
+    lines parcel id, assessed value CURRENT_TOTAL, sale price SALE_AMOUNT and the sales ratio column (card 51),
+    broken on NEIGHBORHOOD at 1, 2, 3. Run opens the runtime Net472 on it."""
+    date2 = bytes([124 * 2, 7 * 32 + 1])
+    write('U471NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Sales ratios by neighborhood', 40, b' ') + date2)
+    lines = [(1, 2, 'PARCEL ID', 'LEFT JUSTIFIED', 20), (1, 106, 'ASSESSED VALUE', '###,###,##0', 11),
+             (7, 12, 'SALE PRICE', '###,###,##0', 11), (51, 1, 'SALES RATIO', '####.##', 7)]
+    recs, pos = [pad(b'70.USR\0\0  UNIVERS -- (c) 1986 --', 48, b' ')], 1
+    for c, i, n, f, sz in lines:
+        recs.append(bytes([c, i]) + pad(n, 20, b' ') + pad(f, 21, b' ') + struct.pack('<hh', sz, pos) + bytes(1))
+        pos += sz + 1
+    write('U471N001', b''.join(recs))
+    write('U471T001', b'01012' + b''.join(pad(v, 30, b' ') for v in '123') + bytes(8 * 30) + pad('NO', 30, b' '))
 
 
 if __name__ == '__main__':
@@ -303,3 +392,23 @@ if __name__ == '__main__':
     indexes()
     cards()
     valuation()
+    market()
+    comparables()
+    salesratio()
+    # sample/munis: the dictionary and the cards 1, 7, 8 in MunisUpd's layout, and SYSTEM.INI naming its items
+    CARDS, LAYOUT, DATA = MUNIS_CARDS, layout(MUNIS_CARDS), os.path.join(os.path.dirname(DATA), 'munis')
+    os.makedirs(DATA, exist_ok=True)
+    dictionary()
+    cards()
+    for f in ['U020NB%02d.MKD' % c for c in (2, 3, 4, 5, 6, 9)] + ['U020N%s70.USR' % n for n in ('R', 'L', 'V')]:
+        os.remove(os.path.join(DATA, f))     # as in data/
+    ini = open(os.path.join(os.path.dirname(DATA), 'exe', 'SYSTEM.INI'), newline='').read()
+    for sec, old, new in (('CARD_1', 'ACCOUNT_NUMBER=11', 'ACCOUNT_NUMBER=159'), ('CARD_1', 'PROPERTY_LOCATION=9', 'PROPERTY_LOCATION=157'),
+                          ('CARD_1', 'SORT_PROPERTY_LOCATION=10', 'SORT_PROPERTY_LOCATION=158'),
+                          ('CARD_7', 'PPN_2=2\r\nSERIES_CARD=3', 'PPN_2=162\r\nSERIES_CARD=163')):
+        head = '[%s]\r\n' % sec
+        i = ini.index(head)
+        j = ini.index(old, i)
+        ini = ini[:j] + new + ini[j + len(old):]
+    with open(os.path.join(DATA, 'SYSTEM.INI'), 'w', newline='') as f:
+        f.write(ini + '\r\n[MUNIS]\r\nSERVER_NAME=MUNIS\r\n')     # records of 500 columns and LF

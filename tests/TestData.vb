@@ -1,3 +1,5 @@
+Imports System.Windows.Forms
+
 ''' <summary>
 ''' Scratch folders for the tests, and fresh copies of the sample data set.
 ''' </summary>
@@ -41,4 +43,85 @@ Public Module TestData
         uv.Get_Common_Block_File()
         Return uv
     End Function
+    Public Function Queued() As Boolean
+        Dim lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim jobs As String = lpstat.StandardOutput.ReadToEnd()
+        lpstat.WaitForExit()
+        Return jobs.Trim().Length > 0
+    End Function
+
+    ''' <summary>
+    ''' Runs a print job to the default printer (CUPS' PDF printer, which writes each printout to ~/PDF under one
+    ''' name) and returns its PDF file: earlier jobs leave the queue first, then this one.
+    ''' </summary>
+    Public Function Printout(ByVal print As Action) As String
+        For i As Integer = 1 To 60
+            If Not Queued() Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(2000)
+        Dim started As Date = Date.Now
+        print()
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdf As String = Nothing
+        For i As Integer = 1 To 60
+            Threading.Thread.Sleep(500)
+            If IO.Directory.Exists(pdfDir) AndAlso Not Queued() Then
+                pdf = IO.Directory.GetFiles(pdfDir, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) > started).OrderByDescending(Function(p) IO.File.GetLastWriteTime(p)).FirstOrDefault()
+            End If
+            If pdf IsNot Nothing Then Exit For
+        Next
+        Threading.Thread.Sleep(1000)
+        Return pdf
+    End Function
+
+    ''' <summary>The text of a PDF, a form feed between pages.</summary>
+    Public Function PdfText(ByVal pdf As String) As String
+        Dim p2t As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+        p2t.Start()
+        Dim text As String = p2t.StandardOutput.ReadToEnd()
+        p2t.WaitForExit()
+        Return text
+    End Function
 End Module
+
+''' <summary>
+''' Presses, in each modal box the job raises, the button (or fills the text box) named next,
+''' and keeps the boxes' texts.
+''' </summary>
+Public Class Answerer
+    Implements IDisposable
+    Private WithEvents timer As New Timer With {.Interval = 50}
+    Private ReadOnly answers As Queue(Of String)
+    Public ReadOnly Texts As New List(Of String)
+    Sub New(ByVal ParamArray answer() As String)
+        answers = New Queue(Of String)(answer)
+        timer.Start()
+    End Sub
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        For Each f As Form In Application.OpenForms
+            If Not f.Modal OrElse answers.Count = 0 Then Continue For
+            Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
+            Dim answer As String = answers.Dequeue()
+            For Each c As Control In All(f)
+                If answer.StartsWith("=") AndAlso TypeOf c Is TextBox Then c.Text = answer.Substring(1) : answer = "OK"
+            Next
+            For Each c As Control In All(f)
+                If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = answer Then CType(c, Button).PerformClick() : Exit For
+            Next
+            Exit For
+        Next
+    End Sub
+    Private Function All(ByVal c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each child As Control In c.Controls
+            l.Add(child)
+            l.AddRange(All(child))
+        Next
+        Return l
+    End Function
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

@@ -142,9 +142,9 @@ next_clust:
 					row_value = 24 : col_value = 37 : display_string = "Searching File"
 					Call Cmd_Display()
 				End If
-				' Without a group index, every sales record is read in order.
+				' Without a group index, every sales record is read in order; record 1 is the header.
 				For K = 1 To NO_SALES
-					Seek(15, file15_rcd_len * (K - 1) + 1)
+					Seek(15, file15_rcd_len * K + 1)
 					Call Get_Sales_Set_Data()
 					If SubjectCheck(FFP) Then
 						Call compdist()
@@ -159,7 +159,7 @@ next_clust:
 700:		NO_COMP = Val(PARM(15))
 			starting_remark = 18
 			If Printer <> 0 Then
-				If form1.runParms.ud_parm_output_device = 1 Then
+				If form1.runParms.ud_parm_output_device = 4 Then
 					Hdr2temp = Space(88)
 				Else
 					Hdr2temp = Space(40)
@@ -340,6 +340,8 @@ Field_Not_Empty:
 									' number, padded to the field width.
 									w = Asc(gen_data)
 									S_FAC(x) = LSet(w.ToString, form1.sel.nf_size(gen_card - 1, gen_item - 1))
+								Case 9
+									S_FAC(x) = Routines.Convert_String_to_True_Integer(gen_data).ToString
 							End Select
 						End If
 					Else
