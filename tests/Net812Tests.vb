@@ -237,4 +237,22 @@ Public Class Net812Tests
         ' The choice is kept in the table's header byte 46.
         Assert.Equal(Chr(6), Mid(TableFile(uv, "001"), 46, 1))
     End Sub
+
+    <Fact>
+    Public Sub ExportRefusesATableAnotherStationIsEditing()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "001", "Busy")
+            Dim other As New TableIndex(uv.z_data_path & "U812NX70.USR", 46, 2)
+            other.lockEntry("001")
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 0
+            Using a As New Answerer("OK")
+                list.Button_Execute.PerformClick()
+                Application.DoEvents()
+                Assert.Contains("locked by another user", a.Texts.Single)
+            End Using
+            Assert.True(list.runForm.IsDisposed)
+        End Using
+    End Sub
 End Class
