@@ -73,7 +73,7 @@ CARDS = [
          *run(73, nums('VECTOR_', 1, 15), T, 20), *run(88, nums('ADDITION_', 1, 15), T, 20),
          *run(103, nums('AREA_', 0, 34), S), (138, 'TOTAL_LIVING_AREA', S), (178, 'TRUE_GFA', F, 4, DEC),
          (179, 'TRUE_TLA', F, 4, DEC), (187, 'PPN_2', L), (188, 'SERIES_CARD', S), *run(198, nums('AREA_', 35, 37), S)),
-    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), F, 4, DEC),
+    card('ROBY', (1, 'KEY', 0, 6), *run(2, nums('OBY_CODE_', 1, 7), T, 2), *run(9, nums('OBY_QTY_', 1, 7), S),
          *run(86, nums('OBY_VALUE_', 1, 7), L, 4, MONEY), (93, 'PPN_2', L), (94, 'SERIES_CARD', S)),
     card('CBLD', (1, 'KEY', 0, 6), (2, 'OCCUPANCY', C, 1, NUM, 'OCCUPANCY'), (3, 'YEAR_BUILT', S),
          (4, 'GRADE', C, 1, NUM, 'GRADE'), (5, 'USE_CODE', T, 3), (6, 'STORIES', F, 4, DEC), (7, 'GROSS_AREA', L),
@@ -99,14 +99,47 @@ CARDS = [
 ]
 KEYS = [(1, 3, 0), (2, 30, 2), (3, 30, 3)]   # card-1 keys: item, length, attributes (1 duplicates, 2 modifiable)
 
-# position of each item: fields follow one another from byte 1
-LAYOUT = []
-for name, items in CARDS:
-    pos, lay = 1, {}
-    for i, (nm, ty, sz, fmt, seg) in enumerate(items):
-        lay[nm] = (i + 1, ty, sz, pos)
-        pos += sz
-    LAYOUT.append((name, lay, pos - 1))
+# MunisUpd (009) reads fixed dictionary entries that the layout above gives other fields: card 1 items 4-12 (owner 2,
+# owner 3, address 1, city, state, zip, deed book, deed page, deed date) and 156 (address 2), card 7 items 2-161 (ten
+# sales and ten ownership slots), card 8 items 11-16 (notes 10-15). sample/munis/ holds this second layout: the same
+# cards but these, with card 1's moved fields and card 7's PPN_2/SERIES_CARD at spare numbers (munis/SYSTEM.INI, which
+# also has the [MUNIS] section MunisUpdForm reads).
+_base = CARDS[0][1]
+MUNIS_CARDS = list(CARDS)
+MUNIS_CARDS[0] = card('BASE', (1, 'PPN', 0, 3), (2, 'PARCEL_ID', T, 30), (3, 'OWNER_NAME', T, 30), (4, 'OWNER_NAME_2', T, 30),
+                      (5, 'OWNER_NAME_3', T, 30), (6, 'MAILING_ADDRESS', T, 30), (7, 'MAILING_CITY', T, 20),
+                      (8, 'MAILING_STATE', T, 2), (9, 'MAILING_ZIP', T, 10), (10, 'DEED_BOOK', T, 8), (11, 'DEED_PAGE', T, 8),
+                      (12, 'DEED_DATE', D, 8, DATE),
+                      *[(no, nm, ty, sz, fmt, seg) for no, (nm, ty, sz, fmt, seg) in enumerate(_base, 1)
+                        if 13 <= no < 156 and not nm.startswith('SPARE')],
+                      (156, 'MAILING_ADDRESS_2', T, 30), (157, 'PROPERTY_LOCATION', T, 30), (158, 'SORT_LOCATION', T, 30),
+                      (159, 'ACCOUNT_NUMBER', T, 30), (160, 'NEIGHBORHOOD', C, 1, NUM, 'NEIGHBORHOOD'),
+                      *run(174, ['MARKET_LAND', 'MARKET_BLDG'], D, 8, MONEY))
+MUNIS_CARDS[6] = card('SALE', (1, 'KEY', 0, 6), *run(2, nums('SALE_DATE_', 1, 10), D, 8, DATE),
+                      *run(12, nums('SALE_TYPE_', 1, 10), C, 1, NUM, 'SALE TYPE'), *run(22, nums('SALE_PRICE_', 1, 10), D, 8, MONEY),
+                      *run(32, nums('SALE_SOURCE_', 1, 10), C, 1), *run(42, nums('SALE_VALIDITY_', 1, 10), T, 2),
+                      *run(52, nums('SALE_BOOK_PAGE_', 1, 10), T, 17), *run(102, nums('OWNER_1_', 1, 10), T, 40),
+                      *run(112, nums('OWNER_2_', 1, 10), T, 40), *run(122, nums('SALE_ASSESSMENT_', 1, 10), D, 8, MONEY),
+                      *run(142, nums('OWNER_DEED_DATE_', 1, 10), D, 8, DATE), *run(152, nums('OWNER_BOOK_PAGE_', 1, 10), T, 17),
+                      (162, 'PPN_2', L), (163, 'SERIES_CARD', S))
+MUNIS_CARDS[7] = card('NOTE', *[(no, nm, ty, sz) for no, (nm, ty, sz, fmt, seg) in enumerate(CARDS[7][1], 1)],
+                      *run(11, nums('NOTE_', 10, 15), T, 60))
+
+
+
+def layout(cards):
+    """position of each item: fields follow one another from byte 1"""
+    out = []
+    for name, items in cards:
+        pos, lay = 1, {}
+        for i, (nm, ty, sz, fmt, seg) in enumerate(items):
+            lay[nm] = (i + 1, ty, sz, pos)
+            pos += sz
+        out.append((name, lay, pos - 1))
+    return out
+
+
+LAYOUT = layout(CARDS)
 
 
 def pad(s, n, fill=b'\0'):
@@ -172,7 +205,7 @@ def selection():
 
 def indexes():
     """The modules' table indexes (TableIndex files), empty: a header record of NULs, as long as one record."""
-    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420), ('U202NX', 78),
+    for name, reclen in (('U111NX', 46), ('U121NX', 46), ('U133NX', 82), ('U139NX', 46), ('U155NX', 420),
                          ('U811NX', 46), ('U812NX', 46)):
         write(name + '70.USR', bytes(reclen))
 
@@ -190,6 +223,8 @@ def record(c, ppn, series, **vals):
     if c > 1:
         vals.setdefault('SERIES_CARD', series)
     for nm, v in vals.items():
+        if nm not in lay:       # a field the other layout (MUNIS_CARDS) lacks
+            continue
         no, ty, sz, pos = lay[nm]
         if ty == T:
             b = pad(v, sz)
@@ -247,7 +282,9 @@ def cards():
                               MAX_CBLD_CARD=0 if res else nser, MAX_COBY_CARD=0 if res else nser,
                               MAP_LOT=pid.replace('-', '-00-'), LAST_UPDATE='2024-07-01', MAP_ROUTE='R%s' % pid[:2],
                               STATE_CLASS='100' if res else '300', RES_AREAS=2 if res else 0, LCI=lci, CURRENT_LAND=float(land),
-                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres))
+                              CURRENT_BLDG=float(bldg), CURRENT_TOTAL=float(land + bldg), COST_LAND=float(land), ACRES=acres,
+                              DEED_BOOK=str(400 + ppn) if price else '', DEED_PAGE=str(10 * ppn) if price else '',
+                              DEED_DATE=sdate or 0.0))
         for s in range(1, nser + 1):
             share = land // nser
             recs[2].append(record(2, ppn, s, LAND_TYPE=1 if res else 3, FRONTAGE=80, DEPTH=int(acres * 43560 / 80 / nser),
@@ -261,7 +298,7 @@ def cards():
                                       GROUND_FLOOR_AREA=1120.0, RES_VALUE=bv - 12000, VECTOR_1=HOUSE[0], VECTOR_2=HOUSE[1],
                                       ADDITION_1='  10    ', ADDITION_2='  31    ', AREA_0=1120, AREA_1=192,
                                       TOTAL_LIVING_AREA=1120))
-                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1.0, OBY_VALUE_1=12000))
+                recs[4].append(record(4, ppn, s, OBY_CODE_1='GA', OBY_QTY_1=1, OBY_VALUE_1=12000))
             else:
                 recs[5].append(record(5, ppn, s, OCCUPANCY=[4, 3, 5][ppn % 3], YEAR_BUILT=1970 + ppn + s, GRADE=4,
                                       USE_CODE=['300', '310', '320'][ppn % 3], STORIES=1.0, GROSS_AREA=4800,
@@ -271,7 +308,9 @@ def cards():
                                       VECTOR_2=SHOP[1], AREA_SIZE_1=4800.0, AREA_SIZE_2=600.0))
         recs[7].append(record(7, ppn, 1, SALE_DATE=sdate or 0.0, SALE_PRICE=price, SALE_AMOUNT=float(price or 0), SALE_TYPE=1 if price else 0,
                               GRANTOR='ESTATE OF %s' % owner.split()[0] if price else '', GRANTEE=owner if price else '',
-                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else ''))
+                              DEED_BOOK_PAGE='B%d/P%d' % (400 + ppn, 10 * ppn) if price else '', SALE_DATE_1=sdate or 0.0,
+                              SALE_PRICE_1=float(price or 0), SALE_SOURCE_1=1 if price else 0,
+                              SALE_BOOK_PAGE_1='%d/%d' % (400 + ppn, 10 * ppn) if price else ''))
         recs[8].append(record(8, ppn, 1, NOTE_1='SAMPLE PARCEL %d' % ppn))
         recs[9].append(record(9, ppn, 1, COST_VALUE=land + bldg, MRKT_VAL=price or land + bldg))
     for c in range(1, 10):
@@ -280,7 +319,7 @@ def cards():
 
 def valuation():
     """Value procedure 001 (U203NX70.USR, U203N001: 64-byte lines ended by 0xFE) and the value table it includes,
-    001 (U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
+    001 (U202NX70.USR entry, 78-byte records; U202N001.USR header, U202N001 cells, Net202's layout): LAND_VALUE = TOTAL_ACRES x the rate of the LAND_USE,
     and a print line per parcel."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
@@ -290,6 +329,7 @@ def valuation():
     write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
     head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)
     head += pad('PER ACRE', 12) + bytes(108) + b''.join(struct.pack('<h', v) + bytes(22) for v in (1, 2, 3, 1))
+    write('U202NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(75) + bytes([0]) + b'001' + pad('Land rate per acre by land use', 40) + date2 + bytes(32))
     write('U202N001.USR', head)
     write('U202N001', struct.pack('<3f', 100000.0, 250000.0, 5000.0))
 
@@ -355,3 +395,20 @@ if __name__ == '__main__':
     market()
     comparables()
     salesratio()
+    # sample/munis: the dictionary and the cards 1, 7, 8 in MunisUpd's layout, and SYSTEM.INI naming its items
+    CARDS, LAYOUT, DATA = MUNIS_CARDS, layout(MUNIS_CARDS), os.path.join(os.path.dirname(DATA), 'munis')
+    os.makedirs(DATA, exist_ok=True)
+    dictionary()
+    cards()
+    for f in ['U020NB%02d.MKD' % c for c in (2, 3, 4, 5, 6, 9)] + ['U020N%s70.USR' % n for n in ('R', 'L', 'V')]:
+        os.remove(os.path.join(DATA, f))     # as in data/
+    ini = open(os.path.join(os.path.dirname(DATA), 'exe', 'SYSTEM.INI'), newline='').read()
+    for sec, old, new in (('CARD_1', 'ACCOUNT_NUMBER=11', 'ACCOUNT_NUMBER=159'), ('CARD_1', 'PROPERTY_LOCATION=9', 'PROPERTY_LOCATION=157'),
+                          ('CARD_1', 'SORT_PROPERTY_LOCATION=10', 'SORT_PROPERTY_LOCATION=158'),
+                          ('CARD_7', 'PPN_2=2\r\nSERIES_CARD=3', 'PPN_2=162\r\nSERIES_CARD=163')):
+        head = '[%s]\r\n' % sec
+        i = ini.index(head)
+        j = ini.index(old, i)
+        ini = ini[:j] + new + ini[j + len(old):]
+    with open(os.path.join(DATA, 'SYSTEM.INI'), 'w', newline='') as f:
+        f.write(ini + '\r\n[MUNIS]\r\nSERVER_NAME=MUNIS\r\n')     # records of 500 columns and LF
