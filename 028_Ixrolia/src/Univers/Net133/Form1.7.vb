@@ -77,7 +77,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             page_count = page_count + 2
 
             '2.	Lines Per Inch	(9)
-            line = LSet("2.  Lines Per Inch", 55) & Chr(optionsForm.ud_opt_lpi)
+            line = LSet("2.  Lines Per Inch", 55) & optionsForm.ud_opt_lpi.ToString
             cum_page_height = V_line_start + page_count * printFont.GetHeight(e.Graphics)
             Call what_page_to_print()
 
