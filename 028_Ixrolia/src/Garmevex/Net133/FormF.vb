@@ -330,9 +330,9 @@ Public Class FormF
                 Dim formt = New FormType(form2)
                 Call formt.ShowDialog()
 
-                ' When FormType leaves which_type as "D", this dialog stays open. Any other value
+                ' When FormType leaves which_type as "F", this dialog stays open. Any other value
                 ' closes it.
-                If form2.which_type = "D" Then
+                If form2.which_type = "F" Then
                     rb_change_type_yes.Checked = False
                     Exit Sub
                 End If

@@ -157,7 +157,7 @@ Partial Public Class FormA
 
                 ' ShowDialog blocks until FormType closes, so which_type is already set when read
                 ' here.
-                If form2.which_type = "C" Then    ' Cancelled..
+                If form2.which_type = "A" Then    ' Cancelled..
                     ' Unchecking raises CheckedChanged again, and the Checked test skips it. "No"
                     ' isn't checked again by this.
                     Me.rb_change_type_yes.Checked = False

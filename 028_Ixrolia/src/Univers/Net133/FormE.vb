@@ -85,7 +85,7 @@ Public Class FormE
                 temp_insert = New FormType(form2)
                 temp_insert.ShowDialog()
 
-                If form2.which_type = "C" Then
+                If form2.which_type = "E" Then
                     ' Unchecking re-enters this handler, which skips because Checked is now False,
                     ' so the dialog stays open.
                     Me.rb_change_type_yes.Checked = False

@@ -74,8 +74,8 @@ Public Class FormS
             End If
             Dim f As New FormType(caller_form)
             f.ShowDialog()
-            ' Only type "C" keeps this dialog open.
-            If caller_form.which_type = "C" Then
+            ' Only type "S" (no new type) keeps this dialog open.
+            If caller_form.which_type = "S" Then
                 rb_change_type_yes.Checked = False
             Else
                 Me.Close()

@@ -149,9 +149,9 @@ Public Class FormT
             If rb_change_type_yes.Checked = True Then
                 Dim formtype As New FormType(form2)
                 formtype.ShowDialog()
-                ' Type "D" keeps this dialog open, and unchecking Yes does not reopen the type
+                ' Type "T" (no new type) keeps this dialog open, and unchecking Yes does not reopen the type
                 ' dialog; any other type closes it.
-                If form2.which_type = "D" Then
+                If form2.which_type = "T" Then
                     rb_change_type_yes.Checked = False
                 Else
                     Me.Close()

@@ -419,9 +419,9 @@ exit_working_more:
             If rb_change_type_yes.Checked = True Then
                 Dim m As New FormType(form2)
                 m.ShowDialog()
-                ' If FormType sets which_type to "D", the dialog stays open. Any other choice
+                ' If FormType leaves which_type "V", the dialog stays open. Any other choice
                 ' closes it.
-                If form2.which_type = "D" Then rb_change_type_yes.Checked = False Else Me.Close()
+                If form2.which_type = "V" Then rb_change_type_yes.Checked = False Else Me.Close()
             End If
         Catch ex As Exception
             MsgBox("rb_change_type_yes_CheckedChanged rtn failed: " & ex.ToString)

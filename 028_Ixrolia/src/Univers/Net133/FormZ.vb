@@ -125,7 +125,7 @@ Public Class FormZ
 
                 dlg_type.ShowDialog()
 
-                If frm2.which_type = "D" Then 'Disc user selected but it did not go thru so reset the CheckBox
+                If frm2.which_type = "Z" Then 'Disc user selected but it did not go thru so reset the CheckBox
 
                     ' Unchecking fires this handler again, but the Checked test stops it from
                     ' reopening the dialog.
