@@ -47,7 +47,7 @@ Public Class Net133Tests
             timer.Start()
         End Sub
         Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-            For Each f As Form In Application.OpenForms
+            For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
                 If Not f.Modal OrElse Not f.Visible OrElse actions.Count = 0 Then Continue For
                 Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
@@ -92,6 +92,21 @@ Public Class Net133Tests
                    Dim boxes = Driver.All(f).OfType(Of ComboBox).OrderBy(Function(c) c.Top).ToList
                    boxes(1).Text = path
                    Driver.All(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>A line dialog: ticks Change Type (after this tick, as it opens the type list modally).</summary>
+    Private Shared ReadOnly ChangeType As Action(Of Form) =
+        Sub(f)
+            Dim yes = Driver.All(f).OfType(Of RadioButton).First(Function(r) r.Name = "rb_change_type_yes")
+            f.BeginInvoke(New MethodInvoker(Sub() yes.Checked = True))
+        End Sub
+
+    ''' <summary>The type list: picks the type with the given letter.</summary>
+    Private Shared Function PickType(ByVal letter As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim t As FormType = CType(f, FormType)
+                   t.ListBox1.SelectedIndex = Enumerable.Range(0, t.ListBox1.Items.Count).First(Function(i) t.ListBox1.Items(i).ToString.StartsWith(letter))
                End Sub
     End Function
 
@@ -188,6 +203,26 @@ Public Class Net133Tests
             editor.Close()
             Dim copy As String = list.tblIdx.indexRec("009")
             Assert.Equal(Mid(entry, 44, 1) & Mid(entry, 47), Mid(copy, 44, 1) & Mid(copy, 47))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangingALinesTypeOpensTheNewTypesDialogAndStoresItsLine()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "001", "Types")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = Owned(Of Form2)(list)
+            editor.ud = 1 : editor.ud_item_type = "Z" : editor.ud_data = "Print Zero Values Mode On "
+            editor.Process_Done_Logic()
+            editor.ListBox1.SelectedIndex = 0
+            Using New Driver(ChangeType, PickType("D"), "Done")
+                editor.Button_Modify.PerformClick()
+            End Using
+            Assert.Equal("DC-Type 01 Item 002 LEFT JUSTIFIED", RTrim(Routines.WipeOut(Mid(editor.univers_data(1), 7, 42))))
+            editor.something_changed = False
+            editor.Close()
         End Using
     End Sub
 
