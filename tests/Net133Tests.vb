@@ -306,6 +306,23 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub PrintAfterThePreviewPrintsAllThreeDefinitionPages()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("Yes", New Action(Of Form)(Sub(f) f.Close()))
+                list.PrintPreviewToolStripMenuItem.PerformClick()
+            End Using
+            ' Print in the preview window prints the same document again.
+            Dim printed As New PageCounter
+            list.PrintDocument1.PrintController = printed
+            list.PrintDocument1.Print()
+            Assert.Equal(3, printed.Pages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RunOpensTheRuntimeForTheReportAndMarksTheStation()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

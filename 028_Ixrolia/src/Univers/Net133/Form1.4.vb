@@ -14,6 +14,20 @@ Partial Public Class Form1
     ''' Only Print_Detail changes which_to_print, switching it to "c" so the next event prints the
     ''' calculations section.
     ''' </summary>
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every rendering starts at the first page, so Print from the preview window prints what
+        ' the preview showed.
+        If which_to_print <> "s" Then
+            which_to_print = "d"
+            editorForm.ud = 1
+            editorForm.udc = 1
+            doing_multi_pages_2 = False
+        End If
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+    End Sub
+
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Try
 
