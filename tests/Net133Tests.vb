@@ -227,6 +227,28 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub RenameKeepsThePageNumberOption()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "002", "Old name")
+            list.ListBox1.SelectedIndex = 0
+            list.OptionsToolStripMenuItem.PerformClick()
+            Dim options As Form4 = Owned(Of Form4)(list)
+            options.ud_opt_page_in_corner = 3
+            Using New Driver("OK")
+                options.Button_Save.PerformClick()
+            End Using
+            options.Close()
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("=New name")
+                list.RenameMenuItem.PerformClick()
+            End Using
+            Assert.Equal("New name", RTrim(Routines.WipeOut(Mid(list.tblIdx.indexRec("002"), 5, 39))))
+            Assert.Equal(Chr(3), Mid(list.tblIdx.indexRec("002"), 44, 1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditorCalculationsAndOptionsSaveToTheReportAndItsIndexEntry()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

@@ -283,7 +283,12 @@ Partial Public Class Form1
             ' InputBox returns an empty string on Cancel, so an empty entry is also treated as no
             ' change.
             If new_descrip.Length > 0 Then
+                ' renameEntry pads the description over byte 44, the page-number option; keep it.
+                Dim page_in_corner As String = Mid(tblIdx.indexRec(ultext), 44, 1)
                 tblIdx.renameEntry(ultext, new_descrip)
+                Dim work_line As String = tblIdx.indexRec(ultext)
+                Mid(work_line, 44, 1) = page_in_corner
+                tblIdx.indexRec(ultext) = work_line
                 Populate_List_Box()
             End If
             tblIdx.unlockIndex()
