@@ -344,21 +344,26 @@ Public Class Net133Tests
         End Using
     End Sub
 
+    ''' <summary>Saves, through the Options form, the options the runtime needs for the report at list position index.</summary>
+    Private Shared Sub SaveRunOptions(ByVal list As Form1, ByVal index As Integer)
+        list.ListBox1.SelectedIndex = index
+        list.OptionsToolStripMenuItem.PerformClick()
+        Dim options As Form4 = Owned(Of Form4)(list)
+        options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
+        options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
+        options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
+        Using New Driver("OK")
+            options.Button_Save.PerformClick()
+        End Using
+        options.Close()
+    End Sub
+
     <Fact>
     Public Sub RunOpensTheRuntimeForTheReportAndMarksTheStation()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddReport(list, "003", "Parcel sheet")
-            list.ListBox1.SelectedIndex = 0
-            list.OptionsToolStripMenuItem.PerformClick()
-            Dim options As Form4 = Owned(Of Form4)(list)
-            options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
-            options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
-            options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
-            Using New Driver("OK")
-                options.Button_Save.PerformClick()
-            End Using
-            options.Close()
+            SaveRunOptions(list, 0)
             list.SelfilComboBox.ComboBox.SelectedIndex = 0
             list.ListBox1.SelectedIndex = 0
             list.Button_Run.PerformClick()
