@@ -149,6 +149,27 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub TheDesktopsReportGeneratorItemOpensTheList()
+        Dim ws As String = TestData.Sample()
+        Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(ws), "exe")
+        IO.File.WriteAllText(IO.Path.Combine(exe, "UV133N76.dll"), "")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Parcels.exe"), IO.Path.Combine(exe, "Parcels.exe"))
+        ChDir(ws)
+        Dim loader As New Loader
+        GetType(Loader).GetField("splash", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(loader, New SplashScreen)
+        loader.Show()
+        Dim desktop As Ixrolia.Univers.MainMenu = Application.OpenForms.OfType(Of Ixrolia.Univers.MainMenu)().Single()
+        Try
+            desktop.Menu_Report_Generator.PerformClick()
+            Dim list As Form1 = Assert.IsType(Of Form1)(desktop.MdiChildren.Single(Function(f) CStr(f.Tag) = "Net133"))
+            Assert.True(list.Visible)
+            Assert.Single(list.SelfilComboBox.Items)            ' the sample's one Selfil table
+        Finally
+            desktop.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AddCopyRenameAndDeleteReports()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
