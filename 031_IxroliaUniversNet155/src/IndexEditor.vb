@@ -150,7 +150,7 @@ Public Class IndexEditor
         SelfilComboBox.ComboBox.SelectedIndex = indexForm.UniversMenu.SelfilSection
         ' The desktop's strip holds the list's merged menu; Mono merges one strip at a time, so that merge is
         ' reverted first (closing merges the list's back).
-        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip)
+        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip, indexForm.menuStrip)
         ToolStripManager.Merge(Me.MenuStrip1, indexForm.UniversMenu.menuStrip)
     End Sub
 
@@ -174,7 +174,7 @@ Public Class IndexEditor
         indexForm.Activate()
         indexForm.Populate_List_Box()
         indexForm.ListBox1.SelectedIndex = indexForm.return_ul
-        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip)
+        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip, Me.MenuStrip1)
         ToolStripManager.Merge(indexForm.menuStrip, indexForm.UniversMenu.menuStrip)
         Return
     End Sub
