@@ -12,12 +12,12 @@ Public Class Form4
     End Sub
 
     ''' <summary>
-    ''' Returns the next line after last_line that holds the text, wrapping to line 1, or 0.
+    ''' Returns the first line from first_line on that holds the text, wrapping to line 1, or 0.
     ''' </summary>
-    Private Function Find_Line(ByVal what As String) As Integer
+    Private Function Find_Line(ByVal what As String, ByVal first_line As Integer) As Integer
         Dim max_line As Integer = form2.univers_data_max_tables - 1
         For i As Integer = 1 To max_line
-            Dim ud As Integer = (last_line + i - 1) Mod max_line + 1
+            Dim ud As Integer = (first_line + i - 2) Mod max_line + 1
             If form2.univers_data(ud) <> Nothing AndAlso InStr(form2.univers_data(ud), what, CompareMethod.Text) > 0 Then Return ud
         Next
         Return 0
@@ -35,7 +35,7 @@ Public Class Form4
     Private Sub Button_Find_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Find_Next.Click
         If cmb_find_what.Text.Length = 0 Then Exit Sub
         Remember_Find()
-        Dim ud As Integer = Find_Line(cmb_find_what.Text)
+        Dim ud As Integer = Find_Line(cmb_find_what.Text, last_line + 1)
         If ud = 0 Then
             MsgBox("""" & cmb_find_what.Text & """ was not found.", MsgBoxStyle.Information, "Find")
         Else
@@ -48,7 +48,8 @@ Public Class Form4
         If cmb_find_what.Text.Length = 0 Then Exit Sub
         Remember_Find()
         Dim count As Integer = 0
-        Dim ud As Integer = Find_Line(cmb_find_what.Text)
+        ' Replace starts at the line Find Next selected.
+        Dim ud As Integer = Find_Line(cmb_find_what.Text, Math.Max(last_line, 1))
         If sender Is Button_Replace_All Then ud = 1
         Do While ud > 0 And ud < form2.univers_data_max_tables
             If form2.univers_data(ud) <> Nothing AndAlso InStr(form2.univers_data(ud), cmb_find_what.Text, CompareMethod.Text) > 0 Then

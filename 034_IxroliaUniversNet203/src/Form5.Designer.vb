@@ -54,6 +54,7 @@ Partial Class Form5
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Form5"
+        Me.Tag = "Form5"
         Me.Text = "Enter Line Number"
         CType(Me.num_goto, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
