@@ -1,50 +1,118 @@
 Imports Ixrolia.Univers.Net203
 
 ''' <summary>
-''' Net203 Maintain Value Procedure: the list and the editor's Find and Replace.
+''' Net203 Maintain Value Procedure on the sample (procedure 001, 13 lines): the list, the line editor and its
+''' Go To and Find and Replace.
 ''' </summary>
 Public Class Net203Tests
 
-    Private Function Routines_For(ByVal dir As String) As Routines
-        Dim uv As New Routines
-        uv.z_data_path = dir & IO.Path.DirectorySeparatorChar
-        uv.z_lsn = "001"
-        Return uv
+    ''' <summary>The desktop started on a copy of the sample as DesktopTests starts it, Maintain Value Procedure chosen; data is the data folder.</summary>
+    Private Shared Function Desktop(ByRef data As String) As MainMenu
+        Dim ws As String = TestData.Sample()
+        data = IO.Path.Combine(IO.Path.GetDirectoryName(ws), "data") & "/"
+        IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(ws), "exe", "UV203N76.dll"), "")
+        ChDir(ws)
+        Dim loader As New Loader
+        GetType(Loader).GetField("splash", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(loader, New SplashScreen)
+        loader.Show()
+        Dim desk As MainMenu = System.Windows.Forms.Application.OpenForms.OfType(Of MainMenu)().Last()
+        desk.Menu_Maintain_Value_Procedure.PerformClick()
+        Return desk
+    End Function
+
+    ''' <summary>Fills the NewTableDialog the list raises with this number and description and presses OK.</summary>
+    Private Shared Function NewTable(ByVal number As String, ByVal description As String) As EventHandler
+        Dim answer As EventHandler = Nothing
+        answer = Sub(s, e)
+                     For Each d As NewTableDialog In System.Windows.Forms.Application.OpenForms.OfType(Of NewTableDialog)().ToList()
+                         If Not d.Visible Then Continue For
+                         RemoveHandler System.Windows.Forms.Application.Idle, answer
+                         d.add_table_number.Text = number
+                         d.add_table_description.Text = description
+                         d.OK_Button.PerformClick()
+                     Next
+                 End Sub
+        AddHandler System.Windows.Forms.Application.Idle, answer
+        Return answer
     End Function
 
     <Fact>
-    Public Sub ListShowsTheProceduresOfTheIndex()
-        Dim uv As Routines = Routines_For(TestData.NewFolder())
-        IO.File.WriteAllBytes(uv.z_data_path & "U203NX" & uv.z_ver & uv.z_user, New Byte(45) {})
-        Dim idx As New TableIndex(uv.z_data_path & "U203NX" & uv.z_ver & uv.z_user, 46, 1)
-        idx.lockIndex()
-        idx.addEntry("007", "Residential land")
-        idx.unlockIndex()
-        Using list As New Form1(uv, Nothing)
-            list.Show()
-            Assert.Equal(1, list.ListBox1.Items.Count)
-            Assert.Contains("Residential land", list.ListBox1.Items(0).ToString)
-            Assert.True(list.Button_Modify.Enabled)
+    Public Sub ListCopiesAProcedureAndPrintsTheList()
+        Dim data As String = Nothing
+        Dim desk As MainMenu = Desktop(data)
+        Dim lst As Form1 = CType(desk.formList("Net203"), Form1)
+        Dim answer As EventHandler = NewTable("2", "Copy of land")
+        lst.CopyMenuItem.PerformClick()
+        RemoveHandler System.Windows.Forms.Application.Idle, answer
+        Assert.Equal(IO.File.ReadAllBytes(data & "U203N001"), IO.File.ReadAllBytes(data & "U203N002"))
+        Assert.Equal(2, lst.ListBox1.Items.Count)
+        Dim text As String = TestData.PdfText(TestData.Printout(Sub() lst.PrintMenuItem.PerformClick()))
+        Assert.Contains("Land value by land use", text)
+        Assert.Contains("Copy of land", text)
+        desk.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ModifyEditsTheLinesSavesAndGivesTheListBack()
+        Dim data As String = Nothing
+        Dim desk As MainMenu = Desktop(data)
+        CType(desk.formList("Net203"), Form1).Button_Modify.PerformClick()
+        Dim editor As Form2 = CType(desk.formList("Net203edit"), Form2)
+        Assert.False(desk.formList.Contains("Net203"))
+        Assert.Equal(13, editor.ListBox1.Items.Count)
+        desk.Menu_Maintain_Value_Procedure.PerformClick()   ' activates the open editor
+        Assert.Equal({"Net203edit"}, desk.MdiChildren.Select(Function(f) CStr(f.Tag)))
+        editor.ListBox1.ClearSelected()
+        editor.ListBox1.SelectedIndex = 2                  ' L 010
+        editor.CopyToolStripMenuItem.PerformClick()
+        editor.ListBox1.SelectedIndex = 10                 ' T 010
+        editor.PasteToolStripMenuItem.PerformClick()
+        editor.ListBox1.SelectedIndex = 0                  ' the comment line
+        Using New Answerer("Yes", "OK")
+            editor.Button_Delete.PerformClick()
+            editor.Button_Save.PerformClick()
+        End Using
+        Dim saved As String = IO.File.ReadAllText(data & "U203N001", Text.Encoding.GetEncoding(1252))
+        Assert.Equal(14, Asc(saved(0)))
+        Assert.Equal("T 010" & Chr(254), Mid(saved, 64 * 10 + 1, 6))
+        Assert.Equal("L 010" & Chr(254), Mid(saved, 64 * 11 + 1, 6))
+        editor.Close()
+        Assert.IsType(Of Form1)(desk.formList("Net203"))
+        desk.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GoToOpensOneWindowAndSelectsNothing()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using editor As New Form2(uv, Nothing, 1)
+            editor.Show()
+            editor.GoToToolStripMenuItem.PerformClick()
+            editor.GoToToolStripMenuItem.PerformClick()     ' activates the open one
+            Dim jump As Form5 = editor.OwnedForms.OfType(Of Form5)().Single()
+            jump.num_goto.Value = 12
+            jump.Button_Done.PerformClick()
+            Assert.Equal(-1, editor.ListBox1.SelectedIndex)
+            Assert.Empty(editor.OwnedForms.OfType(Of Form5)())
         End Using
     End Sub
 
     <Fact>
-    Public Sub ReplaceChangesTheNextMatchingLineAndSaveKeepsIt()
-        Dim uv As Routines = Routines_For(TestData.NewFolder())
-        Dim procedure As String = Chr(3) & StrDup(63, Chr(0)) & LSet("! first rate" & Chr(254), 64) & LSet("A @ABC aRATE * a100" & Chr(254), 64)
-        IO.File.WriteAllText(uv.z_data_path & "U203N001", procedure, Text.Encoding.GetEncoding(1252))
+    Public Sub ReplaceChangesTheLineFindNextSelected()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using editor As New Form2(uv, Nothing, 1), find As New Form4(editor)
             editor.Show()
             find.Show()
-            find.cmb_find_what.Text = "rate"
-            find.txt_replace_with.Text = "LAND"
+            find.cmb_find_what.Text = "L 0"
+            find.txt_replace_with.Text = "L 7"
+            find.Button_Find_Next.PerformClick()
+            Assert.Equal(2, editor.ListBox1.SelectedIndex)   ' line 3, L 010
             find.Button_Replace.PerformClick()
-            Assert.Equal("! first LAND", RTrim(editor.univers_data(1)))
-            Assert.Equal("A @ABC aRATE * a100", RTrim(editor.univers_data(2)))
+            Assert.Equal("L 710", RTrim(editor.univers_data(3)))
+            Assert.Equal("L 090", RTrim(editor.univers_data(12)))
             Assert.True(editor.something_changed)
             editor.Unload_Table()
         End Using
         Dim saved As String = IO.File.ReadAllText(uv.z_data_path & "U203N001", Text.Encoding.GetEncoding(1252))
-        Assert.Equal("! first LAND" & Chr(254), Mid(saved, 65, 13))
+        Assert.Equal("L 710" & Chr(254), Mid(saved, 64 * 3 + 1, 6))
     End Sub
 End Class
