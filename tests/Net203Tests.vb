@@ -115,4 +115,24 @@ Public Class Net203Tests
         Dim saved As String = IO.File.ReadAllText(uv.z_data_path & "U203N001", Text.Encoding.GetEncoding(1252))
         Assert.Equal("L 710" & Chr(254), Mid(saved, 64 * 3 + 1, 6))
     End Sub
+
+    <Fact>
+    Public Sub RoundScaleOutsideMinus10To10IsRefused()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using editor As New Form2(uv, Nothing, 1)
+            editor.Show()
+            editor.ListBox1.ClearSelected()
+            editor.ListBox1.SelectedIndex = 6
+            editor.Button_Modify.PerformClick()
+            editor.txt_command.Text = "r"
+            editor.txt_valgen_line.Text = "1016 50"
+            Using a As New Answerer("OK")
+                editor.Button_Done.PerformClick()
+                Assert.Contains(a.Texts, Function(t) t.EndsWith("Command parameter # 2 is invalid."))
+            End Using
+            editor.txt_valgen_line.Text = "1016 2"
+            editor.Button_Done.PerformClick()
+            Assert.Equal("r 1016 2", RTrim(editor.univers_data(7)))
+        End Using
+    End Sub
 End Class

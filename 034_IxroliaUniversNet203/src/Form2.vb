@@ -1799,7 +1799,7 @@ Label7:
             If Flag <> 0 Then
                 Exit Sub
             End If
-            If (Asc(Mid(Pt, Pptr)) <> 5) Then
+            If (Ptval <> 5) Then
                 GoTo Case10
             End If
 
