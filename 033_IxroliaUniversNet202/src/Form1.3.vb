@@ -451,6 +451,8 @@ Partial Public Class Form1
             '##  this routine will initiate the procedure to import a ctl characters file to text 
             '##############################################################################################
 
+            If formNotOpen("Form2") Then editorForm = New Form2(Me)
+
             If MyPath.EndsWith("\") Then
                 If doing_excel_files = False Then
                     strImportFile.FileName = MyPath & Mid(ListBox1.SelectedItem.ToString, 2, 3) & ".txt"
