@@ -181,9 +181,9 @@ Partial Public Class Form1
                 tLine = tblIdx.indexList
                 Do While tIdx < y - 3
                     ' A String compared with Nothing also matches an empty string, so empty
-                    ' entries are skipped without taking a line.
-                    If tLine(ul) <> Nothing Then
-                        line = tLine(ul)
+                    ' entries are skipped without taking a line. ul counts entries from 1.
+                    If ul <= tLine.Length AndAlso tLine(ul - 1) <> Nothing Then
+                        line = tLine(ul - 1)
                         total_height = x2 + (tIdx * printFont.GetHeight(e.Graphics))
 
                         e.Graphics.DrawString(line, printFont, Brushes.Black, x1, total_height, New StringFormat)
