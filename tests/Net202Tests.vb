@@ -110,34 +110,38 @@ Public Class Net202Tests
     End Sub
 
     <Fact>
-    Public Sub IndexEditorAndElementEditorSaveTheirChanges()
+    Public Sub IndexEditorAddsRowsAndTheElementEditorsWindowMovesDownToEditOne()
         Dim ws As String = TestData.Sample()
         Using list As Form1 = OpenList(ws)
             list.Button_Index.PerformClick()
             Dim index As Form3 = list.OwnedForms.OfType(Of Form3).Single()
-            index.ListBox1.SelectedIndex = 2
-            index.Button_Modify1.PerformClick()
-            Type(index.txt_row_value, "4", index.ListBox2)
-            index.Button_Done1.PerformClick()
+            For Each value As String In {"4", "5", "6"}
+                index.ListBox1.SelectedIndex = index.ListBox1.Items.Count - 1
+                index.Button_Insert1.PerformClick()
+                Type(index.txt_row_value, value, index.ListBox2)
+                index.Button_Done1.PerformClick()
+            Next
             Using New Answerer("OK")
                 index.Button_Save.PerformClick()
             End Using
             Dim head() As Byte = IO.File.ReadAllBytes(Data(ws) & "U202N001.USR")
-            Assert.Equal(4S, BitConverter.ToInt16(head, 168 + 2 * 24))
+            Assert.Equal(6, head(0))
+            Assert.Equal({1S, 2S, 3S, 4S, 5S, 6S}, Enumerable.Range(0, 6).Select(Function(i) BitConverter.ToInt16(head, 168 + i * 24)))
             index.Close()
 
             list.Button_Table.PerformClick()
             Dim editor As Form2 = list.OwnedForms.OfType(Of Form2).Single()
-            editor.rb_r2c1.PerformClick()
+            editor.Button_Down.PerformClick()
+            editor.rb_r5c1.PerformClick()
             editor.ListBox1.SelectedIndex = 0
             editor.Button_Modify.PerformClick()
-            Type(editor.txt_element_value, "260000", editor.txt_element_name)
+            Type(editor.txt_element_value, "7000", editor.txt_element_name)
             editor.Button_Done.PerformClick()
             Using New Answerer("OK")
                 editor.Button_Save.PerformClick()
             End Using
         End Using
-        Assert.Equal({100000.0F, 260000.0F, 5000.0F}, Cells(ws, "001"))
+        Assert.Equal({100000.0F, 250000.0F, 5000.0F, 5000.0F, 5000.0F, 7000.0F}, Cells(ws, "001"))
     End Sub
 
     <Fact>
