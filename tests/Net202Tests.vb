@@ -190,31 +190,41 @@ Public Class Net202Tests
         Assert.Equal({100000.0F, 250000.0F, 6000.0F}, Cells(ws, "001"))
     End Sub
 
+    ''' <summary>The text of this job's printout through TestData.Printout: of the PDFs that landed meanwhile, the one
+    ''' holding mark (another test's late print job may land in the same window).</summary>
+    Private Shared Function Printout(ByVal print As Action, ByVal mark As String) As String
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim before As String() = If(IO.Directory.Exists(pdfDir), IO.Directory.GetFiles(pdfDir), New String() {})
+        If TestData.Printout(print) Is Nothing Then Return Nothing
+        Return IO.Directory.GetFiles(pdfDir).Except(before).Select(AddressOf TestData.PdfText).FirstOrDefault(Function(t) t.Contains(mark))
+    End Function
+
     <Fact>
     Public Sub PrintsTheSelectedTablesGrid()
         Dim ws As String = TestData.Sample()
-        Dim text As String = TestData.PdfText(TestData.Printout(
+        Dim text As String = Printout(
             Sub()
                 Using list As Form1 = OpenList(ws), a As New Answerer("Yes", "OK")
                     list.ListBox1.SelectedIndex = 0
                     list.PrintToolStripMenuItem.PerformClick()
                 End Using
-            End Sub))
+            End Sub, "Table: 001")
         Assert.NotNull(text)
         Assert.Contains("Table: 001 Land rate per acre by land use", text)
+        Assert.Contains("Row 01 PER ACRE |01: 100000", text)
         Assert.Contains("Row 02 PER ACRE |01: 250000", text)
     End Sub
 
     <Fact>
     Public Sub PrintsTheListOfAllTables()
         Dim ws As String = TestData.Sample()
-        Dim text As String = TestData.PdfText(TestData.Printout(
+        Dim text As String = Printout(
             Sub()
                 Using list As Form1 = OpenList(ws), a As New Answerer("Yes", "OK")
                     list.ListBox1.ClearSelected()
                     list.PrintToolStripMenuItem.PerformClick()
                 End Using
-            End Sub))
+            End Sub, "Table Description                               Creation Date")
         Assert.NotNull(text)
         Assert.Contains(" 001         Land rate per acre by land use", text)
     End Sub
