@@ -87,12 +87,14 @@ Public Class Net202Tests
                 list.AddMenuItem.PerformClick()
             End Using
             Assert.True(IO.File.Exists(Data(ws) & "U202N005") AndAlso IO.File.Exists(Data(ws) & "U202N005.USR"))
+            list.OwnedForms.OfType(Of Form3).Single().Close()     ' Add opened the new table's index editor
             list.ListBox1.SelectedIndex = 0
             Using New Answerer("add_table_number=7|add_table_description=Copy of 001|OK")
                 list.CopyMenuItem.PerformClick()
             End Using
             Assert.Equal(IO.File.ReadAllBytes(Data(ws) & "U202N001"), IO.File.ReadAllBytes(Data(ws) & "U202N007"))
             Assert.Equal(IO.File.ReadAllBytes(Data(ws) & "U202N001.USR"), IO.File.ReadAllBytes(Data(ws) & "U202N007.USR"))
+            list.OwnedForms.OfType(Of Form2).Single().Close()     ' Copy opened the copy's element editor
             list.ListBox1.SelectedIndex = 2
             Using New Answerer("*=Commercial rates|OK")
                 list.RenameMenuItem.PerformClick()
@@ -140,6 +142,7 @@ Public Class Net202Tests
             Using New Answerer("OK")
                 editor.Button_Save.PerformClick()
             End Using
+            editor.Close()
         End Using
         Assert.Equal({100000.0F, 250000.0F, 5000.0F, 5000.0F, 5000.0F, 7000.0F}, Cells(ws, "001"))
     End Sub
