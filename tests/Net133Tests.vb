@@ -76,16 +76,6 @@ Public Class Net133Tests
         End Sub
     End Class
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     ''' <summary>The open-file dialog: types the file name (the middle of its three boxes) and presses Open.</summary>
     Private Shared Function OpenFile(ByVal path As String) As Action(Of Form)
         Return Sub(f)

@@ -111,16 +111,6 @@ Public Class Net134Tests
         Return pages
     End Function
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     <Fact>
     Public Sub ShowsTheReportsLinesCalculationsOptionsAndSelection()
         Using run As ReportRuntime = OpenRuntime(Sheet, SheetCalcs)

@@ -119,18 +119,6 @@ Public Class Net139Tests
         Return ""
     End Function
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        ' Held here: a page bitmap the collector takes while its Graphics draws crashes Mono.
-        Private ReadOnly page As New Drawing.Bitmap(850, 1100)
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(page)
-        End Function
-    End Class
-
     ''' <summary>Fills the first text box of the box (the InputBox's) and presses OK.</summary>
     Private Shared Function Fill(ByVal text As String) As Func(Of Form, Boolean)
         Return Function(f)

@@ -54,16 +54,6 @@ Public Class Net241Tests
         End Sub
     End Class
 
-    ''' <summary>Lays a print job's pages on bitmaps and counts them.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     Private Shared Function OpenList(ByVal uv As Routines) As Form1
         Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
         list.Show()

@@ -135,16 +135,6 @@ Public Class Net812Tests
         Assert.Equal(Chr(20) & Chr(0) & Chr(9) & Chr(0), Mid(table, 140, 4))
     End Sub
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     <Fact>
     Public Sub PrintsTheTableListingAndOneDefinition()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())

@@ -125,3 +125,16 @@ Public Class Answerer
         timer.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' Counts the pages a print job draws, on a bitmap it keeps (Mono crashes when the page's bitmap is collected while drawn on).
+''' </summary>
+Public Class PageCounter
+    Inherits Drawing.Printing.PrintController
+    Public Pages As Integer
+    Private ReadOnly page As New Drawing.Bitmap(850, 1100)
+    Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+        Pages += 1
+        Return Drawing.Graphics.FromImage(page)
+    End Function
+End Class
