@@ -1,9 +1,121 @@
 Imports Ixrolia.Univers.Net111
 
 ''' <summary>
-''' Net111 Quick Data: a spec's field edited in Maintain and saved to the parcel's card.
+''' Net111 Quick Data: the spec list and its filter, add/copy/rename/delete, the layout editor,
+''' Maintain saving an edited field to the parcel's card, and the printouts, on the sample data.
 ''' </summary>
 Public Class Net111Tests
+
+    Private Shared Function OpenList(ByVal uv As Routines) As Form1
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        Return list
+    End Function
+
+    Private Shared Function SpecFile(ByVal uv As Routines, ByVal num As String) As String
+        Return IO.File.ReadAllText(uv.z_data_path & "U111N" & num, Text.Encoding.GetEncoding(1252))
+    End Function
+
+    ''' <summary>Adds spec num through Form1's own Add, closing the editor it opens.</summary>
+    Private Shared Sub AddSpec(ByVal list As Form1, ByVal num As String, ByVal descr As String)
+        list.tblIdx.lockIndex()
+        list.ultext = num
+        list.ul = CInt(num)
+        list.Process_Add_Table(descr)
+        list.tblIdx.unlockIndex()
+        Using New Answerer("Yes")
+            list.editorForm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ListShowsTheSpecsAndTheToolbarChoosesTheFilter()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim idx As New TableIndex(uv.z_data_path & "U111NX" & uv.z_ver & uv.z_user, 46, 1)
+        idx.lockIndex()
+        idx.addEntry("004", "Owners")
+        idx.addEntry("002", "Land")
+        idx.unlockIndex()
+        Using list As Form1 = OpenList(uv)
+            Assert.Equal(2, list.ListBox1.Items.Count)
+            Assert.Matches("^ 002 +Land", list.ListBox1.Items(0).ToString)
+            Assert.Matches("^ 004 +Owners", list.ListBox1.Items(1).ToString)
+            Assert.Equal(0, list.ListBox1.SelectedIndex)
+            Assert.StartsWith("001", list.SelfilComboBox.ComboBox.Items(0).ToString)
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            Assert.Equal(0, list.UniversMenu.SelfilSection)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddCopyRenameAndDeleteChangeTheIndexAndTheSpecFiles()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddSpec(list, "007", "Owners")
+            Dim spec As String = SpecFile(uv, "007")
+            Assert.Equal(1504, spec.Length)
+            Assert.Equal("007", Mid(spec, 49, 3))
+            Assert.Equal("  UNIVERS -- (c) 1986 --", Mid(spec, 9, 24))
+
+            list.ListBox1.SelectedIndex = 0
+            list.tblIdx.lockIndex()
+            list.ultext = "012"
+            list.ul = 12
+            list.Process_Copy_Table("Copy of it")
+            list.tblIdx.unlockIndex()
+            list.editorForm.Close()
+            Assert.Equal(2, list.ListBox1.Items.Count)
+            Assert.Equal(spec, SpecFile(uv, "012"))
+
+            list.ListBox1.SelectedIndex = 1
+            Using New Answerer("=Renamed")
+                list.RenameMenuItem.PerformClick()
+            End Using
+            Assert.Matches("^ 012 +Renamed", list.ListBox1.Items(1).ToString)
+
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("Yes")
+                list.DeleteMenuItem.PerformClick()
+            End Using
+            Assert.Equal(1, list.ListBox1.Items.Count)
+            Assert.False(IO.File.Exists(uv.z_data_path & "U111N007"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorPlacesAFieldWithItsRangeAndSavesTheLayout()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddSpec(list, "005", "Values")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = list.editorForm
+            editor.num_qd_current_field.Value = 2
+            editor.cbo_srch_card_type1.SelectedIndex = 0
+            editor.cbo_srch_item_nr1.SelectedIndex = 2
+            editor.Button_Drop.PerformClick()
+            editor.txt_range_low.Focus()
+            editor.txt_range_low.Text = "10"
+            editor.txt_range_high.Focus()
+            editor.txt_range_high.Text = "20"
+            editor.txt_heading1.Focus()
+            editor.txt_heading1.Text = "Owner list"
+            editor.txt_range_low.Focus()
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Dim spec As String = SpecFile(uv, "005")
+        Assert.Equal(1504, spec.Length)
+        Assert.Equal("Owner list", Routines.WipeOut(Mid(spec, 97, 48)).TrimEnd)
+        Assert.Equal(Chr(0) & Chr(1), Mid(spec, 193, 2))
+        Assert.Equal(Chr(0) & Chr(3), Mid(spec, 241, 2))
+        Assert.Equal("10" & Chr(254), Mid(spec, 289 + 12, 3))
+        Assert.Equal("20" & Chr(254), Mid(spec, 745 + 12, 3))
+        ' Drop puts field 2 in the left column at 112, 41.
+        Assert.Equal(Routines.Convert_True_Integer_to_String(112) & Routines.Convert_True_Integer_to_String(41), Mid(spec, 1201 + 8, 8))
+    End Sub
 
     <Fact>
     Public Sub MaintainKeepsAnEditedFieldOneToTwentyAndSavesIt()
@@ -36,5 +148,37 @@ Public Class Net111Tests
         uv.card_type(0) = 1
         uv.Btrieve_Direct_Read(5, abort, eof, 1, Routines.GetPPNStr(1), maxRecs, notFound, 1)
         Assert.Equal("NEW OWNER", Routines.WipeOut(Mid(uv.DBuf(1), 34, 30)).Trim)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsTheSummaryOfAllSpecsAndTheDetailOfOne()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddSpec(list, "001", "First spec")
+            AddSpec(list, "002", "Second spec")
+            list.ListBox1.SelectedIndex = -1
+            Dim summary As String = TestData.PdfText(TestData.Printout(Sub()
+                                                                             Using New Answerer("Yes", "OK")
+                                                                                 list.PrintToolStripMenuItem.PerformClick()
+                                                                             End Using
+                                                                         End Sub))
+            ' The summary starts at the first spec and ends at the last.
+            Assert.Matches(" 001\s+First spec", summary)
+            Assert.Matches(" 002\s+Second spec", summary)
+
+            list.ul = 2
+            Dim layout As New Form2(list)
+            layout.Load_Table()
+            layout.ud_heading1 = "Second heading"
+            layout.Unload_Table()
+            list.ListBox1.SelectedIndex = 1
+            Dim detail As String = TestData.PdfText(TestData.Printout(Sub()
+                                                                            Using New Answerer("Yes", "OK")
+                                                                                list.PrintToolStripMenuItem.PerformClick()
+                                                                            End Using
+                                                                        End Sub))
+            Assert.Contains("Heading1=Second heading", detail)
+            Assert.Matches("038\s+None\s+None", detail)
+        End Using
     End Sub
 End Class

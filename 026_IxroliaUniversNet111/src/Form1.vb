@@ -609,9 +609,9 @@ Public Class Form1
                 msg_box_ret_code = MsgBox("You have selected to print all Table Listings", MsgBoxStyle.YesNo, "Print Selection")
                 If msg_box_ret_code = MsgBoxResult.Yes Then
                     printFont = New Font("Courier New", 7)
-                    ' Summary printing walks the index from position 1; ul then advances across
+                    ' Summary printing walks the index from its first entry, position 0; ul then advances across
                     ' PrintPage calls.
-                    ul = 1
+                    ul = 0
                     which_to_print = "s"
                 Else
                     Exit Sub
@@ -879,7 +879,7 @@ Public Class Form1
 
                     End If
                     ul = ul + 1
-                    If ul > tblIdx.indexCnt Then        'end of file
+                    If ul >= tblIdx.indexCnt Then        'end of file
                         ' Clearing line marks the end of the index. The test below reads it to
                         ' decide HasMorePages, so a page that filled up before the end still
                         ' reports more pages.
