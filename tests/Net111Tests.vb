@@ -151,6 +151,39 @@ Public Class Net111Tests
     End Sub
 
     <Fact>
+    Public Sub MaintainRangeCheckComparesANumericFieldByValue()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        ' Spec 001: field 1 is card 1 item 13 (LAND_USE, type 5) with range 10 to 20.
+        Dim spec As String = Routines.Pad_With_Nulls(uv.z_ver & uv.z_user, 48) & "001" & StrDup(141, Chr(0)) & _
+            Chr(1) & StrDup(47, Chr(0)) & Chr(13) & StrDup(47, Chr(0)) & _
+            "10" & Chr(254) & StrDup(453, Chr(0)) & "20" & Chr(254) & StrDup(453, Chr(0)) & _
+            Routines.Convert_True_Integer_to_String(100) & Routines.Convert_True_Integer_to_String(100) & StrDup(296, Chr(0))
+        IO.File.WriteAllText(uv.z_data_path & "U111N001", spec, Text.Encoding.GetEncoding(1252))
+        Using list As New Form1(uv, Nothing)
+            list.data_path = uv.z_data_path
+            list.ul = 1
+            list.sel.SetSelection("001")
+            Using maintain As New Form3(list)
+                maintain.Button_Save.Visible = True
+                maintain.Show()
+                maintain.Button_Next.PerformClick()
+                Dim field1 As Windows.Forms.Control = CType(GetType(Form3).GetProperty("Panel1_Textbox1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(maintain, Nothing), Windows.Forms.Control)
+                Dim leave As Reflection.MethodInfo = GetType(Form3).GetMethod("Panel1_Textbox1_to_20_Leave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                field1.Text = "100"
+                Using a As New Answerer("OK")
+                    leave.Invoke(maintain, {field1, EventArgs.Empty})
+                    Assert.Contains("outside of Range Check", a.Texts.Single)
+                End Using
+                field1.Text = "15"
+                Using a As New Answerer("OK")
+                    leave.Invoke(maintain, {field1, EventArgs.Empty})
+                    Assert.Empty(a.Texts)
+                End Using
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheSummaryOfAllSpecsAndTheDetailOfOne()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

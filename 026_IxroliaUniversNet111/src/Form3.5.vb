@@ -25,11 +25,17 @@ Partial Public Class Form3
                     Dim range_high As String
                     range_low = .ud_range_low(which_textbox)
                     range_high = .ud_range_high(which_textbox)
+                    ' String fields (type 1) are compared as text, the others by value, so 100 is
+                    ' outside 10 to 20.
+                    Dim value As Object = update_live_data_text, low As Object = range_low, high As Object = range_high
+                    If sel.nf_type(which_card - 1, which_item - 1) <> 1 Then
+                        value = Val(update_live_data_text) : low = Val(range_low) : high = Val(range_high)
+                    End If
 
                     ' The high bound is only checked when a low bound is set.
                     If .ud_range_low(which_textbox) <> Nothing Then
-                        If update_live_data_text >= .ud_range_low(which_textbox) Then
-                            If update_live_data_text <= .ud_range_high(which_textbox) Then
+                        If value >= low Then
+                            If value <= high Then
                             Else
                                 failed_range_check = True
                             End If
