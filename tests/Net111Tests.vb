@@ -184,6 +184,27 @@ Public Class Net111Tests
     End Sub
 
     <Fact>
+    Public Sub EditorKeepsItsOwnEntryWhenTheListDisplaysAnother()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddSpec(list, "001", "First")
+            AddSpec(list, "002", "Second")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Assert.Equal(1, CInt(list.tblIdx.lockCheck("001")))
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
+            list.Button_Display.PerformClick()
+            Using New Answerer("OK")
+                list.editorForm.Button_Save.PerformClick()
+            End Using
+            list.editorForm.Close()
+            Assert.Equal(0, CInt(list.tblIdx.lockCheck("001")))
+        End Using
+        Assert.Equal("001", Mid(SpecFile(uv, "001"), 49, 3))
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheSummaryOfAllSpecsAndTheDetailOfOne()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

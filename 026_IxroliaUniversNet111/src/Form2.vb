@@ -218,8 +218,9 @@ Public Class Form2
         End If
         main_form.Activate()                                      ' activate main_menu
         ' The lock is released only once closing is certain, since a cancelled close keeps editing
-        ' the same entry.
-        main_form.tblIdx.unlockEntry(main_form.ultext)
+        ' the same entry. The entry is the one in this editor's file name, since Form1 changes
+        ' ultext on its other actions.
+        main_form.tblIdx.unlockEntry(Mid(univers_data_file_id, 6, 3))
         main_form.ListBox1.SelectedIndex = main_form.return_ul    ' return ListBox to selected item
     End Sub
 
@@ -1524,9 +1525,9 @@ Public Class Form2
             ' Needs Load_Table to have filled this buffer first; the 48 bytes go back exactly as
             ' they were read.
             FilePut(1, Me.univers_data_first_buffer) ' move the data back in skipping the same number of bytes
-            ' These three digits fill the 3 bytes that Load_Table skips. An entry number above 999
-            ' would format as four digits and shift everything after it.
-            FilePut(1, Format(main_form.ul, "000"))
+            ' These three digits, the entry number in this editor's file name, fill the 3 bytes that
+            ' Load_Table skips.
+            FilePut(1, Mid(univers_data_file_id, 6, 3))
             ' One byte per length. CByte throws above 255 characters, and the heading boxes'
             ' MaxLength of 40 keeps typed headings well below that.
             FilePut(1, CByte(Len(Me.ud_heading1)))
