@@ -205,6 +205,24 @@ Public Class Net111Tests
     End Sub
 
     <Fact>
+    Public Sub MaintainStaysOffForAUserWithoutWriteRights()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        uv.security_is_on = True
+        uv.user_rw = 100
+        Dim idx As New TableIndex(uv.z_data_path & "U111NX" & uv.z_ver & uv.z_user, 46, 1)
+        idx.lockIndex()
+        idx.addEntry("001", "First")
+        idx.addEntry("002", "Second")
+        idx.unlockIndex()
+        Using list As Form1 = OpenList(uv)
+            Assert.False(list.Button_Maintain.Enabled)
+            list.ListBox1.SelectedIndex = 1
+            Assert.True(list.Button_Display.Enabled)
+            Assert.False(list.Button_Maintain.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheSummaryOfAllSpecsAndTheDetailOfOne()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

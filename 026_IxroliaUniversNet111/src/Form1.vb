@@ -197,7 +197,8 @@ Public Class Form1
             CopyContextMenuItem.Enabled = True
             RenameContextMenuItem.Enabled = True
 
-            Button_Maintain.Enabled = True
+            ' Maintain needs write rights (user_rw 238) when security is on, as at load.
+            Button_Maintain.Enabled = Not (rtn.security_is_on AndAlso rtn.user_rw < 238)
             Button_Display.Enabled = True
         End If
     End Sub
