@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Ixrolia.Univers.Net232
 
 ''' <summary>
@@ -23,5 +24,75 @@ Public Class Net232Tests
         Assert.Equal("0101-001", Text.Encoding.ASCII.GetString(data, 0, 8))
         Assert.Equal(0.0, BitConverter.ToDouble(data, 300))
         Assert.True(BitConverter.ToDouble(data, 308) > 0)
+    End Sub
+    ''' <summary>Runs act while a timer answers the next modal box of type T with answer.</summary>
+    Private Shared Sub Answer(Of T As Form)(ByVal answer As Action(Of T), ByVal act As Action)
+        Dim seen As Integer = 0
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       ' The box is answered a few ticks after it shows, once its Shown handler has run.
+                                       Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                                       If f IsNot Nothing Then seen += 1
+                                       If seen = 4 Then timer.Stop() : answer(f)
+                                   End Sub
+            timer.Start()
+            act()
+        End Using
+    End Sub
+
+    ''' <summary>File > Open through IndexDialog, choosing the first format (001).</summary>
+    Private Shared Sub OpenFirst(ByVal f As MXForm)
+        Answer(Of IndexDialog)(Sub(d)
+                                   d.ListBox1.SelectedIndex = 0
+                                   d.OK_Button.PerformClick()
+                               End Sub, AddressOf f.OpenToolStripMenuItem.PerformClick)
+    End Sub
+
+    ''' <summary>File > Open lists U232NX; a row deleted in the grid and Save As 007 writes U232N007 and its U232NX entry.</summary>
+    <Fact>
+    Public Sub OpenEditSaveAsWritesFormatAndIndexEntry()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using f As New MXForm(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+            f.Show()
+            OpenFirst(f)
+            Dim orig As New MarketExtract(uv, New Selfil(uv))
+            orig.Load("001")
+            Dim rows As Integer = orig.MXrecs.Count
+            Assert.Equal(rows + 1, f.DataGridView1.Rows.Count)
+            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells(1)
+            Using New Answerer("Yes")
+                f.DeleteMenuItem.PerformClick()
+            End Using
+            Answer(Of SaveAsDialog)(Sub(d)
+                                        d.IndexTextBox.Text = "7"
+                                        d.DescrTextBox.Text = "Edited copy"
+                                        d.OK_Button.PerformClick()
+                                    End Sub, AddressOf f.SaveAsToolStripMenuItem.PerformClick)
+            Dim saved As New MarketExtract(uv, New Selfil(uv))
+            saved.Load("007")
+            Assert.Equal(rows - 1, saved.MXrecs.Count)
+            Assert.Equal(1, saved.MXrecs(0).ItemPos)
+            Dim nx As New TableIndex(uv.z_data_path & "U232NX" & uv.z_ver & uv.z_user, 46, uv.lsn)
+            Assert.Contains(nx.indexList, Function(e) e.StartsWith(" 007") AndAlso e.Contains("Edited copy"))
+            Using New Answerer("Yes")
+                f.Close()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>File > Print shows the format's grid rows in the report viewer.</summary>
+    <Fact>
+    Public Sub PrintViewsTheFormatRows()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using f As New MXForm(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+            f.Show()
+            OpenFirst(f)
+            f.PrintToolStripMenuItem.PerformClick()
+            Dim viewer As MXreportViewer = Application.OpenForms.OfType(Of MXreportViewer).Single
+            Dim shown = CType(viewer.MXdataBindingSource.DataSource, List(Of MXdata))
+            Assert.Equal(f.DataGridView1.Rows.Count - 1, shown.Count)
+            Assert.Equal(CStr(f.DataGridView1.Rows(0).Cells(3).Value), shown(0).Name)
+            viewer.Close()
+        End Using
     End Sub
 End Class
