@@ -340,8 +340,8 @@ def market():
     total acres, total value and total living area."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U232NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('MARKET VALUATION', 40) + date2)
-    recs = [(1, 2, 'PARCEL_ID', b'T', 0, 30, 1), (7, 5, 'SALE_PRICE', b'N', 1, 4, 1), (7, 4, 'SALE_DATE', b'N', 1, 4, 2),
-            (1, 15, 'TOTAL_ACRES', b'N', 1, 4, 3), (1, 18, 'TOTAL_VALUE', b'N', 1, 4, 4), (3, 138, 'TOTAL_LIVING_AREA', b'N', 1, 4, 5)]
+    recs = [(1, 2, 'PARCEL_ID', b'T', 1, 30, 1), (7, 5, 'SALE_PRICE', b'N', 0, 4, 1), (7, 4, 'SALE_DATE', b'N', 0, 4, 2),
+            (1, 15, 'TOTAL_ACRES', b'N', 0, 4, 3), (1, 18, 'TOTAL_VALUE', b'N', 0, 4, 4), (3, 138, 'TOTAL_LIVING_AREA', b'N', 0, 4, 5)]
     write('U232N001', pad(SIG.replace(b'70', b'76'), 32) + b''.join(bytes([c, i]) + pad(n, 20) + t + bytes([f]) +
                                                                struct.pack('<hh', sz, ps) + bytes(4) for c, i, n, t, f, sz, ps in recs))
 

@@ -11,8 +11,8 @@ Public Class Net232Tests
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim sel As New Selfil(uv, "001")
         Dim mx As New MarketExtract(uv, sel)
-        Dim id As New MarketExtract.MXrecord With {.CardType = 1, .ItemNumbr = 2, .ItemName = "PARCEL_ID", .Datatype = "T"c, .DataFormat = 0, .ItemSize = 8, .ItemPos = 1}
-        Dim total As New MarketExtract.MXrecord With {.CardType = 1, .ItemNumbr = 18, .ItemName = "TOTAL_VALUE", .Datatype = "N"c, .DataFormat = 1, .ItemSize = 4, .ItemPos = 2}
+        Dim id As New MarketExtract.MXrecord With {.CardType = 1, .ItemNumbr = 2, .ItemName = "PARCEL_ID", .Datatype = "T"c, .DataFormat = 1, .ItemSize = 8, .ItemPos = 1}
+        Dim total As New MarketExtract.MXrecord With {.CardType = 1, .ItemNumbr = 18, .ItemName = "TOTAL_VALUE", .Datatype = "N"c, .DataFormat = 0, .ItemSize = 4, .ItemPos = 2}
         mx.save("005", New List(Of MarketExtract.MXrecord) From {id, total})
         mx.Load("005")
         Dim extract As String = uv.z_data_path & "mdsada.dat"
