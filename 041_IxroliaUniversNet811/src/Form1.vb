@@ -1150,12 +1150,12 @@ Public Class Form1
                             Case Is = 2
                                 Dim short_value As Short
                                 ' Types 2, 3, 4 and 9 read the first 2, 4, 8 and 4 bytes of each
-                                ' limit as a Short, Single, Double and Integer.
-                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.ud_low_limit, 1, 2))
+                                ' limit slot of the record (bytes 7, 17, 27) as a Short, Single, Double and Integer.
+                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.univers_data(editorForm.ud), 7, 2))
                                 lowRange = short_value.ToString
-                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.ud_high_limit, 1, 2))
+                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.univers_data(editorForm.ud), 17, 2))
                                 highRange = short_value.ToString
-                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.ud_default_limit, 1, 2))
+                                short_value = Routines.Convert_String_to_Integer(Mid(editorForm.univers_data(editorForm.ud), 27, 2))
                                 defRange = short_value.ToString
                                 ' A format byte above 127 is shown as packed. For example, 130
                                 ' prints "Pkd .130" and 2 prints "Unp .2".
@@ -1168,11 +1168,11 @@ Public Class Form1
 
                             Case Is = 3
                                 Dim int_value As Single
-                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.ud_low_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.univers_data(editorForm.ud), 7, 4))
                                 lowRange = int_value.ToString
-                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.ud_high_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.univers_data(editorForm.ud), 17, 4))
                                 highRange = int_value.ToString
-                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.ud_default_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_Single(Mid(editorForm.univers_data(editorForm.ud), 27, 4))
                                 defRange = int_value.ToString
                                 If editorForm.ud_data_format > 127 Then
                                     formatCode = "Pkd ." & editorForm.ud_data_format
@@ -1182,11 +1182,11 @@ Public Class Form1
 
                             Case Is = 4
                                 Dim dubl_value As Double
-                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.ud_low_limit, 1, 8))
+                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.univers_data(editorForm.ud), 7, 8))
                                 lowRange = dubl_value.ToString
-                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.ud_high_limit, 1, 8))
+                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.univers_data(editorForm.ud), 17, 8))
                                 highRange = dubl_value.ToString
-                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.ud_default_limit, 1, 8))
+                                dubl_value = Routines.Convert_String_to_Double(Mid(editorForm.univers_data(editorForm.ud), 27, 8))
                                 defRange = dubl_value.ToString
                                 If editorForm.ud_data_format > 127 Then
                                     formatCode = "Pkd ." & editorForm.ud_data_format
@@ -1198,21 +1198,21 @@ Public Class Form1
                             ' limit.
                             Case Is = 5, 7
                                 Dim int_value As Integer
-                                int_value = Asc(Mid(editorForm.ud_low_limit, 1, 1))
+                                int_value = Asc(Mid(editorForm.univers_data(editorForm.ud), 7, 1))
                                 lowRange = int_value.ToString
-                                int_value = Asc(Mid(editorForm.ud_high_limit, 1, 1))
+                                int_value = Asc(Mid(editorForm.univers_data(editorForm.ud), 17, 1))
                                 highRange = int_value.ToString
-                                int_value = Asc(Mid(editorForm.ud_default_limit, 1, 1))
+                                int_value = Asc(Mid(editorForm.univers_data(editorForm.ud), 27, 1))
                                 defRange = int_value.ToString
                                 formatCode = " "
 
                             Case Is = 9
                                 Dim int_value As Integer
-                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.ud_low_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.univers_data(editorForm.ud), 7, 4))
                                 lowRange = int_value.ToString
-                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.ud_high_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.univers_data(editorForm.ud), 17, 4))
                                 highRange = int_value.ToString
-                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.ud_default_limit, 1, 4))
+                                int_value = Routines.Convert_String_to_True_Integer(Mid(editorForm.univers_data(editorForm.ud), 27, 4))
                                 defRange = int_value.ToString
                                 If editorForm.ud_data_format > 127 Then
                                     formatCode = "Pkd ." & editorForm.ud_data_format

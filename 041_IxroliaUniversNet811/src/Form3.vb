@@ -55,41 +55,46 @@ Public Class Form3
         Dim abort As Object = 0, eofile As Object = 0, max_rcds As Object = 0
         Dim not_found As Object = False, series_present As Object = False
         Dim updated, missing, read_count As Integer
-        Dim lines() As String = File.ReadAllLines(input_pathfile, System.Text.Encoding.GetEncoding(1252))
-        ' The base card and every card the import writes are opened.
-        Array.Clear(rtn.card_type, 0, rtn.card_type.Length)
-        rtn.card_type(0) = 1
-        Dim c As Integer = 1
-        For ud As Integer = 2 To LastLine()
-            Decode_Line(ud)
-            If table.ud_card_type > 1 And Array.IndexOf(rtn.card_type, table.ud_card_type) < 0 And c <= 8 Then
-                rtn.card_type(c) = table.ud_card_type
-                c += 1
-            End If
-        Next
-        ProgressBar1.Maximum = Math.Max(lines.Length, 1)
-        Decode_Line(1)
-        For Each input_line As String In lines
-            If quit_requested Then Exit For
-            read_count += 1
-            Dim key As String = Routines.Pad_With_Nulls(RTrim(Mid(input_line, table.ud_data_starting_pos, table.ud_data_field_size)), table.ud_data_field_size)
-            rtn.Btrieve_Normal_Read(5, abort, eofile, 2, key, max_rcds, not_found, 1, series_present)
-            If not_found Or rtn.DBuf(1) Is Nothing Then
-                missing += 1
-            Else
-                For ud As Integer = 2 To LastLine()
-                    Decode_Line(ud)
-                    Put_Field(Mid(input_line, table.ud_data_starting_pos, table.ud_data_field_size))
-                Next
-                rtn.Btrieve_Update(abort, eofile, 2, key, main_form.selfil_line(main_form.u011_current_selfil), 1, series_present)
-                updated += 1
-            End If
+        Try
+            Dim lines() As String = File.ReadAllLines(input_pathfile, System.Text.Encoding.GetEncoding(1252))
+            ' The base card and every card the import writes are opened.
+            Array.Clear(rtn.card_type, 0, rtn.card_type.Length)
+            rtn.card_type(0) = 1
+            Dim c As Integer = 1
+            For ud As Integer = 2 To LastLine()
+                Decode_Line(ud)
+                If table.ud_card_type > 1 And Array.IndexOf(rtn.card_type, table.ud_card_type) < 0 And c <= 8 Then
+                    rtn.card_type(c) = table.ud_card_type
+                    c += 1
+                End If
+            Next
+            ProgressBar1.Maximum = Math.Max(lines.Length, 1)
             Decode_Line(1)
-            ProgressBar1.Value = read_count
-            lbl_status.Text = "Read " & read_count & "   Updated " & updated & "   Not found " & missing
-            Application.DoEvents()
-        Next
-        rtn.Btrieve_Close(abort, eofile)
+            For Each input_line As String In lines
+                If quit_requested Then Exit For
+                read_count += 1
+                Dim key As String = Routines.Pad_With_Nulls(RTrim(Mid(input_line, table.ud_data_starting_pos, table.ud_data_field_size)), table.ud_data_field_size)
+                rtn.Btrieve_Normal_Read(5, abort, eofile, 2, key, max_rcds, not_found, 1, series_present)
+                If not_found Or rtn.DBuf(1) Is Nothing Then
+                    missing += 1
+                Else
+                    For ud As Integer = 2 To LastLine()
+                        Decode_Line(ud)
+                        Put_Field(Mid(input_line, table.ud_data_starting_pos, table.ud_data_field_size))
+                    Next
+                    rtn.Btrieve_Update(abort, eofile, 2, key, main_form.selfil_line(main_form.u011_current_selfil), 1, series_present)
+                    updated += 1
+                End If
+                Decode_Line(1)
+                ProgressBar1.Value = read_count
+                lbl_status.Text = "Read " & read_count & "   Updated " & updated & "   Not found " & missing
+                Application.DoEvents()
+            Next
+        Catch ex As Exception
+            MsgBox("Import_File rtn failed: " & ex.ToString)
+        Finally
+            rtn.Btrieve_Close(abort, eofile)
+        End Try
         Return updated
     End Function
 
@@ -114,6 +119,7 @@ Public Class Form3
     Private Sub Put_Field(ByVal field As String)
         Dim card As Integer = table.ud_card_type
         Dim item As Integer = table.ud_item_nr
+        If rtn.DBuf(card) Is Nothing Then Exit Sub 'the parcel has no such card
         Dim nf_type As Byte = main_form.nf_type(card - 1, item - 1)
         Dim nf_size As Integer = main_form.nf_size(card - 1, item - 1)
         Dim decimals As Integer = table.ud_data_format And 127
