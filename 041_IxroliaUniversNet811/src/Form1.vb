@@ -769,7 +769,7 @@ Public Class Form1
                     'Selected item to print is all
                     'Univers printing variables
                     printFont = New Font("Courier New", 7)
-                    ' For the summary ul is the cursor through the table numbers and starts at 1.
+                    ' For the summary ul is the cursor through the index list entries and starts at 1.
                     ul = 1
                     which_to_print = "s"
                 Else
@@ -1381,10 +1381,10 @@ Public Class Form1
 
                 While count < linesPerPage - 3
 
-                    ' Numbers with no index entry are skipped without using a row.
-                    If aa(ul) <> Nothing Then
+                    ' ul counts the entries of the list from 1; an empty list prints no row.
+                    If ul <= aa.Length AndAlso aa(ul - 1) <> Nothing Then
 
-                        line = aa(ul)
+                        line = aa(ul - 1)
                         yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
                         e.Graphics.DrawString(line, printFont, System.Drawing.Brushes.Black, leftMargin, yPos, New StringFormat)
                         '
@@ -1393,9 +1393,9 @@ Public Class Form1
                     End If
 
                     ul += 1
-                    ' Table numbers run from 1 to 999; reaching 1000 ends the summary and sets the
-                    ' end marker tested below.
-                    If ul = 1000 Then
+                    ' Passing the last entry ends the summary and sets the end marker tested
+                    ' below.
+                    If ul > aa.Length Then
                         line = Nothing
                         Exit While
                     End If
