@@ -47,7 +47,7 @@ Public Class Net133Tests
             timer.Start()
         End Sub
         Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
-            For Each f As Form In Application.OpenForms
+            For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
                 If Not f.Modal OrElse Not f.Visible OrElse actions.Count = 0 Then Continue For
                 Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Texts.Add(f.Text & ": " & If(msg Is Nothing, "", CStr(msg.GetValue(f))))
@@ -76,22 +76,27 @@ Public Class Net133Tests
         End Sub
     End Class
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     ''' <summary>The open-file dialog: types the file name (the middle of its three boxes) and presses Open.</summary>
     Private Shared Function OpenFile(ByVal path As String) As Action(Of Form)
         Return Sub(f)
                    Dim boxes = Driver.All(f).OfType(Of ComboBox).OrderBy(Function(c) c.Top).ToList
                    boxes(1).Text = path
                    Driver.All(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>A line dialog: ticks Change Type (after this tick, as it opens the type list modally).</summary>
+    Private Shared ReadOnly ChangeType As Action(Of Form) =
+        Sub(f)
+            Dim yes = Driver.All(f).OfType(Of RadioButton).First(Function(r) r.Name = "rb_change_type_yes")
+            f.BeginInvoke(New MethodInvoker(Sub() yes.Checked = True))
+        End Sub
+
+    ''' <summary>The type list: picks the type with the given letter.</summary>
+    Private Shared Function PickType(ByVal letter As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim t As FormType = CType(f, FormType)
+                   t.ListBox1.SelectedIndex = Enumerable.Range(0, t.ListBox1.Items.Count).First(Function(i) t.ListBox1.Items(i).ToString.StartsWith(letter))
                End Sub
     End Function
 
@@ -131,6 +136,27 @@ Public Class Net133Tests
             calcs.Button_Save.PerformClick()
         End Using
         calcs.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheDesktopsReportGeneratorItemOpensTheList()
+        Dim ws As String = TestData.Sample()
+        Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(ws), "exe")
+        IO.File.WriteAllText(IO.Path.Combine(exe, "UV133N76.dll"), "")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Parcels.exe"), IO.Path.Combine(exe, "Parcels.exe"))
+        ChDir(ws)
+        Dim loader As New Loader
+        GetType(Loader).GetField("splash", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(loader, New SplashScreen)
+        loader.Show()
+        Dim desktop As Ixrolia.Univers.MainMenu = Application.OpenForms.OfType(Of Ixrolia.Univers.MainMenu)().Single()
+        Try
+            desktop.Menu_Report_Generator.PerformClick()
+            Dim list As Form1 = Assert.IsType(Of Form1)(desktop.MdiChildren.Single(Function(f) CStr(f.Tag) = "Net133"))
+            Assert.True(list.Visible)
+            Assert.Single(list.SelfilComboBox.Items)            ' the sample's one Selfil table
+        Finally
+            desktop.Close()
+        End Try
     End Sub
 
     <Fact>
@@ -188,6 +214,48 @@ Public Class Net133Tests
             editor.Close()
             Dim copy As String = list.tblIdx.indexRec("009")
             Assert.Equal(Mid(entry, 44, 1) & Mid(entry, 47), Mid(copy, 44, 1) & Mid(copy, 47))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangingALinesTypeOpensTheNewTypesDialogAndStoresItsLine()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "001", "Types")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = Owned(Of Form2)(list)
+            editor.ud = 1 : editor.ud_item_type = "Z" : editor.ud_data = "Print Zero Values Mode On "
+            editor.Process_Done_Logic()
+            editor.ListBox1.SelectedIndex = 0
+            Using New Driver(ChangeType, PickType("D"), "Done")
+                editor.Button_Modify.PerformClick()
+            End Using
+            Assert.Equal("DC-Type 01 Item 002 LEFT JUSTIFIED", RTrim(Routines.WipeOut(Mid(editor.univers_data(1), 7, 42))))
+            editor.something_changed = False
+            editor.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameKeepsThePageNumberOption()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "002", "Old name")
+            list.ListBox1.SelectedIndex = 0
+            list.OptionsToolStripMenuItem.PerformClick()
+            Dim options As Form4 = Owned(Of Form4)(list)
+            options.ud_opt_page_in_corner = 3
+            Using New Driver("OK")
+                options.Button_Save.PerformClick()
+            End Using
+            options.Close()
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("=New name")
+                list.RenameMenuItem.PerformClick()
+            End Using
+            Assert.Equal("New name", RTrim(Routines.WipeOut(Mid(list.tblIdx.indexRec("002"), 5, 39))))
+            Assert.Equal(Chr(3), Mid(list.tblIdx.indexRec("002"), 44, 1))
         End Using
     End Sub
 
@@ -271,20 +339,42 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub PrintAfterThePreviewPrintsAllThreeDefinitionPages()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            TwoLinesAndACalc(list)
+            list.ListBox1.SelectedIndex = 0
+            Using New Driver("Yes", New Action(Of Form)(Sub(f) f.Close()))
+                list.PrintPreviewToolStripMenuItem.PerformClick()
+            End Using
+            ' Print in the preview window prints the same document again.
+            Dim printed As New PageCounter
+            list.PrintDocument1.PrintController = printed
+            list.PrintDocument1.Print()
+            Assert.Equal(3, printed.Pages)
+        End Using
+    End Sub
+
+    ''' <summary>Saves, through the Options form, the options the runtime needs for the report at list position index.</summary>
+    Private Shared Sub SaveRunOptions(ByVal list As Form1, ByVal index As Integer)
+        list.ListBox1.SelectedIndex = index
+        list.OptionsToolStripMenuItem.PerformClick()
+        Dim options As Form4 = Owned(Of Form4)(list)
+        options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
+        options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
+        options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
+        Using New Driver("OK")
+            options.Button_Save.PerformClick()
+        End Using
+        options.Close()
+    End Sub
+
+    <Fact>
     Public Sub RunOpensTheRuntimeForTheReportAndMarksTheStation()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddReport(list, "003", "Parcel sheet")
-            list.ListBox1.SelectedIndex = 0
-            list.OptionsToolStripMenuItem.PerformClick()
-            Dim options As Form4 = Owned(Of Form4)(list)
-            options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
-            options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
-            options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
-            Using New Driver("OK")
-                options.Button_Save.PerformClick()
-            End Using
-            options.Close()
+            SaveRunOptions(list, 0)
             list.SelfilComboBox.ComboBox.SelectedIndex = 0
             list.ListBox1.SelectedIndex = 0
             list.Button_Run.PerformClick()

@@ -135,16 +135,6 @@ Public Class Net812Tests
         Assert.Equal(Chr(20) & Chr(0) & Chr(9) & Chr(0), Mid(table, 140, 4))
     End Sub
 
-    ''' <summary>Counts the pages a print job lays out, drawn on bitmaps instead of a printer.</summary>
-    Private Class PageCounter
-        Inherits Drawing.Printing.PrintController
-        Public Pages As Integer
-        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
-            Pages += 1
-            Return Drawing.Graphics.FromImage(New Drawing.Bitmap(850, 1100))
-        End Function
-    End Class
-
     <Fact>
     Public Sub PrintsTheTableListingAndOneDefinition()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
@@ -167,6 +157,32 @@ Public Class Net812Tests
             End Using
             Assert.Equal(2, pages.Pages)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintingATableWhileItsEditorIsOpenKeepsTheEditorsUnsavedLines()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            list.tblIdx.lockIndex()
+            list.ultext = "001"
+            list.ul = 1
+            list.Process_Add_Table("Edited")
+            list.tblIdx.unlockIndex()
+            Dim editor As Form2 = list.editorForm
+            editor.ListBox1.SelectedIndex = 0
+            editor.Button_Insert.PerformClick()
+            editor.Button_Done.PerformClick()
+            list.PrintDocument1.PrintController = New PageCounter
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("Yes", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+            End Using
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Assert.Equal(48 * 3, TableFile(uv, "001").Length)
     End Sub
 
     ''' <summary>Runs table 001 over Selfil 001 (all parcels) from Form1's Execute, returning the output lines.</summary>
@@ -210,5 +226,23 @@ Public Class Net812Tests
         End Using
         ' The choice is kept in the table's header byte 46.
         Assert.Equal(Chr(6), Mid(TableFile(uv, "001"), 46, 1))
+    End Sub
+
+    <Fact>
+    Public Sub ExportRefusesATableAnotherStationIsEditing()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "001", "Busy")
+            Dim other As New TableIndex(uv.z_data_path & "U812NX70.USR", 46, 2)
+            other.lockEntry("001")
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 0
+            Using a As New Answerer("OK")
+                list.Button_Execute.PerformClick()
+                Application.DoEvents()
+                Assert.Contains("locked by another user", a.Texts.Single)
+            End Using
+            Assert.True(list.runForm.IsDisposed)
+        End Using
     End Sub
 End Class

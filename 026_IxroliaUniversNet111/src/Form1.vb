@@ -197,7 +197,8 @@ Public Class Form1
             CopyContextMenuItem.Enabled = True
             RenameContextMenuItem.Enabled = True
 
-            Button_Maintain.Enabled = True
+            ' Maintain needs write rights (user_rw 238) when security is on, as at load.
+            Button_Maintain.Enabled = Not (rtn.security_is_on AndAlso rtn.user_rw < 238)
             Button_Display.Enabled = True
         End If
     End Sub
@@ -609,9 +610,9 @@ Public Class Form1
                 msg_box_ret_code = MsgBox("You have selected to print all Table Listings", MsgBoxStyle.YesNo, "Print Selection")
                 If msg_box_ret_code = MsgBoxResult.Yes Then
                     printFont = New Font("Courier New", 7)
-                    ' Summary printing walks the index from position 1; ul then advances across
+                    ' Summary printing walks the index from its first entry, position 0; ul then advances across
                     ' PrintPage calls.
-                    ul = 1
+                    ul = 0
                     which_to_print = "s"
                 Else
                     Exit Sub
@@ -879,7 +880,7 @@ Public Class Form1
 
                     End If
                     ul = ul + 1
-                    If ul > tblIdx.indexCnt Then        'end of file
+                    If ul >= tblIdx.indexCnt Then        'end of file
                         ' Clearing line marks the end of the index. The test below reads it to
                         ' decide HasMorePages, so a page that filled up before the end still
                         ' reports more pages.
