@@ -1,4 +1,5 @@
 Imports Ixrolia.Univers.Net401
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' Net401 Cross Tabs: a definition run over the selected parcels and printed.
@@ -39,5 +40,58 @@ Public Class Net401Tests
         ' Neighbourhoods 1 and 3 by land use 1 (residential) and 2 (commercial): 4+1, 2 and 3 parcel records.
         Assert.Matches("1 +-2 +1 \| +\| +4 +\| +1 +\|", text)
         Assert.Matches("Column Total +1 \| +\| +6 +\| +4 +\|", text)
+    End Sub
+
+    ''' <summary>Types into a box the way a user does: focus, text, then on to the next box (Leave keeps it).</summary>
+    Private Shared Sub Type(ByVal box As Control, ByVal value As String, ByVal nextBox As Control)
+        box.Focus() : Application.DoEvents()
+        box.Text = value
+        nextBox.Focus() : Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Choose(ByVal combo As ComboBox, ByVal item As Integer)
+        combo.SelectedIndex = combo.Items.Cast(Of Object).ToList.FindIndex(Function(x) x.ToString.StartsWith(item & " "))
+    End Sub
+
+    <Fact>
+    Public Sub DescriptionTypedEditedInForm2AndSavedAsTheRecord()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.DataGridView1.CurrentCell = list.DataGridView1.Rows(1).Cells(1)
+        list.DataGridView1.CurrentCell.Value = "LAND USE BY NBHD"
+        Dim edited As Boolean
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim ed As Form2 = Application.OpenForms.OfType(Of Form2).FirstOrDefault
+                                   If ed Is Nothing OrElse Not ed.Visible OrElse edited Then Exit Sub
+                                   edited = True : timer.Stop()
+                                   Choose(ed.cbo_srch_item_nr1, 13)
+                                   Choose(ed.cbo_srch_item_nr2, 12)
+                                   Choose(ed.cbo_srch_item_nr3, 18)
+                                   Type(ed.txt_vertical_break1, "5", ed.txt_vertical_break2)
+                                   Type(ed.txt_vertical_break2, "2", ed.txt_vertical_break3)
+                                   Type(ed.txt_vertical_break3, "9", ed.txt_horizontal_break1)
+                                   Type(ed.txt_horizontal_break1, "3", ed.txt_horizontal_break2)
+                                   Type(ed.txt_horizontal_break2, "1", ed.cb_frequency1)
+                                   ed.cb_frequency1.Checked = False : ed.cb_frequency2.Focus() : Application.DoEvents()
+                                   ed.cb_frequency2.Checked = True : ed.ButtonOK.Focus() : Application.DoEvents()
+                                   ed.ButtonOK.PerformClick()
+                               End Sub
+        timer.Start()
+        list.ModifyMenuItem.PerformClick()
+        timer.Dispose()
+        list.SaveToolStripMenuItem.PerformClick()
+        list.Close()
+        Dim data As String = IO.File.ReadAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, System.Text.Encoding.GetEncoding(1252))
+        Assert.Equal(15 * 433, data.Length)
+        Dim rec As String = Mid(data, 434, 433)
+        Assert.Equal(Chr(1) & Chr(13), Mid(rec, 1, 2))
+        Assert.Equal({"2", "5", "9", "", "", "", ""}, Enumerable.Range(0, 7).Select(Function(b) Routines.WipeOut(Mid(rec, b * 30 + 3, 30)).Trim).ToArray)
+        Assert.Equal(Chr(1) & Chr(12), Mid(rec, 213, 2))
+        Assert.Equal({"1", "3", "", "", "", ""}, Enumerable.Range(0, 6).Select(Function(b) Routines.WipeOut(Mid(rec, b * 30 + 215, 30)).Trim).ToArray)
+        Assert.Equal("LAND USE BY NBHD", Routines.WipeOut(Mid(rec, 395, 30)).Trim)
+        Assert.Equal(" 2     " & Chr(1) & Chr(18), Mid(rec, 425, 9))
+        Assert.Equal(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), Mid(data, 867, 433))
     End Sub
 End Class
