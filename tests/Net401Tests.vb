@@ -94,4 +94,30 @@ Public Class Net401Tests
         Assert.Equal(" 2     " & Chr(1) & Chr(18), Mid(rec, 425, 9))
         Assert.Equal(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), Mid(data, 867, 433))
     End Sub
+    <Fact>
+    Public Sub RunCountsAnEntryWhoseBreaksTheEditorKeptAtTheFront()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim d As String = Chr(1) & Chr(13)
+        For Each b As String In {"2", "5", "9", "", "", "", ""} : d &= Routines.Pad_With_Nulls(b, 30) : Next
+        d &= Chr(1) & Chr(12)
+        For Each b As String In {"1", "3", "", "", "", ""} : d &= Routines.Pad_With_Nulls(b, 30) : Next
+        d &= Routines.Pad_With_Nulls("LAND USE BY NBHD", 30) & "1      " & Chr(1) & Chr(18)
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, d & StrDup(14, StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0)), System.Text.Encoding.GetEncoding(1252))
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.sel.SetSelection("001")
+        Dim pdf As String = TestData.Printout(Sub()
+                                                  Using run As New Form4(list, list.sel.selfil_mods), answers As New Answerer("OK", "OK", "OK")
+                                                      run.Show()
+                                                      run.CheckBoxPreview.Checked = False
+                                                      run.Button_Start.PerformClick()
+                                                  End Using
+                                              End Sub)
+        list.Close()
+        Dim text As String = TestData.PdfText(pdf)
+        ' Land use 2-5 by neighbourhood 1-3: the one commercial parcel of neighbourhood 1; 5-9 holds none.
+        Assert.Contains("Report Contains 1 Records", text)
+        Assert.Matches("2 +-5 +1 \| +1 +\|", text)
+        Assert.Matches("Column Total +1 \| +1 +\| +1", text)
+    End Sub
 End Class

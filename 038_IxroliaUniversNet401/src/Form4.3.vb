@@ -452,6 +452,13 @@ Partial Public Class Form4
         For K = 1 To TTLINE 'go to each location of the report
 
             '***************Update 7/29/2005*************************
+            ' The editor keeps the breaks at the front: its top break goes to slot 7 (6 across).
+            For J = 6 To 2 Step -1
+                If Brks(1, K, 7) = Nothing And Brks(1, K, J) <> Nothing Then Brks(1, K, 7) = Brks(1, K, J) : Brks(1, K, J) = Nothing
+            Next J
+            For J = 5 To 2 Step -1
+                If Brks(2, K, 6) = Nothing And Brks(2, K, J) <> Nothing Then Brks(2, K, 6) = Brks(2, K, J) : Brks(2, K, J) = Nothing
+            Next J
             If Brks(1, K, 7) = Nothing Then
                 Swj11(K, 1) = 1         'set total cells for break A variable to one
             Else
