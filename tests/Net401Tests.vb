@@ -120,4 +120,52 @@ Public Class Net401Tests
         Assert.Matches("2 +-5 +1 \| +1 +\|", text)
         Assert.Matches("Column Total +1 \| +1 +\| +1", text)
     End Sub
+    ''' <summary>Keeps the last page drawn, to see whether anything was printed on it.</summary>
+    Private Class Page
+        Inherits Drawing.Printing.PrintController
+        Public ReadOnly Bitmap As New Drawing.Bitmap(850, 1100)
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Return Drawing.Graphics.FromImage(Bitmap)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub PrintingFromThePreviewPrintsTheTable()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & StrDup(14, StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0)), System.Text.Encoding.GetEncoding(1252))
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.sel.SetSelection("001")
+        Dim printed As New Page, passes As Integer = 0
+        Using run As New Form4(list, list.sel.selfil_mods), answers As New Answerer("OK", "OK", "OK")
+            run.Show()
+            Assert.True(run.CheckBoxPreview.Checked)
+            AddHandler run.PrintDocument1.EndPrint, Sub() passes += 1
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim p As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog).FirstOrDefault
+                                   If p Is Nothing OrElse passes = 0 Then Exit Sub
+                                   t.Stop()
+                                   ' the dialog's Print button prints the document again
+                                   p.BeginInvoke(New MethodInvoker(Sub()
+                                                                       p.Document.PrintController = printed
+                                                                       p.Document.Print()
+                                                                       p.Close()
+                                                                   End Sub))
+                               End Sub
+            t.Start()
+            run.Button_Start.PerformClick()
+            t.Dispose()
+        End Using
+        list.Close()
+        Assert.Equal(2, passes)
+        Dim ink As Boolean = False
+        For y As Integer = 0 To 1099 Step 2
+            For x As Integer = 0 To 849
+                If printed.Bitmap.GetPixel(x, y).A > 0 Then ink = True : Exit For
+            Next
+            If ink Then Exit For
+        Next
+        Assert.True(ink)
+    End Sub
 End Class

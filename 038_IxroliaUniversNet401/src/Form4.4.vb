@@ -106,6 +106,15 @@ Partial Public Class Form4
 
     End Sub
 
+    ' Printing from the preview runs the document a second time: it starts again from the first entry.
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        K = 0
+        print_page_count = 1
+        line_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+    End Sub
+
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Dim bottomMargin As Single
