@@ -83,13 +83,15 @@ Public Class Net111Tests
     End Sub
 
     <Fact>
-    Public Sub EditorPlacesAFieldWithItsRangeAndSavesTheLayout()
+    Public Sub EditorPlacesFieldsWithARangeSavesTheLayoutAndOpensItAgain()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddSpec(list, "005", "Values")
             list.ListBox1.SelectedIndex = 0
             list.ModifyMenuItem.PerformClick()
             Dim editor As Form2 = list.editorForm
+            editor.cbo_srch_item_nr1.SelectedIndex = 1
+            editor.Button_Drop.PerformClick()
             editor.num_qd_current_field.Value = 2
             editor.cbo_srch_card_type1.SelectedIndex = 0
             editor.cbo_srch_item_nr1.SelectedIndex = 2
@@ -105,12 +107,17 @@ Public Class Net111Tests
                 editor.Button_Save.PerformClick()
             End Using
             editor.Close()
+            ' The editor opens on the saved layout at field 1 (ran: ended on SelectedIndex of the empty card combo).
+            list.ModifyMenuItem.PerformClick()
+            Assert.Equal(1, list.editorForm.num_qd_current_field.Value)
+            Assert.Equal(1, list.editorForm.cbo_srch_item_nr1.SelectedIndex)
+            list.editorForm.Close()
         End Using
         Dim spec As String = SpecFile(uv, "005")
         Assert.Equal(1504, spec.Length)
         Assert.Equal("Owner list", Routines.WipeOut(Mid(spec, 97, 48)).TrimEnd)
-        Assert.Equal(Chr(0) & Chr(1), Mid(spec, 193, 2))
-        Assert.Equal(Chr(0) & Chr(3), Mid(spec, 241, 2))
+        Assert.Equal(Chr(1) & Chr(1), Mid(spec, 193, 2))
+        Assert.Equal(Chr(2) & Chr(3), Mid(spec, 241, 2))
         Assert.Equal("10" & Chr(254), Mid(spec, 289 + 12, 3))
         Assert.Equal("20" & Chr(254), Mid(spec, 745 + 12, 3))
         ' Drop puts field 2 in the left column at 112, 41.

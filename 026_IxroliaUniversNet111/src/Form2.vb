@@ -181,10 +181,10 @@ Public Class Form2
                 End If
             Next ud
             Me.doing_populate = False
-            Me.num_qd_current_field.Value = 1
             ' The card combo must be filled before the spinner changes below, because the
             ' ValueChanged handler sets SelectedIndex on both combos.
             Populate_CBO_Srch_Card_Type(1)
+            Me.num_qd_current_field.Value = 1
             Me.txt_heading1.Text = Me.ud_heading1
             Me.txt_heading2.Text = Me.ud_heading2
             ' ValueChanged fires only when the value actually changes, and the spinner may already
