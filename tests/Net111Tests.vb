@@ -127,7 +127,7 @@ Public Class Net111Tests
     <Fact>
     Public Sub MaintainKeepsAnEditedFieldOneToTwentyAndSavesIt()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        ' Spec 001: field 1 is card 1 item 3 (OWNER_NAME), no range, at 100,100 (notes: the U111Nnnn layout).
+        ' Spec 001: field 1 is card 1 item 3 (OWNER_NAME, a key, so its box is disabled), no range, at 100,100 (notes: the U111Nnnn layout).
         Dim spec As String = Routines.Pad_With_Nulls(uv.z_ver & uv.z_user, 48) & "001" & StrDup(141, Chr(0)) & _
             Chr(1) & StrDup(47, Chr(0)) & Chr(3) & StrDup(47, Chr(0)) & _
             Chr(254) & StrDup(455, Chr(0)) & Chr(254) & StrDup(455, Chr(0)) & _
@@ -140,7 +140,13 @@ Public Class Net111Tests
             Using maintain As New Form3(list)
                 maintain.Button_Save.Visible = True
                 maintain.Show()
-                maintain.Button_Next.PerformClick()
+                ' A click moves the focus to Next first (ran: the key box had it, and its Leave read the empty buffer).
+                Using a As New Answerer("OK")
+                    maintain.Button_Next.Select()
+                    maintain.Button_Next.PerformClick()
+                    Assert.Empty(a.Texts)
+                End Using
+                Assert.Equal("1", maintain.txt_ppn.Text)
                 Dim field1 As Windows.Forms.Control = CType(GetType(Form3).GetProperty("Panel1_Textbox1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(maintain, Nothing), Windows.Forms.Control)
                 Assert.Equal("SMITH JOHN & MARY", Routines.WipeOut(field1.Text).Trim)
                 field1.Text = "NEW OWNER"

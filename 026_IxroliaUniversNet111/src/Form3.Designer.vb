@@ -59,7 +59,9 @@ Partial Class Form3
       Me.Button_Next.Location = New System.Drawing.Point(468, 507)
       Me.Button_Next.Name = "Button_Next"
       Me.Button_Next.Size = New System.Drawing.Size(70, 25)
-      Me.Button_Next.TabIndex = 88
+      ' Next comes before the key boxes, so a spec whose fields are all keys (disabled boxes) opens
+      ' with the focus on Next: the key boxes' Leave reloads them from a record not yet read.
+      Me.Button_Next.TabIndex = 55
       Me.Button_Next.Text = "Next"
       Me.Button_Next.UseVisualStyleBackColor = True
       '
