@@ -83,13 +83,15 @@ Public Class Net111Tests
     End Sub
 
     <Fact>
-    Public Sub EditorPlacesAFieldWithItsRangeAndSavesTheLayout()
+    Public Sub EditorPlacesFieldsWithARangeSavesTheLayoutAndOpensItAgain()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
             AddSpec(list, "005", "Values")
             list.ListBox1.SelectedIndex = 0
             list.ModifyMenuItem.PerformClick()
             Dim editor As Form2 = list.editorForm
+            editor.cbo_srch_item_nr1.SelectedIndex = 1
+            editor.Button_Drop.PerformClick()
             editor.num_qd_current_field.Value = 2
             editor.cbo_srch_card_type1.SelectedIndex = 0
             editor.cbo_srch_item_nr1.SelectedIndex = 2
@@ -105,12 +107,17 @@ Public Class Net111Tests
                 editor.Button_Save.PerformClick()
             End Using
             editor.Close()
+            ' The editor opens on the saved layout at field 1 (ran: ended on SelectedIndex of the empty card combo).
+            list.ModifyMenuItem.PerformClick()
+            Assert.Equal(1, list.editorForm.num_qd_current_field.Value)
+            Assert.Equal(1, list.editorForm.cbo_srch_item_nr1.SelectedIndex)
+            list.editorForm.Close()
         End Using
         Dim spec As String = SpecFile(uv, "005")
         Assert.Equal(1504, spec.Length)
         Assert.Equal("Owner list", Routines.WipeOut(Mid(spec, 97, 48)).TrimEnd)
-        Assert.Equal(Chr(0) & Chr(1), Mid(spec, 193, 2))
-        Assert.Equal(Chr(0) & Chr(3), Mid(spec, 241, 2))
+        Assert.Equal(Chr(1) & Chr(1), Mid(spec, 193, 2))
+        Assert.Equal(Chr(2) & Chr(3), Mid(spec, 241, 2))
         Assert.Equal("10" & Chr(254), Mid(spec, 289 + 12, 3))
         Assert.Equal("20" & Chr(254), Mid(spec, 745 + 12, 3))
         ' Drop puts field 2 in the left column at 112, 41.
@@ -120,7 +127,7 @@ Public Class Net111Tests
     <Fact>
     Public Sub MaintainKeepsAnEditedFieldOneToTwentyAndSavesIt()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        ' Spec 001: field 1 is card 1 item 3 (OWNER_NAME), no range, at 100,100 (notes: the U111Nnnn layout).
+        ' Spec 001: field 1 is card 1 item 3 (OWNER_NAME, a key, so its box is disabled), no range, at 100,100 (notes: the U111Nnnn layout).
         Dim spec As String = Routines.Pad_With_Nulls(uv.z_ver & uv.z_user, 48) & "001" & StrDup(141, Chr(0)) & _
             Chr(1) & StrDup(47, Chr(0)) & Chr(3) & StrDup(47, Chr(0)) & _
             Chr(254) & StrDup(455, Chr(0)) & Chr(254) & StrDup(455, Chr(0)) & _
@@ -133,7 +140,13 @@ Public Class Net111Tests
             Using maintain As New Form3(list)
                 maintain.Button_Save.Visible = True
                 maintain.Show()
-                maintain.Button_Next.PerformClick()
+                ' A click moves the focus to Next first (ran: the key box had it, and its Leave read the empty buffer).
+                Using a As New Answerer("OK")
+                    maintain.Button_Next.Select()
+                    maintain.Button_Next.PerformClick()
+                    Assert.Empty(a.Texts)
+                End Using
+                Assert.Equal("1", maintain.txt_ppn.Text)
                 Dim field1 As Windows.Forms.Control = CType(GetType(Form3).GetProperty("Panel1_Textbox1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(maintain, Nothing), Windows.Forms.Control)
                 Assert.Equal("SMITH JOHN & MARY", Routines.WipeOut(field1.Text).Trim)
                 field1.Text = "NEW OWNER"
