@@ -48,7 +48,8 @@ Public Class Net232Tests
                                End Sub, AddressOf f.OpenToolStripMenuItem.PerformClick)
     End Sub
 
-    ''' <summary>File > Open lists U232NX; a row deleted in the grid and Save As 007 writes U232N007 and its U232NX entry.</summary>
+    ''' <summary>File > Open lists U232NX; a row deleted and one added in the grid (card and factor picked fill in the rest) and Save As 007
+    ''' write U232N007 with each row's position and its U232NX entry; the extract on 007 writes the added factor at its position.</summary>
     <Fact>
     Public Sub OpenEditSaveAsWritesFormatAndIndexEntry()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
@@ -63,6 +64,13 @@ Public Class Net232Tests
             Using New Answerer("Yes")
                 f.DeleteMenuItem.PerformClick()
             End Using
+            Dim g As DataGridView = f.DataGridView1, added As Integer = g.NewRowIndex
+            g.CurrentCell = g.Rows(added).Cells(0) : g.BeginEdit(True) : g.EditingControl.Text = CStr(rows)
+            g.CurrentCell = g.Rows(added).Cells(1) : g.BeginEdit(True)
+            CType(g.EditingControl, ComboBox).SelectedIndex = 1                 ' LAND (2)
+            g.CurrentCell = g.Rows(added).Cells(3) : g.BeginEdit(True)
+            CType(g.EditingControl, ComboBox).SelectedIndex = 5                 ' Land_Value, item 7
+            g.CurrentCell = g.Rows(0).Cells(0)
             Answer(Of SaveAsDialog)(Sub(d)
                                         d.IndexTextBox.Text = "7"
                                         d.DescrTextBox.Text = "Edited copy"
@@ -70,8 +78,15 @@ Public Class Net232Tests
                                     End Sub, AddressOf f.SaveAsToolStripMenuItem.PerformClick)
             Dim saved As New MarketExtract(uv, New Selfil(uv))
             saved.Load("007")
-            Assert.Equal(rows - 1, saved.MXrecs.Count)
+            Assert.Equal(rows, saved.MXrecs.Count)
             Assert.Equal(1, saved.MXrecs(0).ItemPos)
+            Dim land As MarketExtract.MXrecord = saved.MXrecs(rows - 1)
+            Assert.Equal({2, 7, AscW("N"c), 0, 4, rows}, {land.CardType, land.ItemNumbr, AscW(land.Datatype), land.DataFormat, land.ItemSize, land.ItemPos})
+            Using run As New ProcessingDialog(uv, saved, New Selfil(uv, "001"))
+                run.Extract(uv.z_data_path & "mdsada.dat")
+            End Using
+            ' The first parcel's card-2 land value (sample: 42,000) in X slot rows.
+            Assert.Equal(42000.0, BitConverter.ToDouble(IO.File.ReadAllBytes(uv.z_data_path & "mdsada.dat"), 300 + 8 * (rows - 1)))
             Dim nx As New TableIndex(uv.z_data_path & "U232NX" & uv.z_ver & uv.z_user, 46, uv.lsn)
             Assert.Contains(nx.indexList, Function(e) e.StartsWith(" 007") AndAlso e.Contains("Edited copy"))
             Using New Answerer("Yes")

@@ -259,8 +259,9 @@ Public Class MXForm
     End Sub
 
     Private Sub comboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        'Capture changes to the selected index in a combobox dropdown
+        'Capture changes to the selected index in a combobox dropdown, and fill in the row (Mono raises no CurrentCellDirtyStateChanged for combo cells)
         _selectedIndex = CType(sender, ComboBox).SelectedIndex
+        DataGridView1_CurrentCellDirtyStateChanged(sender, e)
     End Sub
 
     Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
@@ -310,7 +311,7 @@ Public Class MXForm
     Private Sub DataGridView1_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged
         Dim colIdx As Integer = DataGridView1.CurrentCell.ColumnIndex
 
-        If DataGridView1.IsCurrentCellDirty Then
+        If DataGridView1.IsCurrentCellDirty OrElse TypeOf sender Is ComboBox Then
             If colIdx = Card.Index Then
                 'When user changes the Card selection in a row, reset the Item, Item Name, Datatype, Format, Size and Position cells so they can be recomputed
                 For c As Integer = Item.Index To Position.Index
@@ -619,6 +620,7 @@ Public Class MXForm
     Private Sub saveFormat()
         Dim mxrec As MarketExtract.MXrecord
         Dim mxrecs As New List(Of MarketExtract.MXrecord)
+        recalcFieldPositions()
         For Each row As DataGridViewRow In DataGridView1.Rows
             If Not row.IsNewRow Then
                 mxrec = New MarketExtract.MXrecord
