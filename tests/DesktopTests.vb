@@ -9,6 +9,7 @@ Public Class DesktopTests
     Private Const Hidden As System.Reflection.BindingFlags = System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance
     Private ReadOnly messages As New List(Of String)
     Private ReadOnly answers As New List(Of KeyValuePair(Of Type, Action(Of System.Windows.Forms.Form)))
+    Private answering As Boolean                    ' a box that an answer raises is closed before the next answer
 
     Public Sub New()
         AddHandler System.Windows.Forms.Application.Idle, AddressOf Answer
@@ -29,10 +30,10 @@ Public Class DesktopTests
                 f.Close()
                 Return
             End If
-            If answers.Count > 0 AndAlso answers(0).Key Is f.GetType() Then
+            If answers.Count > 0 AndAlso Not answering AndAlso answers(0).Key Is f.GetType() Then
                 Dim act As Action(Of System.Windows.Forms.Form) = answers(0).Value
                 answers.RemoveAt(0)
-                act(f)
+                answering = True : act(f) : answering = False
                 Return
             End If
         Next
@@ -126,11 +127,12 @@ Public Class DesktopTests
     <Fact>
     Public Sub StartWithSecurityOnSignsOnAndAudits()
         Dim ws As String = SecuredWorkstation()
+        SignOn("RO", "READON")                      ' refused: the dialog stays open for the next try
         SignOn("RON", "WRONG1")
         SignOn("RON", "READON")
         Start(ws)
         Dim menu As MainMenu = Desktop()
-        Assert.Equal({"Invalid UserID and/or Password entered."}, messages)
+        Assert.Equal({"User ID must be 3 characters.", "Invalid UserID and/or Password entered."}, messages)
         Assert.False(menu.Menu_Selfil_Maintenance.Enabled)          ' needs 238
         Assert.False(menu.Menu_Global_Area_Recalculation.Enabled)   ' below 238: no GAR, Recap, Import
         Assert.False(menu.Menu_Univers_Recap.Enabled)

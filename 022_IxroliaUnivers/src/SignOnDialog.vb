@@ -71,8 +71,8 @@ Public Class SignOnDialog
             DialogResult = System.Windows.Forms.DialogResult.OK
             Close()
         Else
-            ' OK_Button carries DialogResult.OK, so without resetting it to None the modal dialog
-            ' would close even after a failed check.
+            ' OK_Button carries no DialogResult (under Mono a button's own DialogResult closes the
+            ' modal dialog whatever is set here), so after a failed check the dialog stays open.
             DialogResult = System.Windows.Forms.DialogResult.None
         End If
         Return
