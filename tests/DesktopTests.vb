@@ -207,13 +207,15 @@ Public Class DesktopTests
         Assert.Equal(0, menu.SelfilSection)
         Reply(Of Options)(Sub(o)
                               o.TextBoxPasswd.Text = "READON"
-                              o.TextBoxNewPasswd.Text = "NEWPAS"
-                              o.TextBoxNewPasswd2.Text = "NEWPAS"
+                              o.TextBoxNewPasswd.Text = "ABCD"
+                              o.TextBoxNewPasswd2.Text = "ABCD"
                               o.OK_Button.PerformClick()
                           End Sub)
         menu.OptionsDialog()
         Assert.Equal({"The new password was not confirmed.", "User password has been changed."}, messages)
-        Assert.True(New Security(New Routines With {.z_data_path = Data(ws)}).PasswordCheck("RON", "NEWPAS"))
+        Dim sec As New Security(New Routines With {.z_data_path = Data(ws)})
+        Assert.True(sec.PasswordCheck("RON", "ABCD"))
+        Assert.False(sec.PasswordCheck("RON", "ABCDON"))
     End Sub
 
     <Fact>

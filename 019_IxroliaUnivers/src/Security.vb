@@ -246,7 +246,7 @@ Public Class Security
 				If PsWdPtr = 0 Then 'initials not in list
 					Return False
 				Else 'initials in list
-					If UCase(userPasswd) = UCase(Mid(PsWd, PsWdPtr * 6 - 5, 6)) Then
+					If UCase(userPasswd) = UCase(Mid(PsWd, PsWdPtr * 6 - 5, 6)).TrimEnd(Chr(0)) Then
 						Return True 'user typed valid password
 					Else
 						Return False 'user didn't type valid password
@@ -630,7 +630,7 @@ NextJ:
 
 		If ptr = 0 Then Return False 'user not found
 		If Len(newpasswd) > 0 Then 'change user's password
-			Mid(PsWd, ptr * 6 - 5, 6) = newpasswd
+			Mid(PsWd, ptr * 6 - 5, 6) = newpasswd & StrDup(6, Chr(0))
 			PutSecur(False)
 			Return True
 		End If
@@ -651,7 +651,7 @@ NextJ:
 		If NbrPsWd = 508 Then Return False
 		Dim comuser As Short = compressInitials(user)
 		Initial = Initial & Ixrolia.Univers.Routines.Convert_Integer_to_String(comuser)
-		PsWd = PsWd & paswd
+		PsWd = PsWd & Left(paswd & StrDup(6, Chr(0)), 6)
 		RWLvl = RWLvl & seclvl
 		NbrPsWd += 1
 		Dirty = True
@@ -673,7 +673,7 @@ NextJ:
 		Dim ptr As Integer = findPosition(user)
 
 		If ptr = 0 Then Return False 'user not found
-		Mid(PsWd, ptr * 6 - 5, 6) = paswd
+		Mid(PsWd, ptr * 6 - 5, 6) = paswd & StrDup(6, Chr(0))
 		Mid(RWLvl, ptr, 1) = seclvl
 		Dirty = True
 		Return True
