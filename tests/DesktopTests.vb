@@ -266,4 +266,25 @@ Public Class DesktopTests
         Assert.All(sys.Skip(400).Take(200), Sub(b) Assert.Equal(0, b))
         Assert.Equal(0, IO.File.ReadAllBytes(Data(ws) & "UNVLOCK.USR")(0))
     End Sub
+
+    <Fact>
+    Public Sub RemoteSupportHandsItsUrlToTheBrowser()
+        Start(Workstation())
+        ' A stand-in for xdg-open first on PATH records the URL instead of opening a browser.
+        Dim bin As String = TestData.NewFolder(), url As String = IO.Path.Combine(TestData.NewFolder(), "url")
+        IO.File.WriteAllText(IO.Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & url & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(bin, "xdg-open")).WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & path)
+        Try
+            Desktop().RemoteSupportToolStripMenuItem.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+        For i As Integer = 1 To 100
+            If IO.File.Exists(url) AndAlso IO.File.ReadAllText(url).EndsWith(vbLf) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("http://www.remote-help.example/gotoassist.html" & vbLf, IO.File.ReadAllText(url))
+    End Sub
 End Class

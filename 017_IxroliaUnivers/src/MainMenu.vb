@@ -371,7 +371,8 @@ Public Class MainMenu
             Else
                 supportURL = "http://www.remote-help.example/gotoassist.html"
             End If
-            System.Diagnostics.Process.Start(supportURL)
+            ' Mono hands no URL to the desktop's browser itself; on Linux xdg-open does.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", supportURL) Else System.Diagnostics.Process.Start(supportURL)
         Catch ex As Exception
             ' A failure to open the link is only logged, with a timestamp. Nothing is shown to the
             ' user.
