@@ -9,6 +9,7 @@ Public Class DesktopTests
     Private Const Hidden As System.Reflection.BindingFlags = System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance
     Private ReadOnly messages As New List(Of String)
     Private ReadOnly answers As New List(Of KeyValuePair(Of Type, Action(Of System.Windows.Forms.Form)))
+    Private answering As Boolean                    ' a box that an answer raises is closed before the next answer
 
     Public Sub New()
         AddHandler System.Windows.Forms.Application.Idle, AddressOf Answer
@@ -29,10 +30,10 @@ Public Class DesktopTests
                 f.Close()
                 Return
             End If
-            If answers.Count > 0 AndAlso answers(0).Key Is f.GetType() Then
+            If answers.Count > 0 AndAlso Not answering AndAlso answers(0).Key Is f.GetType() Then
                 Dim act As Action(Of System.Windows.Forms.Form) = answers(0).Value
                 answers.RemoveAt(0)
-                act(f)
+                answering = True : act(f) : answering = False
                 Return
             End If
         Next
@@ -126,11 +127,12 @@ Public Class DesktopTests
     <Fact>
     Public Sub StartWithSecurityOnSignsOnAndAudits()
         Dim ws As String = SecuredWorkstation()
+        SignOn("RO", "READON")                      ' refused: the dialog stays open for the next try
         SignOn("RON", "WRONG1")
         SignOn("RON", "READON")
         Start(ws)
         Dim menu As MainMenu = Desktop()
-        Assert.Equal({"Invalid UserID and/or Password entered."}, messages)
+        Assert.Equal({"User ID must be 3 characters.", "Invalid UserID and/or Password entered."}, messages)
         Assert.False(menu.Menu_Selfil_Maintenance.Enabled)          ' needs 238
         Assert.False(menu.Menu_Global_Area_Recalculation.Enabled)   ' below 238: no GAR, Recap, Import
         Assert.False(menu.Menu_Univers_Recap.Enabled)
@@ -205,13 +207,15 @@ Public Class DesktopTests
         Assert.Equal(0, menu.SelfilSection)
         Reply(Of Options)(Sub(o)
                               o.TextBoxPasswd.Text = "READON"
-                              o.TextBoxNewPasswd.Text = "NEWPAS"
-                              o.TextBoxNewPasswd2.Text = "NEWPAS"
+                              o.TextBoxNewPasswd.Text = "ABCD"
+                              o.TextBoxNewPasswd2.Text = "ABCD"
                               o.OK_Button.PerformClick()
                           End Sub)
         menu.OptionsDialog()
         Assert.Equal({"The new password was not confirmed.", "User password has been changed."}, messages)
-        Assert.True(New Security(New Routines With {.z_data_path = Data(ws)}).PasswordCheck("RON", "NEWPAS"))
+        Dim sec As New Security(New Routines With {.z_data_path = Data(ws)})
+        Assert.True(sec.PasswordCheck("RON", "ABCD"))
+        Assert.False(sec.PasswordCheck("RON", "ABCDON"))
     End Sub
 
     <Fact>
@@ -261,5 +265,26 @@ Public Class DesktopTests
         Assert.Equal(0, sys(48))
         Assert.All(sys.Skip(400).Take(200), Sub(b) Assert.Equal(0, b))
         Assert.Equal(0, IO.File.ReadAllBytes(Data(ws) & "UNVLOCK.USR")(0))
+    End Sub
+
+    <Fact>
+    Public Sub RemoteSupportHandsItsUrlToTheBrowser()
+        Start(Workstation())
+        ' A stand-in for xdg-open first on PATH records the URL instead of opening a browser.
+        Dim bin As String = TestData.NewFolder(), url As String = IO.Path.Combine(TestData.NewFolder(), "url")
+        IO.File.WriteAllText(IO.Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & url & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(bin, "xdg-open")).WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & path)
+        Try
+            Desktop().RemoteSupportToolStripMenuItem.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+        End Try
+        For i As Integer = 1 To 100
+            If IO.File.Exists(url) AndAlso IO.File.ReadAllText(url).EndsWith(vbLf) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("http://www.remote-help.example/gotoassist.html" & vbLf, IO.File.ReadAllText(url))
     End Sub
 End Class
