@@ -155,8 +155,9 @@ Public Class Net925Tests
                     Assert.False(repair.Button_Do3.Enabled)
                     repair.Close()
                 End Using
+                db.Close()
             End Using
-            Assert.DoesNotContain(answer.Seen, Function(s) s.Contains("FATAL") OrElse s.Contains("failed"))
+            Assert.DoesNotContain(answer.Seen, Function(s) s.Contains("FATAL") OrElse s.ToLower().Contains("failed"))
         End Using
         Assert.Equal(8, uv.Get_Last_PPN())
         Dim log As String = IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT")

@@ -1114,7 +1114,7 @@ Public Class Routines
     Public Sub Btrieve_Stat_Close()
         Try
             ' Closes all nine tables opened by Btrieve_Stat, not just those in card_type.
-            If b_initialized = False Then Exit Sub
+            If b_opened = False Then Exit Sub
             For i As Integer = 1 To 9
                 BStat = b_univers_db(i).Close
                 If BStat <> 0 Then
