@@ -30,8 +30,8 @@ Public Class MunisUpdTests
     End Function
 
     Private Shared Sub Files(ByVal uv As Routines, ByVal parcel As String, ByVal legal As String)
-        IO.File.WriteAllText(uv.z_data_path & "Parcel.txt", parcel)
-        IO.File.WriteAllText(uv.z_data_path & "Legal.txt", legal)
+        IO.File.WriteAllText(uv.z_data_path & "parcel.txt", parcel)
+        IO.File.WriteAllText(uv.z_data_path & "legal.txt", legal)
     End Sub
 
     ''' <summary>Opens the form on the default files, presses Start and waits for the run's final status.</summary>

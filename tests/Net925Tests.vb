@@ -196,7 +196,7 @@ Public Class Net925Tests
         Dim server As String = TestData.NewFolder()
         IO.Directory.CreateDirectory(server & "/munis")
         For Each name As String In {"parcel.txt", "legal.txt", "names.txt"}
-            IO.File.WriteAllText(server & "/munis/" & name, name)
+            IO.File.WriteAllText(server & "/munis/" & name, String.Concat(Enumerable.Repeat(name.PadRight(500) & vbLf, 2)))
         Next
         IO.File.AppendAllText(exe & "/SYSTEM.INI", vbCrLf & "[MUNIS]" & vbCrLf & "TRANSFER_DIRECTORY=/munis" & vbCrLf &
                               "SERVER_NAME=localhost" & vbCrLf & "USER=univers" & vbCrLf & "PASSWORD=secret" & vbCrLf)
@@ -206,9 +206,11 @@ Public Class Net925Tests
         Environment.SetEnvironmentVariable("MUNIS_FTP_ROOT", server)
         Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "stubs", "munis")) & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim opened As New List(Of String)
+        Dim update As Ixrolia.Univers.MunisUpd.MunisUpdForm = Nothing
         Using host As New Form, menu As New Ixrolia.Univers.MainMenu(host, uv, Function(tag)
                                                                    opened.Add(tag)
-                                                                   Return New Form
+                                                                   update = New Ixrolia.Univers.MunisUpd.MunisUpdForm(uv, Nothing)
+                                                                   Return update
                                                                End Function)
             Using f As New Form1(uv, menu), answer As New Answer
                 f.Show()
@@ -216,11 +218,14 @@ Public Class Net925Tests
                 Using munis As New Form12(f)
                     munis.Show()
                     munis.Button_System_Logs.PerformClick()
-                    Assert.Equal("names.txt", IO.File.ReadAllText(uv.z_data_path.TrimEnd("\"c) & "/names.txt"))
+                    Assert.StartsWith("names.txt", IO.File.ReadAllText(uv.z_data_path.TrimEnd("\"c) & "/names.txt"))
                     munis.Button_Local_Logs.PerformClick()
                     Assert.Equal("R", IO.File.ReadAllText(server & "/munis/RSPARCEL.DAT"))
                     munis.Button_Update.PerformClick()
                 End Using
+                ' The update opens on the fetched files.
+                Assert.Contains("Munis PARCEL data import file:          2 records", update.TextBoxStatus.Text)
+                Assert.True(update.ButtonStart.Enabled)
             End Using
         End Using
         Assert.Equal({"MunisUpd"}, opened)

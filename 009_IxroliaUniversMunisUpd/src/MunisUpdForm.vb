@@ -11,8 +11,8 @@ Partial Public Class MunisUpdForm
     Friend Rtns As Routines
     Friend WithEvents UniversMenu As MainMenu
     Private updateThread As MunisUpdate
-    Private Const DefaultParcelFile As String = "Parcel.txt"
-    Private Const DefaultLegalFile As String = "Legal.txt"
+    Private Const DefaultParcelFile As String = "parcel.txt"
+    Private Const DefaultLegalFile As String = "legal.txt"
 
     Private munisunix As Boolean
 
