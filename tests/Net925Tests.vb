@@ -223,9 +223,14 @@ Public Class Net925Tests
                     Assert.Equal("R", IO.File.ReadAllText(server & "/munis/RSPARCEL.DAT"))
                     munis.Button_Update.PerformClick()
                 End Using
-                ' The update opens on the fetched files.
+                ' The update opens on the fetched files; only a window that fetched none asks whether they are current.
                 Assert.Contains("Munis PARCEL data import file:          2 records", update.TextBoxStatus.Text)
                 Assert.True(update.ButtonStart.Enabled)
+                Using again As New Form12(f)
+                    again.Show()
+                    again.Button_Update.PerformClick()
+                End Using
+                Assert.Single(answer.Seen, Function(s) s.Contains("may not be current"))
             End Using
         End Using
         Assert.Equal({"MunisUpd"}, opened)

@@ -99,6 +99,7 @@ Public Class Form12
             End If
             sw.Close()
             Shell(FrmMunis_bat, 1, True)
+            ran_from_munis = True
             If MunisUnix = True Then
                 If System.IO.File.Exists(FrmMunis_ftp) Then _
                     System.IO.File.Delete(FrmMunis_ftp)
