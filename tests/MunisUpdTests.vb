@@ -34,15 +34,16 @@ Public Class MunisUpdTests
         IO.File.WriteAllText(uv.z_data_path & "legal.txt", legal)
     End Sub
 
-    ''' <summary>Opens the form on the default files, presses Start and waits for the run's final status.</summary>
-    Private Shared Function Run(ByVal uv As Routines, Optional ByVal during As Action(Of MunisUpdForm) = Nothing) As MunisUpdForm
+    ''' <summary>Opens the form on the default files, presses Start and waits for the run's final status, whose last line is last.</summary>
+    Private Shared Function Run(ByVal uv As Routines, Optional ByVal during As Action(Of MunisUpdForm) = Nothing,
+                                Optional ByVal last As String = "Munis update completed.") As MunisUpdForm
         Dim f As New MunisUpdForm(uv, Nothing)
         f.Show()
         Assert.True(f.ButtonStart.Enabled, f.TextBoxStatus.Text)
         f.ButtonStart.PerformClick()
         If during IsNot Nothing Then during(f)
         Dim until As Date = Now.AddSeconds(120)
-        Do Until (Not f.ButtonStop.Enabled AndAlso f.TextBoxStatus.Text.Contains("Finish:")) OrElse Now > until
+        Do Until (Not f.ButtonStop.Enabled AndAlso f.TextBoxStatus.Text.Contains(last)) OrElse Now > until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
@@ -145,12 +146,31 @@ Public Class MunisUpdTests
         Assert.Equal("BLOCK 2", Txt(c8, 318, 60))
     End Sub
 
+    ''' <summary>
+    ''' Presses Stop and answers the run's "Conversion Stopped" box (OK) once the status update under way has ended, as a
+    ''' user's answer does: after a stop the run shows its final status only if no update is under way then.
+    ''' </summary>
+    Private Shared Sub StopAndAnswer(ByVal f As MunisUpdForm)
+        f.ButtonStop.PerformClick()
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim run As Object = GetType(MunisUpdForm).GetField("updateThread", flags).GetValue(f)
+        Dim box As Form = Nothing, shown As IAsyncResult = Nothing
+        Dim until As Date = Now.AddSeconds(60)
+        Do Until (box IsNot Nothing AndAlso (shown Is Nothing OrElse shown.IsCompleted)) OrElse Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+            box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = "Conversion Stopped")
+            shown = CType(run.GetType().GetField("statResults", flags).GetValue(run), IAsyncResult)
+        Loop
+        box.Controls.OfType(Of Button).Single().PerformClick()
+    End Sub
+
     <Fact>
     Public Sub StopEndsTheRunAndTheStatusSaysSo()
         Dim uv As Routines = Munis()
         Files(uv, String.Concat(Enumerable.Repeat(Known, 3000)), Rec(1, "0101-001", 35, "1", 40, "LOT 5") & Rec(1, "0101-001", 35, "2", 40, "BLOCK 2"))
-        Using a As New Answerer("Yes", "OK")
-            Using f As MunisUpdForm = Run(uv, Sub(form) form.ButtonStop.PerformClick())
+        Using a As New Answerer("Yes")
+            Using f As MunisUpdForm = Run(uv, AddressOf StopAndAnswer, "Update stopped prior to completion.")
                 Assert.Contains("Update stopped prior to completion.", f.TextBoxStatus.Text)
                 Assert.True(f.ProgressBar1.Value < 3000)
             End Using
