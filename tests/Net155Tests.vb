@@ -161,7 +161,8 @@ Public Class Net155Tests
         Assert.Equal(Chr(1) & Chr(3) & Routines.Pad_With_Nulls("OWNER_NAME", 20) & Chr(1) & Chr(0) & Chr(30), Mid(r, 47, 25))
         Assert.Equal(Chr(1) & Chr(2) & Routines.Pad_With_Nulls("PARCEL_ID", 20) & Chr(1) & Chr(0) & Chr(30), Mid(r, 72, 25))
         Assert.Equal(StrDup(75, Chr(0)) & Chr(1), Mid(r, 97, 76))
-        Assert.Contains(list.EditToolStripMenuItem, list.UniversMenu.menuStrip.Items.Cast(Of ToolStripItem))
+        ' After the editor closes the desktop shows the list's menu once (not "File Edit File Edit").
+        Assert.Same(list.EditToolStripMenuItem, list.UniversMenu.menuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "&Edit"))
         ' The editor's File > Exit closes the desktop, as the list's does.
         list.ListBox1.SelectedIndex = 0
         list.Button_Modify.PerformClick()
@@ -193,8 +194,19 @@ Public Class Net155Tests
         ' The copy keeps the definition and criteria with the generated file.
         Assert.Equal(3, Editor(list).DataGridView1.Rows.Count)
         Assert.Equal("Static Index Generated and In Use", Editor(list).lbl_generate_error.Text)
-        Editor(list).Close()
         Assert.Equal("6,3,2,4,5,1,8,7", ReadThrough(uv, 21))
+        ' OK on a changed definition of a generated index: No keeps the editor open, Yes saves it and drops the index.
+        AddKey(Editor(list).DataGridView1, "BASE (1)", "PPN")
+        Using New Boxes("No")
+            Editor(list).Button_OK.PerformClick()
+        End Using
+        Assert.NotNull(Editor(list))
+        Assert.True(IO.File.Exists(uv.z_data_path & "U155N021"))
+        Using New Boxes("Yes")
+            Editor(list).Button_OK.PerformClick()
+        End Using
+        Assert.Null(Editor(list))
+        Assert.False(IO.File.Exists(uv.z_data_path & "U155N021"))
         list.UniversMenu.Close()
     End Sub
 
