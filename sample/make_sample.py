@@ -323,8 +323,10 @@ def valuation():
     and a print line per parcel."""
     date2 = bytes([124 * 2, 7 * 32 + 1])
     write('U203NX70.USR', bytes([0]) + struct.pack('<h', 1) + bytes(43) + bytes([0]) + b'001' + pad('Land value by land use', 40) + date2)
+    # Storage, card and literal arguments are 4-character fields, as Net203 checks them and Net200 reads them: a prefix
+    # (blank: storage slot, @: indirect, C: card indirect, 1-9: card item, a: literal) and 3 digits.
     lines = ['! LAND VALUE = TOTAL ACRES X THE RATE OF THE LAND USE (TABLE 001)', '( 001', 'L 010', 'g 090',
-             't 001 003 1013 a1 a1 010', 'A 002 1015 * 003', 'A 1016 002 + a0', 'P 1002 12 256', 'P 1016 00 002',
+             't 001  003 1013 a001 a001 010', 'A  002 1015 *  003', 'A 1016  002 + a000', 'P 1002 12 256', 'P 1016 00 002',
              'P 1002 00 258 >S01', 'T 010', 'L 090', 'Q']
     write('U203N001', bytes([len(lines) + 1]) + bytes(63) + b''.join(pad((l[:63] + '\xfe').encode('cp1252'), 64, b' ') for l in lines))
     head = bytes([3, 1, 2, 1]) + pad('LANDUSE', 8) + bytes([1, 1, 2, 0]) + pad('RATE', 8) + bytes([4, 1, 1, 2]) + bytes(18 + 2)

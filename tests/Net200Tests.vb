@@ -17,7 +17,7 @@ Public Class Net200Tests
         Return uv
     End Function
 
-    Private Shared Function LandValueOf(ByVal uv As Routines, ByVal ppn As Integer) As Integer
+    Friend Shared Function LandValueOf(ByVal uv As Routines, ByVal ppn As Integer) As Integer
         Dim cards As New Routines
         cards.z_data_path = uv.z_data_path
         cards.z_lsn = "001"
@@ -50,7 +50,7 @@ Public Class Net200Tests
 
     <Fact>
     Public Sub RunWritesTheValuesBackToTheCards()
-        Dim uv As Routines = Valuation("( 001", "L 010", "g 090", "t 001 003 1013 a1 a1 010", "A 002 1015 * 003", "A 1016 002 + a0", "T 010", "L 090", "Q")
+        Dim uv As Routines = Valuation("( 001", "L 010", "g 090", "t 001  003 1013 a001 a001 010", "A  002 1015 *  003", "A 1016  002 + a000", "T 010", "L 090", "Q")
         Dim sel As New Selfil(uv)
         sel.SetSelection(0)
         Using run As New Net200.Form1(uv, 1S, sel.selfil_mods)

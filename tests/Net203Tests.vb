@@ -11,6 +11,7 @@ Public Class Net203Tests
         Dim ws As String = TestData.Sample()
         data = IO.Path.Combine(IO.Path.GetDirectoryName(ws), "data") & "/"
         IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(ws), "exe", "UV203N76.dll"), "")
+        IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(ws), "exe", "UV201N76.dll"), "")
         ChDir(ws)
         Dim loader As New Loader
         GetType(Loader).GetField("splash", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(loader, New SplashScreen)
@@ -78,6 +79,38 @@ Public Class Net203Tests
         Assert.Equal("L 010" & Chr(254), Mid(saved, 64 * 11 + 1, 6))
         editor.Close()
         Assert.IsType(Of Form1)(desk.formList("Net203"))
+        desk.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnEditedLineIsSavedAndExecuteValueProcedureComputesIt()
+        Dim data As String = Nothing
+        Dim desk As MainMenu = Desktop(data)
+        CType(desk.formList("Net203"), Form1).Button_Modify.PerformClick()
+        Dim editor As Form2 = CType(desk.formList("Net203edit"), Form2)
+        editor.ListBox1.ClearSelected()
+        editor.ListBox1.SelectedIndex = 6                  ' A 1016  002 + a000: LAND_VALUE = acres x rate + 0
+        editor.Button_Modify.PerformClick()
+        Assert.Equal("1016  002 + a000", editor.txt_valgen_line.Text)
+        editor.txt_valgen_line.Text = "1016  002 + a500"
+        Using a As New Answerer("OK", "OK")
+            editor.Button_Done.PerformClick()
+            editor.Button_Save.PerformClick()
+            Assert.Equal({"Table Saved: Value Procedure Table Data Saved"}, a.Texts)
+        End Using
+        editor.Close()
+        desk.Menu_Execute_Value_Procedure.PerformClick()
+        Dim lst As Net201.Form1 = CType(desk.formList("Net201"), Net201.Form1)
+        lst.SelfilComboBox.SelectedIndex = 0                ' 001 ALL PARCELS
+        lst.Button_Start.PerformClick()
+        Dim run As Net200.Form1 = CType(lst.OwnedForms(0), Net200.Form1)
+        run.Button_Start.PerformClick()
+        Using New Answerer("Delete")
+            run.OwnedForms.OfType(Of Net200.Form3)().Single().Button_Pause.PerformClick()
+        End Using
+        Dim cards As New Routines With {.z_data_path = data}
+        Assert.Equal(25500, Net200Tests.LandValueOf(cards, 1))
+        Assert.Equal(525500, Net200Tests.LandValueOf(cards, 8))
         desk.Close()
     End Sub
 
