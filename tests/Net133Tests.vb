@@ -355,35 +355,79 @@ Public Class Net133Tests
         End Using
     End Sub
 
-    ''' <summary>Saves, through the Options form, the options the runtime needs for the report at list position index.</summary>
-    Private Shared Sub SaveRunOptions(ByVal list As Form1, ByVal index As Integer)
-        list.ListBox1.SelectedIndex = index
-        list.OptionsToolStripMenuItem.PerformClick()
-        Dim options As Form4 = Owned(Of Form4)(list)
-        options.ud_opt_cpi = 10 : options.ud_opt_lpi = 6 : options.ud_opt_ipp = 11 : options.ud_opt_rpp = 1
-        options.cbo_sketch_card.SelectedIndex = 2 : options.cbo_sketch_item.SelectedIndex = 72
-        options.cbo_addition_card.SelectedIndex = 2 : options.cbo_addition_item.SelectedIndex = 87
+    ''' <summary>Report num added, its line 1 made a data line on row 2 (card 1 item 2, the parcel id) and saved in the editor.</summary>
+    Private Shared Sub ParcelIdReport(ByVal list As Form1, ByVal num As String)
+        AddReport(list, num, "Parcel sheet")
+        list.ListBox1.SelectedIndex = 0
+        list.ModifyMenuItem.PerformClick()
+        Dim editor As Form2 = Owned(Of Form2)(list)
+        editor.ud = 1 : editor.ud_start_row = 2 : editor.ud_item_type = "D" : editor.ud_data = "C-Type 01 Item 002 LEFT JUSTIFIED"
+        editor.Process_Done_Logic()
         Using New Driver("OK")
-            options.Button_Save.PerformClick()
+            editor.Button_Save.PerformClick()
         End Using
-        options.Close()
+        editor.Close()
+    End Sub
+
+    ''' <summary>The sample with PRC_PREVIEW=NO: Start prints straight to the default printer (CUPS' PDF printer).</summary>
+    Private Shared Function NoPreview() As Routines
+        Dim ws As String = TestData.Sample()
+        IO.File.AppendAllText(IO.Path.Combine(ws, "UNIVERS.INI"), "PRC_PREVIEW=NO" & vbCrLf)
+        Return TestData.Workstation(ws)
+    End Function
+
+    ''' <summary>Runs report num (the list's first) on the Selfil; the runtime, with the report's options shown.</summary>
+    Private Shared Function RunReport(ByVal list As Form1, ByVal uv As Routines, ByVal num As String) As Ixrolia.Univers.Net134.ReportRuntime
+        list.SelfilComboBox.ComboBox.SelectedIndex = 0
+        list.ListBox1.SelectedIndex = 0
+        list.Button_Run.PerformClick()
+        Dim run As Ixrolia.Univers.Net134.ReportRuntime = Assert.IsType(Of Ixrolia.Univers.Net134.ReportRuntime)(list.OwnedForms.Single(Function(f) CStr(f.Tag) = "Net134" & num))
+        Assert.Contains(num & " Parcel sheet", run.Text)
+        Dim sys As String = IO.File.ReadAllText(uv.SysParName, Text.Encoding.GetEncoding(1252))
+        Assert.Equal("!" & Chr(CInt(num)) & Chr(0), Mid(sys, (uv.z_lsn * 50 + 50) * 4 + 1, 3))
+        Assert.True(run.cb_cpi_10.Checked)
+        Assert.Equal(11D, run.num_ipp.Value)
+        Assert.True(run.cb_print_landscape_no.Checked)
+        Return run
+    End Function
+
+    <Fact>
+    Public Sub RunPrintsANewReportWithTheOptionsAddGaveIt()
+        Dim uv As Routines = NoPreview()
+        Using list As Form1 = OpenList(uv)
+            ParcelIdReport(list, "003")
+            Using d As New Driver("OK", "OK")
+                Dim runtime As Ixrolia.Univers.Net134.ReportRuntime = RunReport(list, uv, "003")
+                Assert.Contains("0101-001", TestData.PdfText(TestData.Printout(Sub() runtime.Button_Start.PerformClick())))
+                Assert.Empty(d.Texts)
+            End Using
+        End Using
     End Sub
 
     <Fact>
-    Public Sub RunOpensTheRuntimeForTheReportAndMarksTheStation()
-        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+    Public Sub OptionsSavedAsTheFormShowsThemRun()
+        Dim uv As Routines = NoPreview()
         Using list As Form1 = OpenList(uv)
-            AddReport(list, "003", "Parcel sheet")
-            SaveRunOptions(list, 0)
-            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            ParcelIdReport(list, "012")
             list.ListBox1.SelectedIndex = 0
-            list.Button_Run.PerformClick()
-            Dim run As Form = list.OwnedForms.Single(Function(f) CStr(f.Tag) = "Net134003")
-            Assert.IsType(Of Ixrolia.Univers.Net134.ReportRuntime)(run)
-            Assert.Contains("003 Parcel sheet", run.Text)
-            Dim sys As String = IO.File.ReadAllText(uv.SysParName, Text.Encoding.GetEncoding(1252))
-            Assert.Equal("!" & Chr(3) & Chr(0), Mid(sys, (uv.z_lsn * 50 + 50) * 4 + 1, 3))
-            run.Close()
+            list.OptionsToolStripMenuItem.PerformClick()
+            Dim options As Form4 = Owned(Of Form4)(list)
+            Assert.True(options.rb_cpi_10.Checked)
+            Assert.Equal(11D, options.num_ipp.Value)
+            Assert.Equal(1D, options.num_rpp.Value)
+            options.ud_opt_page_in_corner = 3                   ' the page number on, as leaving its group sets it
+            Using New Driver("OK")
+                options.Button_Save.PerformClick()
+            End Using
+            options.Close()
+            Assert.Equal(Chr(10) & Chr(6) & "11.0" & Chr(1) & "NNN", Mid(list.tblIdx.indexRec("012"), 47, 10))
+            Using d As New Driver("OK", "OK")
+                Dim runtime As Ixrolia.Univers.Net134.ReportRuntime = RunReport(list, uv, "012")
+                Assert.True(runtime.cb_page_in_corner_yes.Checked)
+                Assert.Contains("0101-001", TestData.PdfText(TestData.Printout(Sub() runtime.Button_Start.PerformClick())))
+                Assert.Empty(d.Texts)
+            End Using
         End Using
     End Sub
+
 End Class

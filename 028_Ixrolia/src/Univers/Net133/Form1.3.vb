@@ -189,6 +189,12 @@ Partial Public Class Form1
     End Sub
     Sub Process_Add_Table(ByVal descr As String)
         tblIdx.addEntry(ultext, descr)
+        ' The new entry holds the options the Options form shows for it (10 cpi, 6 lpi, 11.0 in,
+        ' 1 record per page, N for portrait, date, duplex and sketch errors, sketch size 00.0).
+        Dim options As String = tblIdx.indexRec(ultext)
+        Mid(options, 47, 10) = Chr(10) & Chr(6) & "11.0" & Chr(1) & "NNN"
+        Mid(options, 60, 9) = "00.0" & "00.0" & "N"
+        tblIdx.indexRec(ultext) = options
         Me.Populate_List_Box()
         ' The selection must point at the new entry before showEditor at the end, because
         ' showEditor takes the entry number from the selected list item.

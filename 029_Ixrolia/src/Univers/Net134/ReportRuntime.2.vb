@@ -504,9 +504,10 @@ Partial Public Class ReportRuntime
             txt_sketch_lines.Text = CStr(ud_opt_sketch_lines)
             txt_addition_lines.Text = CStr(ud_opt_addition_lines)
 
-            txt_sketch_card.Text = CStr(ud_opt_sketch_card) & " " & _selectionData.card_names(ud_opt_sketch_card - 1)
+            ' Card 0 (none chosen in the Options form, as in a new report) has no name.
+            txt_sketch_card.Text = CStr(ud_opt_sketch_card) & " " & If(ud_opt_sketch_card = 0, "", _selectionData.card_names(ud_opt_sketch_card - 1))
             txt_sketch_item.Text = CStr(ud_opt_sketch_item)
-            txt_addition_card.Text = CStr(ud_opt_addition_card) & " " & _selectionData.card_names(ud_opt_addition_card - 1)
+            txt_addition_card.Text = CStr(ud_opt_addition_card) & " " & If(ud_opt_addition_card = 0, "", _selectionData.card_names(ud_opt_addition_card - 1))
             txt_addition_item.Text = CStr(ud_opt_addition_item)
 
         Catch ex As Exception
