@@ -430,4 +430,34 @@ Public Class Net133Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RepeatThenDoneStoresEachLineOnce()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "001", "Parcel sheet")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = Owned(Of Form2)(list)
+            editor.ListBox1.SelectedIndex = 0
+            ' Repeat and Done are pressed after the driver's tick, as each may raise a modal window.
+            Dim press As Func(Of String, Action(Of Form)) = Function(name) Sub(f) f.BeginInvoke(New MethodInvoker(Sub() CType(f.Controls(name), Button).PerformClick()))
+            Dim item15OnRow2 As Action(Of Form) =
+                Sub(f)
+                    CType(f, FormD).cbo_srch_item_nr1.SelectedIndex = 14
+                    editor.ud_start_row = 2                     ' as leaving the row box sets it
+                    CType(f, FormD).Button_Done.PerformClick()
+                End Sub
+            ' The title's dialog: Repeat; the new line's: type D, card 1 item 15 on row 2, Done; the
+            ' title's dialog, left open: Done. The last three answer an error box or a further dialog.
+            Using d As New Driver(press("Button_Repeat"), ChangeType, PickType("D"), item15OnRow2, press("Button_Done"), "OK", press("Button_Done"), "OK")
+                editor.Button_Modify.PerformClick()
+                Assert.Equal(5, d.Texts.Count)
+            End Using
+            Assert.Equal(2, editor.ListBox1.Items.Count)
+            Assert.StartsWith(" 001  001  001    C  Report Generator", CStr(editor.ListBox1.Items(0)))
+            Assert.StartsWith(" 002  002  001    D  C-Type 01 Item 015", CStr(editor.ListBox1.Items(1)))
+            editor.something_changed = False
+            editor.Close()
+        End Using
+    End Sub
 End Class

@@ -431,6 +431,7 @@ Restart:
 
         Try
             ud = ListBox1.SelectedIndex.ToString + 1
+            orig_ud = ud
 
             '*********************************************
             'required data in univers_data() appended 
@@ -474,6 +475,11 @@ Restart:
             Update_UD_Items_From_Table()  'Get 1 table entry from univers_data(ud)
             which_type = Mid(ud_item_type, 1, 1)
             Call Process_Forms()
+            ' The new line's dialog leaves ud at 1000 (Populate_List_Box) and its line and type in
+            ' the work fields; a Repeat's dialog, still open, gets its own line back for its Done.
+            ud = orig_ud
+            Update_UD_Items_From_Table()
+            which_type = Mid(ud_item_type, 1, 1)
 
         Catch ex As Exception
             MsgBox("Process_Insert_Logic rtn failed: " & ex.ToString)
