@@ -23,7 +23,7 @@ Public Class Net401Tests
     Public Sub RunCountsTheParcelsByBothFactorsAndPrintsTheTable()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim blank As String = StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0)
-        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & StrDup(14, blank), System.Text.Encoding.GetEncoding(1252))
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & String.Concat(Enumerable.Repeat(blank, 14)), System.Text.Encoding.GetEncoding(1252))
         Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
         list.Show()
         list.sel.SetSelection("001")
@@ -40,6 +40,8 @@ Public Class Net401Tests
         ' Neighbourhoods 1 and 3 by land use 1 (residential) and 2 (commercial): 4+1, 2 and 3 parcel records.
         Assert.Matches("1 +-2 +1 \| +\| +4 +\| +1 +\|", text)
         Assert.Matches("Column Total +1 \| +\| +6 +\| +4 +\|", text)
+        ' The third factor's range runs from the smallest TOTAL_VALUE read (parcel 7) to the largest (parcel 5).
+        Assert.Matches("Total_Value +158000\.00 +1860000\.00", text)
     End Sub
 
     ''' <summary>Types into a box the way a user does: focus, text, then on to the next box (Leave keeps it).</summary>
@@ -102,7 +104,7 @@ Public Class Net401Tests
         d &= Chr(1) & Chr(12)
         For Each b As String In {"1", "3", "", "", "", ""} : d &= Routines.Pad_With_Nulls(b, 30) : Next
         d &= Routines.Pad_With_Nulls("LAND USE BY NBHD", 30) & "1      " & Chr(1) & Chr(18)
-        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, d & StrDup(14, StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0)), System.Text.Encoding.GetEncoding(1252))
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, d & String.Concat(Enumerable.Repeat(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), 14)), System.Text.Encoding.GetEncoding(1252))
         Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
         list.Show()
         list.sel.SetSelection("001")
@@ -132,7 +134,7 @@ Public Class Net401Tests
     <Fact>
     Public Sub PrintingFromThePreviewPrintsTheTable()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & StrDup(14, StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0)), System.Text.Encoding.GetEncoding(1252))
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & String.Concat(Enumerable.Repeat(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), 14)), System.Text.Encoding.GetEncoding(1252))
         Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
         list.Show()
         list.sel.SetSelection("001")

@@ -596,8 +596,8 @@ ok:
             Factor3 = Val(Data(K, 3))
             Sum3(K, Row, column) = Sum3(K, Row, column) + Factor3
             TotSum3(K) = TotSum3(K) + Factor3
-            ' LowValue3 and HighValue3 start at 0, so LowValue3 never rises above 0 and HighValue3
-            ' never falls below 0.
+            ' The first case in the table sets LowValue3 and HighValue3; later ones widen them.
+            If Cases(K) = 1 Then LowValue3(K) = Factor3 : HighValue3(K) = Factor3
             If Factor3 < LowValue3(K) Then LowValue3(K) = Factor3
             If Factor3 > HighValue3(K) Then HighValue3(K) = Factor3
             ' H = 3 is the statistics variable. Its NoStat is never set to -1 here, so it is
