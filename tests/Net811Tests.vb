@@ -142,4 +142,43 @@ Public Class Net811Tests
         uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0102-005", 30), maxRecs, notFound, 1, present)
         Assert.Equal(0S, Routines.Convert_String_to_Integer(Mid(uv.DBuf(3), 8, 2)))
     End Sub
+
+    <Fact>
+    Public Sub YearBuiltPickedInTheEditorImportsIntoCard3()
+        Dim ws As String = TestData.Sample()
+        Dim uv As Routines = TestData.Workstation(ws)
+        Dim station As Byte() = IO.File.ReadAllBytes(uv.SysParName)
+        station((CInt(uv.z_lsn) * 50 + 50) * 4 + 20) = 1
+        IO.File.WriteAllBytes(uv.SysParName, station)
+        ' The parcel ID in columns 1-20 (the new table's first line), YEAR_BUILT in 22-25.
+        IO.File.WriteAllText(IO.Path.Combine(ws, "IMPORT.TXT"), "0102-005" & Space(13) & "1987" & vbCrLf)
+        Using list As New Form1(uv, Nothing)
+            list.Show()
+            AddTable(list, "001", "Years")
+            Dim editor As Form2 = CType(list.OwnedForms.Single(), Form2)
+            Using a As New Answerer("OK", "OK")
+                editor.Button_Insert.PerformClick()
+                editor.lb_srch_card_type1.SelectedIndex = 2
+                editor.lb_srch_item_nr1.SelectedIndex = 2
+                editor.txt_srch_size1.Text = "4"
+                Leave(editor.txt_srch_size1)
+                editor.Button_Done.PerformClick()
+                editor.Button_Save.PerformClick()
+                ' Only the Save box: the 2-byte item's picture gives its limits without an overflow.
+                Assert.Equal(1, a.Texts.Count)
+            End Using
+            editor.Close()
+            list.ul = 1
+            Using run As New Form3(list)
+                run.Show()
+                Assert.Equal(1, run.Import_File(IO.Path.Combine(ws, "IMPORT.TXT")))
+            End Using
+        End Using
+        Dim abort, eof, maxRecs, notFound, present As Object
+        Array.Clear(uv.card_type, 0, uv.card_type.Length)
+        uv.card_type(0) = 1
+        uv.card_type(1) = 3
+        uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0102-005", 30), maxRecs, notFound, 1, present)
+        Assert.Equal(1987S, Routines.Convert_String_to_Integer(Mid(uv.DBuf(3), 8, 2)))
+    End Sub
 End Class
