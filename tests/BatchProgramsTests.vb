@@ -55,6 +55,8 @@ Public Class BatchProgramsTests
 
     <Fact>
     Public Sub AddParTakesTheNextPPNAndCreatesItsCards()
+        IO.File.WriteAllLines(IO.Path.Combine(ws, "ADDPAR.001"), {"R", "", "", "", "", "", "", ""})
+        Assert.StartsWith("Value for unique key 2 is missing", Run("", "ADDPAR", ""))
         IO.File.WriteAllLines(IO.Path.Combine(ws, "ADDPAR.001"), {"R", "0103-001", "", "", "", "", "", ""})
         Assert.Equal("9", Run("", "ADDPAR", ""))
         Assert.False(IO.File.Exists(IO.Path.Combine(ws, "ADDPAR.001")))
@@ -101,7 +103,7 @@ Public Class BatchProgramsTests
 
     <Fact>
     Public Sub LoadAnswersTheRecordManagersErrorForAMissingParcel()
-        Assert.StartsWith("Btrieve error 4 in operation 105", Run("99", "LOAD", "1"))
+        Assert.StartsWith("Btrieve error 4 in operation 105 for card 1 ", Run("99", "LOAD", "1"))
         Assert.False(IO.File.Exists(IO.Path.Combine(ws, "CARD01.001")))
     End Sub
 

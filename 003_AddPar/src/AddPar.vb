@@ -123,7 +123,7 @@ Module AddPar
             uv.GetCrd(Secur, KeyItm, KeyLen, KeyAtr, TotTyp, CrdTyp, SecErr)
 
 38:
-            For I As Integer = 1 To TotTyp
+            For I = 1 To TotTyp
                 ' Str(I) has a leading space, so Mid(..., 2) builds section names like "CARD_12".
                 TMP = uv.GetIniFileParm(AddParIni, "CARD_" & Mid(Str(I), 2), "PPN_2")
                 If TMP = vbNullString Then Err.Raise(vbObjectError + 1124) Else PPN2Item(I) = Val(TMP)
@@ -132,7 +132,7 @@ Module AddPar
 39:
             ' Card 1 has no SERIES_CARD item, so only cards 2 and up read one from the ini file.
             SeriesCardItem(1) = 0
-            For I As Integer = 2 To TotTyp
+            For I = 2 To TotTyp
                 TMP = uv.GetIniFileParm(AddParIni, "CARD_" & Mid(Str(I), 2), "SERIES_CARD")
                 If TMP = vbNullString Then Err.Raise(vbObjectError + 1125) Else SeriesCardItem(I) = Val(TMP)
             Next I
@@ -153,7 +153,7 @@ Module AddPar
 
 42:
             Dim BatchFile As New StreamReader("ADDPAR" & uv.NetStation)
-            For I As Integer = 1 To 8
+            For I = 1 To 8
                 If BatchFile.EndOfStream Then Err.Raise(vbObjectError + 1101)
                 If I = 1 Then
                     LCI = BatchFile.ReadLine()
@@ -169,7 +169,7 @@ Module AddPar
 
 50:
             MaxKeyNum = InStr(KeyItm & vbNullChar, vbNullChar) - 1
-            For I As Integer = 2 To MaxKeyNum
+            For I = 2 To MaxKeyNum
                 ' A key whose attribute byte has the low bit clear must have a value in the input
                 ' file. Keys with the bit set may be left blank.
                 If (Asc(Mid(KeyAtr, I, 1)) And 1) = 0 Then
@@ -267,7 +267,7 @@ Module AddPar
                         RecBuf = ParcelKeyValue & StrDup(BRecLen - 3, vbNullChar)
 130:
                         '                       Initialize the values in record buffer that those in -UniqueKeys-
-                        For I As Integer = 2 To MaxKeyNum
+                        For I = 2 To MaxKeyNum
                             If (Asc(Mid(KeyAtr, I, 1)) And 1) = 0 Then
                                 Dim KeyItemNum As Integer = Asc(Mid(KeyItm, I, 1))
                                 ' U020NA record 64 + item holds a 2-byte record number in U020NF.

@@ -122,7 +122,7 @@ Module Load
             NDX2Buf = Space(NdxRecLen)
             ' Loop through all card types
             Dim Proceed As Boolean
-50:         For CardNum As Integer = 1 To TotTyp
+50:         For CardNum = 1 To TotTyp
 
                 Proceed = True
                 ' Cards 3 and 4 load only for LCI "R", and cards 5 and 6 only for LCI "C". The LCI
