@@ -8,8 +8,8 @@ DATA = os.path.join(os.path.dirname(os.path.abspath(__file__)), 'data')
 SIG = b'70.USR  Univers '
 T, S, F, D, C, B, L = 1, 2, 3, 4, 5, 7, 9   # text, Int16, Single, Double, categorical byte, byte, Int32
 SIZE = {2: 2, 3: 4, 4: 8, 5: 1, 7: 1, 9: 4}
-FMT = ['########', '###,###,###', '#######.##', '########', '###.###', '#####']   # U020NR styles 1-6
-NUM, MONEY, DEC, DATE, SHORT = 1, 2, 3, 4, 6   # SHORT: a 2-byte integer's picture holds its range
+FMT = ['########', '###,###,###', '#######.##', '########', '###.###', '#####', '###']   # U020NR styles 1-7
+NUM, MONEY, DEC, DATE, SHORT, BYTE = 1, 2, 3, 4, 6, 7   # SHORT, BYTE: a 2-byte / 1-byte integer's picture holds its range
 # level segments (U020NL/NV): value = position in the list, so a byte field holds the value
 LEVELS = [('NEIGHBORHOOD', ['NONE', 'DOWNTOWN', 'NORTH SIDE', 'RIVERVIEW']),
           ('LAND USE', ['NONE', 'RESIDENTIAL', 'COMMERCIAL', 'VACANT']),
@@ -29,18 +29,18 @@ def card(name, *spec, upto=0):
         no, nm, ty = it[0], it[1], it[2]
         while n + 1 < no:
             n += 1
-            items.append(('SPARE %03d' % n, B, 1, NUM, ''))
+            items.append(('SPARE %03d' % n, B, 1, BYTE, ''))
         sz = it[3] if len(it) > 3 and it[3] else SIZE.get(ty, 0)
-        items.append((nm, ty, sz, it[4] if len(it) > 4 else (SHORT if ty == S else NUM if ty != T else 0), it[5] if len(it) > 5 else ''))
+        items.append((nm, ty, sz, it[4] if len(it) > 4 else (SHORT if ty == S else BYTE if ty == B else NUM if ty != T else 0), it[5] if len(it) > 5 else ''))
         n = no
     while n < upto:
         n += 1
-        items.append(('SPARE %03d' % n, B, 1, NUM, ''))
+        items.append(('SPARE %03d' % n, B, 1, BYTE, ''))
     return name, items
 
 
 def run(first, names, ty, size=0, fmt=None, seg=''):
-    return [(first + i, nm, ty, size, fmt if fmt else (SHORT if ty == S else NUM if ty != T else 0), seg) for i, nm in enumerate(names)]
+    return [(first + i, nm, ty, size, fmt if fmt else (SHORT if ty == S else BYTE if ty == B else NUM if ty != T else 0), seg) for i, nm in enumerate(names)]
 
 
 def nums(prefix, a, b):

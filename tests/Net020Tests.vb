@@ -214,7 +214,7 @@ Public Class Net020Tests
         Using f As Form1 = Open(uv)
             f.FormatsMenuItem.PerformClick()
             Dim fm As Form3 = Owned(Of Form3)(f)
-            fm.ListBox1.SelectedIndex = 5
+            fm.ListBox1.SelectedIndex = 7
             fm.Button_Modify.PerformClick()
             fm.txt_style.Text = "#,##0.0"
             Raise(fm.txt_style, "OnLeave", EventArgs.Empty)
@@ -224,12 +224,12 @@ Public Class Net020Tests
             End Using
         End Using
         Dim nr As String = DataFile(uv, "U020NR")
-        Assert.Equal(32 * 7, nr.Length)
-        Assert.Equal(Chr(6) & Chr(0), Left(nr, 2))
-        Assert.Equal("#,##0.0" & StrDup(25, Chr(0)), Mid(nr, 32 * 6 + 1))
+        Assert.Equal(32 * 9, nr.Length)
+        Assert.Equal(Chr(8) & Chr(0), Left(nr, 2))
+        Assert.Equal("#,##0.0" & StrDup(25, Chr(0)), Mid(nr, 32 * 8 + 1))
         Dim lines = IO.File.ReadAllLines(uv.z_data_path & "CAT/format.dat")
-        Assert.Equal(6, lines.Length)
-        Assert.Equal(LSet("#,##0.0", 32), lines(5))
+        Assert.Equal(8, lines.Length)
+        Assert.Equal(LSet("#,##0.0", 32), lines(7))
     End Sub
 
     ''' <summary>Opens the categorical editor with category (0-based) open for level editing.</summary>
