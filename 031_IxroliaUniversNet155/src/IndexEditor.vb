@@ -170,11 +170,11 @@ Public Class IndexEditor
             End If
         End If
         ' On close the parent list is refreshed and reselected, and the parent's menu is merged
-        ' back in place of this one (Mono's Activate has merged it already, so whatever is merged is reverted first).
+        ' back in place of this one (Mono's Activate has merged it already, so that merge is reverted first).
         indexForm.Activate()
         indexForm.Populate_List_Box()
         indexForm.ListBox1.SelectedIndex = indexForm.return_ul
-        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip)
+        ToolStripManager.RevertMerge(indexForm.UniversMenu.menuStrip, indexForm.menuStrip)
         ToolStripManager.Merge(indexForm.menuStrip, indexForm.UniversMenu.menuStrip)
         Return
     End Sub
