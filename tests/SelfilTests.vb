@@ -119,6 +119,10 @@ Public Class SelfilTests
         Dim p As Selfil.SelfilParms = Parms(uv, "002")
         p.ChainedTable = 3
         Assert.Equal(New Integer() {5}, Run(New Selfil(uv, p)))
+        ' a main selection with no search line still takes the chain's
+        p = Parms(uv, "001")
+        p.ChainedTable = 2
+        Assert.Equal(New Integer() {2, 5, 8}, Run(New Selfil(uv, p)))
     End Sub
 
     <Fact>

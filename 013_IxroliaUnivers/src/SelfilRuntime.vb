@@ -345,24 +345,23 @@ read_next_record:
 
             '====================================================================================
 check_selfil:
-            ' If there is no criteria entry at byte 136, every record is accepted.
-            If Mid(sel.selfil_rec, 136, 1) <> vbNullChar Then
-                Selfil_Criteria_Check(sel.selfil_rec)
-
-                If passes_selfil_criteria Then
-                    ' The chain record is only checked after the main record passes. Both must
-                    ' pass, and an empty chain, or none in the run parameters, counts as passed.
-                    If sel.runparms.ChainedTable = 0 OrElse Mid(sel.selfil_chain, 136, 1) = vbNullChar Then GoTo selfil_satisfied
-                    Selfil_Criteria_Check(sel.selfil_chain)
-                    If passes_selfil_criteria Then GoTo selfil_satisfied
-                    ' A rejected record yields no series-card passes, so the next pass reads the
-                    ' next base record.
-                    process_series_card = False
-                    GoTo read_next_record
-                Else
-                    process_series_card = False
-                    GoTo read_next_record
-                End If
+            ' If there is no criteria entry at byte 136, the main record accepts every record; a chained
+            ' record's criteria are checked either way.
+            passes_selfil_criteria = True
+            If Mid(sel.selfil_rec, 136, 1) <> vbNullChar Then Selfil_Criteria_Check(sel.selfil_rec)
+            If passes_selfil_criteria Then
+                ' The chain record is only checked after the main record passes. Both must
+                ' pass, and an empty chain, or none in the run parameters, counts as passed.
+                If sel.runparms.ChainedTable = 0 OrElse Mid(sel.selfil_chain, 136, 1) = vbNullChar Then GoTo selfil_satisfied
+                Selfil_Criteria_Check(sel.selfil_chain)
+                If passes_selfil_criteria Then GoTo selfil_satisfied
+                ' A rejected record yields no series-card passes, so the next pass reads the
+                ' next base record.
+                process_series_card = False
+                GoTo read_next_record
+            Else
+                process_series_card = False
+                GoTo read_next_record
             End If
 selfil_satisfied:
             ' Sampling counts only records that already passed the criteria. A rate of 0 or 1
