@@ -227,9 +227,8 @@ Public Class Net242Tests
         Assert.Matches("Market Estim +223,400", report)
     End Sub
     ''' <summary>The pages of the PDF the CUPS PDF printer (the default printer) writes to ~/PDF after started.</summary>
-    Private Shared Function PdfPages(ByVal started As Date) As Integer
+    Private Shared Function PdfPages(ByVal started As Date, Optional ByRef pdf As String = Nothing) As Integer
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim pdf As String = Nothing
         For i As Integer = 1 To 60
             Threading.Thread.Sleep(500)
             If IO.Directory.Exists(pdfDir) AndAlso Not TestData.Queued() Then
@@ -272,11 +271,12 @@ Public Class Net242Tests
         Assert.Equal(10, PdfPages(started))
     End Sub
     <Fact>
-    Public Sub PreviewPrintsAfterSavingAsText()
+    Public Sub PreviewPrintsARangeBetweenTwoSavesAsText()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim parms As Selfil.SelfilParms = MakeTable(uv, 5)
         Dim started As Date = Date.Now.AddSeconds(-1)
         Dim saved As Boolean
+        Dim file As String = IO.Path.Combine(TestData.NewFolder(), "comps.txt")
         Dim t As New Windows.Forms.Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                Dim pv As UniversPreview = Windows.Forms.Application.OpenForms.OfType(Of UniversPreview).FirstOrDefault()
@@ -285,15 +285,22 @@ Public Class Net242Tests
                                    pv.SaveAsText(IO.Path.Combine(TestData.NewFolder(), "comps.txt"))
                                    saved = True
                                    pv.Controls.OfType(Of Windows.Forms.ToolStrip).First().Items(0).PerformClick()
+                                   ' the range printed is not the report saved next
+                                   pv.SaveAsText(file)
                                    pv.Close()
                                End If
                            End Sub
-        ' the preview's Print asks the print dialog (another timer: the first is busy in its click)
+        ' the preview's Print asks the print dialog for pages 2-3 (another timer: the first is busy in its click)
         Dim t2 As New Windows.Forms.Timer With {.Interval = 300}
         AddHandler t2.Tick, Sub()
-                                Dim ok As Windows.Forms.Button = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(w) w.Text = "Print").
-                                    SelectMany(Function(w) w.Controls.OfType(Of Windows.Forms.Button)).FirstOrDefault(Function(b) b.Text = "OK")
-                                If saved AndAlso ok IsNot Nothing Then t2.Stop() : ok.PerformClick()
+                                Dim dlg As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(w) w.Text = "Print")
+                                If Not saved OrElse dlg Is Nothing Then Return
+                                t2.Stop()
+                                Dim range As Windows.Forms.GroupBox = dlg.Controls.OfType(Of Windows.Forms.GroupBox).First(Function(g) g.Text = "Print range")
+                                range.Controls.OfType(Of Windows.Forms.RadioButton).First(Function(r) r.Text = "Pa&ges").Checked = True
+                                range.Controls.OfType(Of Windows.Forms.TextBox).First().Text = "2"
+                                range.Controls.OfType(Of Windows.Forms.TextBox).Last().Text = "3"
+                                dlg.Controls.OfType(Of Windows.Forms.Button).First(Function(b) b.Text = "OK").PerformClick()
                             End Sub
         t.Start()
         t2.Start()
@@ -301,6 +308,9 @@ Public Class Net242Tests
         t.Dispose()
         t2.Dispose()
         f.Close()
-        Assert.Equal(10, PdfPages(started))
+        Dim pdf As String = Nothing
+        PdfPages(started, pdf)
+        Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(TestData.PdfText(pdf), "COMPARABLE SALES ANALYSIS REPORT").Count)
+        Assert.Equal(10, System.Text.RegularExpressions.Regex.Matches(IO.File.ReadAllText(file), "COMPARABLE SALES ANALYSIS REPORT").Count)
     End Sub
 End Class

@@ -227,6 +227,8 @@ Public Class UniversPreview
         If dlg.ShowDialog(Me) = DialogResult.OK Then
             If dlg.PrinterSettings.PrintRange <> System.Drawing.Printing.PrintRange.SomePages Then dlg.PrinterSettings.FromPage = 0
             Document.Print()
+            ' The range belongs to this print only: Save as Text and the next print take every page.
+            dlg.PrinterSettings.FromPage = 0
         End If
     End Sub
 
