@@ -135,12 +135,7 @@ Public Class Net811Tests
             End Using
             Assert.Empty(a.Texts)
         End Using
-        Dim abort, eof, maxRecs, notFound, present As Object
-        Array.Clear(uv.card_type, 0, uv.card_type.Length)
-        uv.card_type(0) = 1
-        uv.card_type(1) = 3
-        uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0102-005", 30), maxRecs, notFound, 1, present)
-        Assert.Equal(0S, Routines.Convert_String_to_Integer(Mid(uv.DBuf(3), 8, 2)))
+        Assert.Equal(0S, YearBuilt(uv))
     End Sub
 
     <Fact>
@@ -174,11 +169,16 @@ Public Class Net811Tests
                 Assert.Equal(1, run.Import_File(IO.Path.Combine(ws, "IMPORT.TXT")))
             End Using
         End Using
+        Assert.Equal(1987S, YearBuilt(uv))
+    End Sub
+
+    ''' <summary>YEAR_BUILT (card 3 item 3) of parcel 0102-005, read back through Routines.</summary>
+    Private Shared Function YearBuilt(ByVal uv As Routines) As Short
         Dim abort, eof, maxRecs, notFound, present As Object
         Array.Clear(uv.card_type, 0, uv.card_type.Length)
         uv.card_type(0) = 1
         uv.card_type(1) = 3
         uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0102-005", 30), maxRecs, notFound, 1, present)
-        Assert.Equal(1987S, Routines.Convert_String_to_Integer(Mid(uv.DBuf(3), 8, 2)))
-    End Sub
+        Return Routines.Convert_String_to_Integer(Mid(uv.DBuf(3), 8, 2))
+    End Function
 End Class
