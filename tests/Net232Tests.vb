@@ -95,6 +95,27 @@ Public Class Net232Tests
         End Using
     End Sub
 
+    ''' <summary>Edit > Undo Changes to Current Row gives an edited row back its own values, on row 4 and on row 1 of 001.</summary>
+    <Fact>
+    Public Sub UndoGivesAnEditedRowBackItsOwnValues()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using f As New MXForm(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+            f.Show()
+            OpenFirst(f)
+            Dim g As DataGridView = f.DataGridView1, rows As Integer = g.Rows.Count
+            For Each r As Integer In {3, 0}
+                Dim before() As Object = g.Rows(r).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray
+                g.CurrentCell = g.Rows(r).Cells(6) : g.BeginEdit(True) : g.EditingControl.Text = "9" : g.EndEdit()
+                f.UndoToolStripMenuItem.PerformClick()
+                Assert.Equal(rows, g.Rows.Count)
+                Assert.Equal(before, g.Rows(r).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray)
+            Next
+            Using New Answerer("Yes")
+                f.Close()
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>File > Print shows the format's grid rows in the report viewer.</summary>
     <Fact>
     Public Sub PrintViewsTheFormatRows()

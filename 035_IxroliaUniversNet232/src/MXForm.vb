@@ -19,6 +19,7 @@ Public Class MXForm
     Private _UserAddedRowIndex As Integer = -1
     Private _selectedIndex As Integer
     Private _savedRowData(7) As String
+    Private _savedRowIndex As Integer = -1
 
     Private _rowMoveInProgress As Boolean = False
     Private rmDelegate = New rowMoveCallBack(AddressOf moveGridRows)
@@ -167,6 +168,7 @@ Public Class MXForm
                 mx.Load(formatIndex)
                 DataGridView1.Rows.Clear()
                 Array.Clear(_savedRowData, 0, 7)
+                _UserAddedRowIndex = -1
                 UndoToolStripMenuItem.Enabled = False
 
                 Dim mxrecs As List(Of MarketExtract.MXrecord) = mx.MXrecs
@@ -400,7 +402,7 @@ Public Class MXForm
 
     Private Sub DataGridView1_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.RowEnter
         If Not DataGridView1.CurrentRow Is Nothing Then
-            If e.RowIndex <> DataGridView1.CurrentRow.Index Then
+            If e.RowIndex <> _savedRowIndex Then
                 saveRowData(e.RowIndex)
             End If
         End If
@@ -501,6 +503,7 @@ Public Class MXForm
         For i As Integer = 0 To 7
             _savedRowData(i) = DataGridView1.Rows(rowIdx).Cells(i).Value
         Next
+        _savedRowIndex = rowIdx
     End Sub
 
     Private Function CardFields(ByVal row As DataGridViewRow) As List(Of String)
