@@ -170,6 +170,33 @@ Public Class Net155Tests
         Assert.True(list.UniversMenu.IsDisposed)
     End Sub
 
+    ''' <summary>In a new index, a click on the new row while row 1 holds only its card shows "Empty Fields Not Allowed"
+    ''' and keeps row 1; once complete and left, a Length typed into it is undone back to its 30.</summary>
+    <Fact>
+    Public Sub ClickOnAnotherRowChecksTheRowAndUndoGivesItsValuesBack()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim list As StaticIndexList = OpenFromMenu(uv)
+        Using New Boxes("010|By owner name")
+            list.AddMenuItem.PerformClick()
+        End Using
+        Dim g As DataGridView = Editor(list).DataGridView1
+        TestData.ClickCell(g, 0, 0)
+        g.BeginEdit(True) : CType(g.EditingControl, ComboBox).SelectedItem = "BASE (1)"
+        TestData.ClickCell(g, 0, 2)
+        Using box As New Boxes("OK")
+            TestData.ClickCell(g, 1, 0)
+            Assert.Equal({"Empty Fields Not Allowed: No empty values are allowed within a Static Index definition. Please insure that every column has appropriate values"}, box.Texts)
+        End Using
+        Assert.Equal(0, g.CurrentCell.RowIndex)
+        g.BeginEdit(True) : CType(g.EditingControl, ComboBox).SelectedItem = "OWNER_NAME"
+        TestData.ClickCell(g, 1, 0)
+        TestData.ClickCell(g, 0, 5)
+        g.BeginEdit(True) : g.EditingControl.Text = "20" : g.EndEdit()
+        Editor(list).UndoToolStripMenuItem.PerformClick()
+        Assert.Equal("BASE (1)|3|OWNER_NAME|30", String.Join("|", {0, 1, 2, 5}.Select(Function(c) CStr(g.Rows(0).Cells(c).Value))))
+        list.UniversMenu.Close()
+    End Sub
+
     <Fact>
     Public Sub GenerateSortsTheSelectedParcelsIntoTheIndexThatSelfilReads()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())

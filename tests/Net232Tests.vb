@@ -116,6 +116,36 @@ Public Class Net232Tests
         End Using
     End Sub
 
+    ''' <summary>A click on another row checks the row left: a Seq typed into row 4 (TOTAL ACRES) moves it to row 2 and
+    ''' renumbers the rest; a new row with only its card shows "Empty Fields Not Allowed" and stays current.</summary>
+    <Fact>
+    Public Sub ClickOnAnotherRowMovesARenumberedRowAndKeepsAnIncompleteOne()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using f As New MXForm(uv, New Ixrolia.Univers.MainMenu(New Form, uv, Nothing))
+            f.Show()
+            OpenFirst(f)
+            Dim g As DataGridView = f.DataGridView1
+            TestData.ClickCell(g, 3, 0)
+            g.BeginEdit(True) : g.EditingControl.Text = "2" : g.EndEdit()
+            TestData.ClickCell(g, 5, 0)
+            Dim column = Function(c As Integer) String.Join(",", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(c).Value)))
+            Assert.Equal("2,15,5,4,18,138", column(2))
+            Assert.Equal("1,2,3,4,5,6", column(0))
+            Assert.Equal("1,1,2,3,4,5", column(7))
+            Dim added As Integer = g.NewRowIndex
+            TestData.ClickCell(g, added, 1)
+            g.BeginEdit(True) : CType(g.EditingControl, ComboBox).SelectedIndex = 1
+            Using box As New Answerer("OK")
+                TestData.ClickCell(g, 2, 3)
+                Assert.Equal({"Empty Fields Not Allowed: No empty values are allowed on a Market Extract record. Please insure that every column has appropriate values"}, box.Texts)
+            End Using
+            Assert.Equal(added, g.CurrentCell.RowIndex)
+            Using New Answerer("Yes")
+                f.Close()
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>File > Print shows the format's grid rows in the report viewer.</summary>
     <Fact>
     Public Sub PrintViewsTheFormatRows()

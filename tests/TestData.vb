@@ -83,6 +83,14 @@ Public Module TestData
         p2t.WaitForExit()
         Return text
     End Function
+
+    ''' <summary>A click on a grid's cell, through the grid's own mouse-down handling, and what it posts.</summary>
+    Public Sub ClickCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer)
+        Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(col, row, False)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)})
+        Application.DoEvents()
+    End Sub
 End Module
 
 ''' <summary>

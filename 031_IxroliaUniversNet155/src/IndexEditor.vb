@@ -658,11 +658,12 @@ Public Class IndexEditor
     End Sub
 
     Private _savedRowData(5) As String
+    Private _savedRowIndex As Integer = -1
     Private Sub DataGridView1_RowEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.RowEnter
         If DataGridView1.CurrentRow Is Nothing Then Return
-        ' RowEnter fires before CurrentRow moves. An index equal to the current row means the same
-        ' row was re-entered, and the existing baseline is kept.
-        If e.RowIndex = DataGridView1.CurrentRow.Index Then Return
+        ' An index equal to the row the baseline was taken from means the same row was re-entered,
+        ' and the existing baseline is kept (Mono raises RowEnter after CurrentRow has moved).
+        If e.RowIndex = _savedRowIndex Then Return
         saveRowData(e.RowIndex)
     End Sub
 
@@ -697,6 +698,29 @@ Public Class IndexEditor
     End Sub
 
 
+    ''' <summary>
+    ''' Mono's DataGridView raises no RowValidating or RowValidated. A click on another row runs them for the current
+    ''' row before the grid moves (Mono's EndEdit of a just-added row's first cell moves to the new row, so the cell is
+    ''' made current again first); after a cancelled check the row is made current again with its Undo values.
+    ''' </summary>
+    Private Sub DataGridView1_MouseDown(sender As Object, e As MouseEventArgs) Handles DataGridView1.MouseDown
+        Dim cell As DataGridViewCell = DataGridView1.CurrentCell, hitRow As Integer = DataGridView1.HitTest(e.X, e.Y).RowIndex
+        If Not OnMono OrElse cell Is Nothing OrElse hitRow < 0 OrElse hitRow = cell.RowIndex Then Return
+        DataGridView1.EndEdit()
+        DataGridView1.CurrentCell = cell
+        Dim check As New DataGridViewCellCancelEventArgs(cell.ColumnIndex, cell.RowIndex)
+        DataGridView1_RowValidating(sender, check)
+        If check.Cancel Then
+            Dim saved() As String = CType(_savedRowData.Clone, String())
+            DataGridView1.BeginInvoke(New MethodInvoker(Sub()
+                                                            DataGridView1.CurrentCell = cell
+                                                            _savedRowData = saved : _savedRowIndex = cell.RowIndex
+                                                        End Sub))
+        Else
+            DataGridView1_RowValidated(sender, New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex))
+        End If
+    End Sub
+
     Private Sub saveRowData(rowIdx As Integer)
         'When a row is entered save the current row.
         'This data is used to restore data pre-edit if user
@@ -704,6 +728,7 @@ Public Class IndexEditor
         For j = 0 To 5
             _savedRowData(j) = DataGridView1.Rows(rowIdx).Cells(j).Value
         Next
+        _savedRowIndex = rowIdx
     End Sub
 
     Private Function CardFields(row As DataGridViewRow) As List(Of String)

@@ -454,6 +454,31 @@ Public Class MXForm
 
     End Sub
 
+    ''' <summary>
+    ''' Mono's DataGridView raises no RowValidating or RowValidated. A click on another row runs them for the current
+    ''' row before the grid moves (Mono's EndEdit of a just-added row's first cell moves to the new row, so the cell is
+    ''' made current again first); after a cancelled check the row is made current again with its Undo values.
+    ''' </summary>
+    Private ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
+        Dim cell As DataGridViewCell = DataGridView1.CurrentCell, hitRow As Integer = DataGridView1.HitTest(e.X, e.Y).RowIndex
+        If Not OnMono OrElse cell Is Nothing OrElse hitRow < 0 OrElse hitRow = cell.RowIndex Then Exit Sub
+        DataGridView1.EndEdit()
+        DataGridView1.CurrentCell = cell
+        Dim check As New DataGridViewCellCancelEventArgs(cell.ColumnIndex, cell.RowIndex)
+        DataGridView1_RowValidating(sender, check)
+        If check.Cancel Then
+            Dim saved() As String = CType(_savedRowData.Clone, String())
+            DataGridView1.BeginInvoke(New MethodInvoker(Sub()
+                                                            DataGridView1.CurrentCell = cell
+                                                            _savedRowData = saved : _savedRowIndex = cell.RowIndex
+                                                        End Sub))
+        Else
+            DataGridView1_RowValidated(sender, New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex))
+        End If
+    End Sub
+
     Private Sub recalcFieldPositions()
         Dim startPos As Int16 = 1
         Dim numPos As Int16 = 1
