@@ -194,6 +194,9 @@ Public Class Net155Tests
         g.BeginEdit(True) : g.EditingControl.Text = "20" : g.EndEdit()
         Editor(list).UndoToolStripMenuItem.PerformClick()
         Assert.Equal("BASE (1)|3|OWNER_NAME|30", String.Join("|", {0, 1, 2, 5}.Select(Function(c) CStr(g.Rows(0).Cells(c).Value))))
+        Using New Boxes("Yes")
+            Editor(list).Close()
+        End Using
         list.UniversMenu.Close()
     End Sub
 
