@@ -162,7 +162,8 @@ namespace Ixrolia.Univers
         public static short Reset()
         {
             // Release the lock on the transaction table
-            return Conversions.ToShort(NewLateBinding.LateGet(null, typeof(Btrv), "BTRCALL", new object[] { B_RESET, VariantType.Null, VariantType.Null, (short)0, VariantType.Null, (short)0, (short)0 }, null, null, null));
+            short tempLen = 0;
+            return BTRCALL(B_RESET, null, IntPtr.Zero, ref tempLen, null, 0, 0);
         }
 
 
