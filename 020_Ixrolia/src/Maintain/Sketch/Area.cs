@@ -312,9 +312,8 @@ namespace Ixrolia.Maintain.Sketch {
 			cltVector = cltVector.ToUpper();
 
 			// A vector ending in "N" or "NV" is treated as a known bad record: it returns with no
-			// entities and no error message. A one-character vector other than "N" makes
-			// Substring(Length - 2) throw.
-			if (cltVector == null || cltVector == "" || cltVector[cltVector.Length - 1] == 'N' || cltVector.Substring(cltVector.Length - 2) == "NV") {
+			// entities and no error message.
+			if (cltVector == null || cltVector == "" || cltVector[cltVector.Length - 1] == 'N' || cltVector.EndsWith("NV")) {
 				// This is a bad area, but it's not due to a problem the user is causing,
 				// it's just a problem that's inherent in the file
 				return;
@@ -1038,7 +1037,7 @@ namespace Ixrolia.Maintain.Sketch {
 
 							// Calculate circumference of sketch --
 							// Maxwell's Theorem
-							float h = AreaEntity.GetDistance(ae.StartPoint, ae.EndPoint);
+							float h = AreaEntity.GetDistance(ae.StartPoint, ae.EndPoint) / 2;
 							float d = AreaEntity.GetDistance(ctrlPoint, mid);
 
 							// from http://en.wikipedia.org/wiki/Ellipse#Circumference -- better approximation with small errors
