@@ -219,8 +219,8 @@ namespace Ixrolia.Maintain.Sketch
         }
          
         /// <summary>
-        /// The handles copy the points at construction, so Translate moves the line but not its
-        /// handles.
+        /// The handles copy the points at construction, so Translate rebuilds them at the moved
+        /// points.
         /// </summary>
         public LineEntity(PointF pStart, PointF pEnd)
         {
@@ -237,6 +237,9 @@ namespace Ixrolia.Maintain.Sketch
             startPt.Y += y;
             endPt.X += x;
             endPt.Y += y;
+
+            hStart = new Handle(startPt);
+            hEnd = new Handle(endPt);
         }
 
         public override AreaEntity Clone()
