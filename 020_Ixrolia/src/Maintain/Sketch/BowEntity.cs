@@ -50,7 +50,7 @@ namespace Ixrolia.Maintain.Sketch
     #region Method(s)
 
     /// <summary>
-    /// Only the points move; the handles created in the constructor are not shifted here.
+    /// The points move and the handles are rebuilt at the new points.
     /// </summary>
     public override void Translate(float x, float y)
     {
@@ -60,6 +60,9 @@ namespace Ixrolia.Maintain.Sketch
       endPt.Y = endPt.Y + y;
       ctrlPt.X = ctrlPt.X + x;
       ctrlPt.Y = ctrlPt.Y + y;
+      hStart = new Handle(startPt);
+      hEnd = new Handle(endPt);
+      hCtrl = new Handle(ctrlPt);
     }
 
     public override AreaEntity Clone()
