@@ -130,14 +130,17 @@ namespace Ixrolia.Maintain.Sketch
       // Each code is quoted with XPathLiteral so a quote inside a code cannot end the predicate
       // early. The label names do not follow the code names: the lower code fills lowerLabel's
       // slot last, so firstLabel holds the lower code's description.
-      node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(lowerCode) + "]/DESCR");
-      firstLabel = node == null ? "" : node.InnerText;
-      node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(firstCode) + "]/DESCR");
-      secondLabel = node == null ? "" : node.InnerText;
-      node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(secondCode) + "]/DESCR");
-      thirdLabel = node == null ? "" : node.InnerText;
-      node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(thirdCode) + "]/DESCR");
-      lowerLabel = node == null ? "" : node.InnerText;
+      if (AdditionLabels != null)
+      {
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(lowerCode) + "]/DESCR");
+        firstLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(firstCode) + "]/DESCR");
+        secondLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(secondCode) + "]/DESCR");
+        thirdLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(thirdCode) + "]/DESCR");
+        lowerLabel = node == null ? "" : node.InnerText;
+      }
 
       // With top-down order the labels come out in the reverse of the default order; either way,
       // empty lookups drop out in CombineLabels.
