@@ -659,13 +659,16 @@ namespace Ixrolia.Maintain.Sketch
             if (bounds.Width > 0 && bounds.Height > 0)
                 zoom = Math.Min((width - legendwidth - 2 * cush) / (bounds.Width), (height - errheight - 2 * cush) / (bounds.Height));
             
-            // first zom
-            g.ScaleTransform(zoom, zoom);
-            // then move drawing contents to center of drawing box
-            g.TranslateTransform(((width - legendwidth)) / 2 - (bounds.Left + bounds.Right)*zoom / 2, ((height - errheight)) / 2 - (bounds.Top + bounds.Bottom)*zoom/2, MatrixOrder.Append);
+            if (zoom > 0)
+            {
+                // first zom
+                g.ScaleTransform(zoom, zoom);
+                // then move drawing contents to center of drawing box
+                g.TranslateTransform(((width - legendwidth)) / 2 - (bounds.Left + bounds.Right)*zoom / 2, ((height - errheight)) / 2 - (bounds.Top + bounds.Bottom)*zoom/2, MatrixOrder.Append);
+            }
 
             int currgrid = GridUnits;
-            if (currgrid > 0)    // zero means no grid
+            if (currgrid > 0 && zoom > 0)    // zero means no grid
             {
                 // The grid step is multiplied by 10 until lines are at least 2 pixels apart. For
                 // example, unit 1 at zoom 0.05: 1*0.05 = 0.05, then 10 gives 0.5, then 100 gives 5
@@ -692,7 +695,8 @@ namespace Ixrolia.Maintain.Sketch
                 g.DrawLine(blackPen, width - legendwidth, 0, width - legendwidth, height);
                 g.Transform = m; 
             }
-            DrawSketch(g, blackPen, null);
+            if (zoom > 0)
+                DrawSketch(g, blackPen, null);
 
             if (ShowImageBorder)
             {
