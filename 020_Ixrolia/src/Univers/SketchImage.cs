@@ -87,7 +87,7 @@ namespace Ixrolia.Univers
                     errMsg = sb.ToString();
                 }
 
-               // The array has 15 slots (indexes 0 to 14), yet the guard below lets j reach 15.
+               // The array has 15 slots (indexes 0 to 14), and the guard below keeps j within them.
                AreaSizes = new int[15];
                 // Only the first 15 areas are read; any later areas get no size and no codes.
                 for(int i=0; i<sketch.Areas.Count && i<15; i++)
@@ -100,7 +100,7 @@ namespace Ixrolia.Univers
                     if (a.VectorCode.Length > 1)
                     {
                         int j = Convert.ToInt32(a.VectorCode.Substring(1));
-                        if(j <= 15)
+                        if(j < 15)
                         {
                             // The surface area is truncated toward zero, e.g. 123.9 becomes 123.
                             AreaSizes[j] = (int)a.SurfaceArea;
@@ -139,10 +139,14 @@ namespace Ixrolia.Univers
             MemoryStream iostream = new MemoryStream();
             ImageFormat imageType = ImageFormat.Jpeg;
 
-            sketchImage = sketch.CreateSketchImage(imageParameters.Width, imageParameters.Height);
-
             try 
            {
+                if (sketch == null)
+                {
+                    return false;
+                }
+                sketchImage = sketch.CreateSketchImage(imageParameters.Width, imageParameters.Height);
+
                 if (imageType == ImageFormat.Jpeg)
                 {
                     //get codec
