@@ -48,5 +48,7 @@ Public Class SketchTests
         Assert.Equal(1200, sketch.areasizes(0))
         Assert.Equal(0, sketch.areasizes(1))
         Assert.Equal(400, sketch.areasizes(2))
+        ' The array's slots end at 14: area 15 is reported, not written past the end.
+        Assert.Equal("Encountered an area number greater than 15: A15", New SketchImage(uv, "R", "A15CR40D30L40U30F", additions).errorMessage)
     End Sub
 End Class
