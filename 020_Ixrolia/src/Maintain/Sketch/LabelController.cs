@@ -118,39 +118,37 @@ namespace Ixrolia.Maintain.Sketch
     {
       string label = "";
       XmlNode node = null;
+      string lowerLabel = "";
       string firstLabel = "";
       string secondLabel = "";
       string thirdLabel = "";
-      string lowerLabel = "";
       string lowerCode = a.LowerCode;
       string firstCode = a.FirstCode;
       string secondCode = a.SecondCode;
       string thirdCode = a.ThirdCode;
-      string eval = lowerCode + AeditDelimiter + firstCode + AeditDelimiter + secondCode + AeditDelimiter + thirdCode;
       // Each code is quoted with XPathLiteral so a quote inside a code cannot end the predicate
-      // early. The label names do not follow the code names: the lower code fills lowerLabel's
-      // slot last, so firstLabel holds the lower code's description.
+      // early.
       if (AdditionLabels != null)
       {
         node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(lowerCode) + "]/DESCR");
-        firstLabel = node == null ? "" : node.InnerText;
-        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(firstCode) + "]/DESCR");
-        secondLabel = node == null ? "" : node.InnerText;
-        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(secondCode) + "]/DESCR");
-        thirdLabel = node == null ? "" : node.InnerText;
-        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(thirdCode) + "]/DESCR");
         lowerLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(firstCode) + "]/DESCR");
+        firstLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(secondCode) + "]/DESCR");
+        secondLabel = node == null ? "" : node.InnerText;
+        node = AdditionLabels.SelectSingleNode("//ADDITION[CODE=" + XPathLiteral(thirdCode) + "]/DESCR");
+        thirdLabel = node == null ? "" : node.InnerText;
       }
 
       // With top-down order the labels come out in the reverse of the default order; either way,
       // empty lookups drop out in CombineLabels.
       if (AddnTopDown == true)
       {
-        label = CombineLabels(lowerLabel, thirdLabel, secondLabel, firstLabel);
+        label = CombineLabels(thirdLabel, secondLabel, firstLabel, lowerLabel);
       }
       else
       {
-        label = CombineLabels(firstLabel, secondLabel, thirdLabel, lowerLabel);
+        label = CombineLabels(lowerLabel, firstLabel, secondLabel, thirdLabel);
       }
 
       // The vector code replaces the label when no lookup matched, or when a Graphics, font and
