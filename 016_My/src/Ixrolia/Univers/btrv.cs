@@ -1,5 +1,4 @@
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
@@ -85,7 +84,7 @@ namespace Ixrolia.Univers
         {
             // The position block must keep the same 128 bytes across calls, because the native
             // library stores the cursor state for this file in it.
-            this.PosBlock = new byte[128];
+            this.PosBlock = new byte[POSBLK_LEN];
             this.DataFilePath = "";
             this.isOpen = false;
         }
@@ -94,7 +93,7 @@ namespace Ixrolia.Univers
         {
             // This constructor does not set DataFilePath before Open, and Open sets it straight
             // away.
-            PosBlock = new byte[128];
+            PosBlock = new byte[POSBLK_LEN];
             isOpen = false;
             Open(BtrFilePath);
         }
@@ -210,7 +209,7 @@ namespace Ixrolia.Univers
             }
             catch (Exception ex)
             {
-                throw new ApplicationException("Exception during Btrieve operation(" + Conversions.ToString((int)Opcode) + "):" + ex.Message);
+                throw new ApplicationException("Exception during Btrieve operation(" + Opcode + "):" + ex.Message);
             }
 
             if (Bstat == 0)
@@ -286,9 +285,8 @@ namespace Ixrolia.Univers
         // Writes a string contents to an unmanaged buffer (used to move strings to c++ library from client)
         private void writeBytes(IntPtr dest, string src, int sz)
         {
-            var dest2 = new byte[sz + 1];
             // We WILL have more capacity in dest than src
-            dest2 = StrToByteArray(src);
+            var dest2 = StrToByteArray(src);
             int i;
             // Encoded bytes past sz are dropped, and a source shorter than sz is padded with zero
             // bytes up to sz.
@@ -303,7 +301,7 @@ namespace Ixrolia.Univers
                 }
                 else
                 {
-                    Marshal.WriteByte(dest, i, Convert.ToByte(0));
+                    Marshal.WriteByte(dest, i, 0);
                 }
             }
         }
