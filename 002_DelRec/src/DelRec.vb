@@ -293,7 +293,7 @@ Module DelRec
                             Case 7 '1 byte integer
                                 MaxSubCard = Asc(Mid$(RecBuf, FactorPosition, 1))
                             Case Else
-                                Error 103
+                                Err.Raise(vbObjectError + 1103)
                         End Select
                         ' Together with the check on the second argument, the series card must lie
                         ' between 2 and the parcel's current count.
