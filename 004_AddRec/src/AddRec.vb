@@ -205,7 +205,7 @@ Module AddRec
                         FileGet(3, NDX1Buf, &H40 + PPNItem, True)
                         FacRec = Routines.Convert_String_to_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, FacRec, True)
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Error 110
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Err.Raise(vbObjectError + 1110)
                         FactorPosition = Routines.Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
                         PPN = Mid(RecBuf, FactorPosition, 3)
                         ' The 3 PPN bytes are passed in reverse order plus a null, making the four
@@ -218,7 +218,7 @@ Module AddRec
 72:                     FileGet(3, NDX1Buf, &H40 + LCIItem, True)
                         FacRec = Routines.Convert_String_to_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, FacRec, True)
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Error 105
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1105)
                         FactorPosition = Routines.Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
                         ' Upper-cased so a stored "r" or "c" still selects the right cards.
                         LCI = UCase(Mid(RecBuf, FactorPosition, 1))
