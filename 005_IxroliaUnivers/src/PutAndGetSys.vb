@@ -23,7 +23,9 @@ Module PutAndGetSys
 
 
         Do
+            LockBlock(l)
             FileGet(1, Buf, l)    ' Prevent conflict with other stations
+            Unlock(1, l)
             If Asc(Mid(Buf, r)) > 0 Then
                 Threading.Thread.Sleep(100)
             Else
@@ -32,6 +34,20 @@ Module PutAndGetSys
         Loop
         ' the record.
         FileGet(1, Buf, Rcrd)
+    End Sub
+
+    ''' <summary>
+    ''' Takes the file lock on flag block l, waiting while another station holds it.
+    ''' </summary>
+    Private Sub LockBlock(ByVal l As Integer)
+        Do
+            Try
+                Lock(1, l)
+                Exit Sub
+            Catch ex As IO.IOException
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
     End Sub
 
     ''' <summary>
@@ -84,8 +100,10 @@ Module PutAndGetSys
         ' Read block containing sys record with character of sys
         ' record locked and insert update flag.
         Do
+            LockBlock(l)
             FileGet(1, Buf, l) ' Prevent conflict with other users
             If Asc(Mid(Buf, r)) > 0 Then
+                Unlock(1, l)
                 Threading.Thread.Sleep(500)
             Else
                 ' Claim the flag, then read it back; when two stations write at once, only the one
@@ -93,6 +111,7 @@ Module PutAndGetSys
                 Mid(Buf, r, 1) = Chr(lsn)
                 FilePut(1, Buf, l)
                 FileGet(1, Buf, l)
+                Unlock(1, l)
 
                 ' REALLY Prevent conflict with other users
                 If Asc(Mid(Buf, r)) = lsn Then Exit Do
@@ -132,11 +151,13 @@ Module PutAndGetSys
         End If
 
         ' Clear update flag and release lock.
+        LockBlock(l)
         FileGet(1, Buf, l)
         ' The flag is cleared whether or not the record was written, so other stations are not
         ' held.
         Mid(Buf, r, 1) = Chr(0)
         FilePut(1, Buf, l)
+        Unlock(1, l)
 
         Buf = NewBuf
 
