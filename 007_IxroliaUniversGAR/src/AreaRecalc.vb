@@ -190,6 +190,7 @@ Public Class AreaRecalc
 						If win.CalcAreas Then
 							' 1) PPN lock
 							uv.PPNLock(ThisPPN, lockNo)
+							Try
 							' 2) process the sketch image into area results
 							If CardType = "R" Then
 								If calcResAreas() Then	' returns TRUE if values were calculated				
@@ -204,8 +205,10 @@ Public Class AreaRecalc
 									ComUpdated += 1
 								End If
 							End If
+							Finally
 							' 5) PPN unlock
 							uv.PPNUnlock()
+							End Try
 						End If
 						If win.SketchJpegs Then
 							' save image (if selected by user)
@@ -333,8 +336,9 @@ Public Class AreaRecalc
 		Code_5_Raised_Slab = False ' Need to initialize value
 
 		' The setting is upper-cased, so any casing of YES matches.
-		Calc_A0_Codes = uv.GetIniFileParm(uv.system_ini_path, "SYSTEM", "CALC_A0_CODES").ToString.ToUpper   '9-27-07 A0 add'
+		Calc_A0_Codes = uv.GetIniFileParm(uv.system_ini_path, "SYSTEM", "CALC_A0_CODES")   '9-27-07 A0 add'
 		If Calc_A0_Codes = Nothing Then Calc_A0_Codes = "NO"
+		Calc_A0_Codes = Calc_A0_Codes.ToUpper
 		' "YES5RS" turns on A0 codes and also treats an item3_8 value of 5 as a raised slab,
 		' giving it a blank first code.
 		If Calc_A0_Codes = "YES5RS" Then        ' Don't want to break existing ini file functionality
@@ -414,7 +418,7 @@ Public Class AreaRecalc
            item3_23 = sel.getByteField(3, 23)
            item3_54 = sel.getByteField(3, 54)
            item3_55 = sel.getSingleField(3, 55)
-           item3_64 = sel.getSingleField(3, 66)
+           item3_64 = sel.getSingleField(3, 64)
            If versionIndicator = "E" And sel.max_factors(2) > 197 Then
                item3_198 = sel.getByteField(3, 198)
                ' The percentage is floored at 50 and replaces sh4_pct, so 75 gives 0.75 and 30
@@ -465,11 +469,11 @@ Public Class AreaRecalc
            If item3_6 = 2 And item3_7 = 1 Then sD = Space(2)
            If (item3_6 = 2 Or item3_6 = 1.5) And item3_7 = 2 Then sD = "18"
            If (item3_6 = 2 Or item3_6 = 1.5) And item3_7 > 2 Then sD = "19"
-           If ((item3_6 = 2.5) And item3_5 = 2) Or item3_5 = 7 Then sD = "27"
+           If (item3_6 = 2.5) And (item3_5 = 2 Or item3_5 = 7) Then sD = "27"
            If ((item3_6 = 2.5) And (Not item3_5 = 2)) And (Not item3_5 = 7) Then sD = "17"
-           If ((item3_6 = 2.75) And item3_5 = 2) Or item3_5 = 7 Then sD = "20"
+           If (item3_6 = 2.75) And (item3_5 = 2 Or item3_5 = 7) Then sD = "20"
            If ((item3_6 = 2.75) And (Not item3_5 = 2)) And (Not item3_5 = 7) Then sD = "10"
-           If ((item3_6 = 3) And item3_5 = 2) Or item3_5 = 7 Then sD = "20"
+           If (item3_6 = 3) And (item3_5 = 2 Or item3_5 = 7) Then sD = "20"
            If ((item3_6 = 3) And (Not item3_5 = 2)) And (Not item3_5 = 7) Then sD = "10"
            ' The four codes fill columns 1 to 8 of the first addition. These are the upper, mid1,
            ' mid2 and lower slots that calcResAreas reads.
@@ -601,7 +605,7 @@ Public Class AreaRecalc
                        If mid1 = "36" Then ResAreas(31) += area_size
                        '7.26.07 Code 36 Enclosed Patio
                        If mid2 = "36" Then ResAreas(32) += area_size
-                       If lower = "31" Then ResAreas(32) += area_size
+                       If lower = "36" Then ResAreas(32) += area_size
 
                        If upper = "13" Or upper = "37" Then ResAreas(33) += area_size
                        If mid1 = "13" Or mid1 = "37" Then ResAreas(33) += area_size
