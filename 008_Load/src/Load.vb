@@ -398,6 +398,8 @@ Add_Date:
                 ' the read succeeds.
                 RecBuf = DBuf : BOper = 1
                 BStat = BtrvFile.BtrvCall(BOper, DBuf, BRecLen, BKey, BKeyNbr)
+            Else
+                BtrvFile.BtrvCall(1, DBuf, BRecLen, BKey, BKeyNbr)
             End If
         End If
     End Sub
