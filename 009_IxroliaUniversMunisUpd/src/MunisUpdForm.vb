@@ -125,41 +125,46 @@ Partial Public Class MunisUpdForm
         Dim cval As String
         ' Random mode with a record length of 1 makes each FileGet position a 1-based byte offset,
         ' so one byte is read at a time into the one-character cval.
-        FileOpen(5, MunisFile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 1)
         cval = (" ")
         chk1 = 0
         chk2 = 0
-        ' Records are 500 data bytes plus the line end. UNIX files end each record with LF, so
-        ' records are 501 bytes. Otherwise they end with CRLF and are 502 bytes.
-        If munisunix Then
-            ' munis_server is defined, so test for UNIX data file version - LF at end of record
-            cnt = CInt(LOF(5) \ 501L)
-            ' test for file length greater than one record
-            If LOF(5) >= 501L Then
-                ' Byte 501 is the last byte of record 1 and byte 1002 the last of record 2. Both
-                ' must be LF (10).
-                FileGet(5, cval, 501, True)
-                chk1 = Asc(cval)
+        Try
+            FileOpen(5, MunisFile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 1)
+            ' Records are 500 data bytes plus the line end. UNIX files end each record with LF, so
+            ' records are 501 bytes. Otherwise they end with CRLF and are 502 bytes.
+            If munisunix Then
+                ' munis_server is defined, so test for UNIX data file version - LF at end of record
+                cnt = CInt(LOF(5) \ 501L)
+                ' test for file length greater than one record
+                If LOF(5) >= 501L Then
+                    ' Byte 501 is the last byte of record 1 and byte 1002 the last of record 2. Both
+                    ' must be LF (10).
+                    FileGet(5, cval, 501, True)
+                    chk1 = Asc(cval)
+                End If
+                ' test for file length greater than two records
+                If LOF(5) >= 1002L Then
+                    FileGet(5, cval, 1002, True)
+                    chk2 = Asc(cval)
+                End If
+            Else
+                cnt = CInt(LOF(5) \ 502L)
+                ' Open as binary and try to find a CRLF
+                If LOF(5) >= 502L Then
+                    ' Byte 502 is the LF after the CR of record 1, and byte 1004 the LF of record 2.
+                    FileGet(5, cval, 502, True)
+                    chk1 = Asc(cval)
+                End If
+                If LOF(5) >= 1004L Then
+                    FileGet(5, cval, 1004, True)
+                    chk2 = Asc(cval)
+                End If
             End If
-            ' test for file length greater than two records
-            If LOF(5) >= 1002L Then
-                FileGet(5, cval, 1002, True)
-                chk2 = Asc(cval)
-            End If
-        Else
-            cnt = CInt(LOF(5) \ 502L)
-            ' Open as binary and try to find a CRLF
-            If LOF(5) >= 502L Then
-                ' Byte 502 is the LF after the CR of record 1, and byte 1004 the LF of record 2.
-                FileGet(5, cval, 502, True)
-                chk1 = Asc(cval)
-            End If
-            If LOF(5) >= 1004L Then
-                FileGet(5, cval, 1004, True)
-                chk2 = Asc(cval)
-            End If
-        End If
-        FileClose(5)
+        Catch ex As Exception
+            cnt = 0
+        Finally
+            FileClose(5)
+        End Try
         ' test that there are at least 2 records in the file and that all line feeds are found correctly at end of record
         If cnt < 2 Or chk1 <> 10 Or chk2 <> 10 Then
             cnt = 0
