@@ -293,6 +293,7 @@ Friend Class MunisUpdate
 200:        uv.GetCrd(Secur, KeyItm, KeyLen, KeyAtr, TotTyp, CrdTyp, SecErr)   ' Get the key definition record for the set and the total number of cards.
 
             For CardIdx As Integer = 1 To TotTyp
+                CardNum = CardIdx
                 ' Str puts a leading space before positive numbers, which Mid removes, so card 12
                 ' gives "CARD_12".
                 TMP = uv.GetIniFileParm(SysINI, "CARD_" & Mid(Str(CardIdx), 2), "PPN_2")
@@ -306,6 +307,7 @@ Friend Class MunisUpdate
             ' Card 1 has no SERIES_CARD entry, so slot 1 is zero and the loop starts at card 2.
             SeriesCardItem(1) = 0
             For CardIdx As Integer = 2 To TotTyp
+                CardNum = CardIdx
                 TMP = uv.GetIniFileParm(SysINI, "CARD_" & Mid(Str(CardIdx), 2), "SERIES_CARD")
                 If TMP = Nothing Then
                     Err.Raise(-2147220388)
@@ -530,6 +532,7 @@ Friend Class MunisUpdate
             ' Each ownership and sales field has ten consecutive index entries, one per history
             ' slot. Slot n uses the entry at the series start + n - 1.
             For FacIdx As Integer = 1 To 10  'Up to 10 ownership records
+                I = FacIdx
 820:            FileGet(3, NDX1Buf, 1702 + FacIdx - 1, True)
                 FacRec = Routines.Convert_String_to_Integer(NDX1Buf)
                 FileGet(4, NDX2Buf, FacRec, True)
@@ -1664,6 +1667,7 @@ Friend Class MunisUpdate
             BStat = UniversDB(CardNum).Open(BFilNam)
         Loop While BStat = 85
         If BStat <> 0 Then
+            UniversDB(CardNum) = Nothing
             Err.Raise(-2147220402)
         End If
 
