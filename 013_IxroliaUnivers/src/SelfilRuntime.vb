@@ -126,9 +126,14 @@ read_next_record:
                         Dim s_index2 As Byte = card_type(s_index)
                         b_univers_db(s_index2) = New Btrv(b_univers_file(s_index2))
                         BStat = b_univers_db(s_index2).Bstat
-                        If BStat <> 0 Then Throw New ApplicationException( _
-                           "Failed Btrieve Open of " & b_univers_table(card_type(s_index)) & _
-                           ", BStat=" & CStr(BStat))
+                        If BStat <> 0 Then
+                            For s_prev As Integer = 0 To s_index - 1
+                                If card_type(s_prev) <> 0 Then b_univers_db(card_type(s_prev)).Close()
+                            Next s_prev
+                            Throw New ApplicationException( _
+                               "Failed Btrieve Open of " & b_univers_table(card_type(s_index)) & _
+                               ", BStat=" & CStr(BStat))
+                        End If
                     End If
                 Next s_index
                 ' get total number of records in base card
@@ -264,7 +269,7 @@ read_next_record:
                     ' Additional record for the desired key
                     BOper = 6           ' Get Next
                     ' Use same index key to get next record
-                    b_which_key = sel.runparms.KeyNumb
+                    b_which_key = If(sel.runparms.KeyNumb > 8, 1, sel.runparms.KeyNumb)
                     BKeyLen = b_univers_base_keylen(b_which_key)
                     ' LSet pads or cuts the saved key to the length of the chosen key.
                     BKey = LSet(BKeyPrev, BKeyLen)
@@ -409,7 +414,7 @@ selfil_satisfied:
             BOper = 3           ' Update
             ' Base card so "which table" stays at 1
             b_which_table = 1
-            b_which_key = sel.runparms.KeyNumb
+            b_which_key = If(sel.runparms.KeyNumb > 8, 1, sel.runparms.KeyNumb)
             BTable = b_univers_table(b_which_table)
             BLen = b_univers_table_len(b_which_table)
             BKeyLen = b_univers_base_keylen(b_which_key)
@@ -420,6 +425,7 @@ selfil_satisfied:
             ' Issue Btrieve update call for the base card
             BStat = b_univers_db(1).BtrvCall(BOper, DBuf(1), BLen, _
                       BKey, BKeyNum)
+            If BStat <> 0 Then UpdateDB = False
             For s_index = 1 To 4
                 ' Only update cards specified in the selfil record
                 If card_type(s_index) <> 0 Then
@@ -574,7 +580,7 @@ selfil_satisfied:
                 ' 3/3/99: Get result for and_or in this step, pass or fail in
                 '            and in the next step.
                 ' ----------------------------------------------------------------
-                temp_to_and_or_or = Asc(Mid(temp_part, 4, 1)) And 8
+                temp_to_and_or_or = (Asc(Mid(temp_part, 4, 1)) And 8) \ 8
                 temp_to_and_or_or_passed = Asc(Mid(temp_part, 4, 1)) And 7
                 ' Entries whose low bits equal 2 form an OR group that closes with the next entry
                 ' without that flag. Once a member passes, every later entry is skipped up to and
@@ -599,6 +605,7 @@ selfil_satisfied:
                     ' Reset before each value, because Selfil_Criteria_Compare_Results can only
                     ' clear it.
                     passes_selfil_criteria = True
+                    temp_compare_greater_than = False
                     cmp_string2 = temp_string_table(i)
                     ' The nf_ tables are zero-based by card and field, and the entry bytes are
                     ' one-based.
@@ -898,6 +905,7 @@ selfil_satisfied:
             Next a_index
             ' Clearing the flag makes the next ReadDB reopen the tables. It also makes UpdateDB
             ' return False until then.
+            If staticIndex <> 0 Then FileClose(staticFile)
             b_opened = False
         End If
     End Sub
@@ -956,6 +964,7 @@ selfil_satisfied:
             Next i
             FileClose(9)
         Catch ex As Exception
+            FileClose(9)
             ' Log exception
             My.Application.Log.WriteException(ex, _
                 TraceEventType.Critical, "SelfilRuntime Process_NC_Data()")
