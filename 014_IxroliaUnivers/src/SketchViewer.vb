@@ -46,6 +46,13 @@ Public Class SketchViewer
       End If
    End Sub
 
+   Private Sub SketchViewer_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+      If watcher IsNot Nothing Then
+         watcher.EnableRaisingEvents = False
+         watcher.Dispose()
+      End If
+   End Sub
+
    ''' <summary>
    ''' Several events can arrive for one write, so the file may be read more than once.
    ''' </summary>
