@@ -1376,6 +1376,10 @@ Public Class Loader
         Catch ex As Exception
             ' Only logged at Error level; the caller is not told.
             My.Application.Log.WriteException(ex, TraceEventType.Error, "Create_Menu_File()")
+            FileClose(1, 2, 3)
+            If sw IsNot Nothing Then
+                sw.Close()
+            End If
         End Try
 
     End Sub
