@@ -97,6 +97,7 @@ Friend Class PageImageList
         Dim rtn As Integer = GetEnhMetaFileBits(hemf, 0, Nothing)
         Dim buff(rtn - 1) As Byte
         GetEnhMetaFileBits(hemf, rtn, buff)
+        DeleteEnhMetaFile(hemf)
         Return buff
     End Function
     ' Convert to Image from byte()
@@ -108,6 +109,8 @@ Friend Class PageImageList
 
     ' Return the enhanced metafile bits
     Public Declare Function GetEnhMetaFileBits Lib "gdi32" (ByVal hemf As Integer, ByVal cbBuffer As Integer, ByVal lpbBuffer() As Byte) As Integer
+    ' Release an enhanced metafile handle
+    Private Declare Function DeleteEnhMetaFile Lib "gdi32" (ByVal hemf As Integer) As Integer
 
     ' Constructor
     Sub New()
