@@ -230,6 +230,9 @@ Public Class PrintFile
                             'so simply strip off last two bracket characters to match
                             'patterm for parse routine.
                             default_image_cmd_line = Mid(default_image_cmd_line, 1, default_image_cmd_line.Length - 2)
+                            If Left(default_image_cmd_line, 5) <> "IMAGE" Then
+                                default_image_cmd_line = "IMAGE," & default_image_cmd_line
+                            End If
                             parse_Image_Line(default_image_cmd_line)
                             default_image_file_id = parse_image_file_id
                             default_image_x = parse_image_x
@@ -247,6 +250,7 @@ Public Class PrintFile
             Loop
             sr.Close()
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
         End Try
     End Sub
     ''' <summary>
@@ -338,14 +342,14 @@ Public Class PrintFile
         parse_image_h = Nothing
         Dim x As Integer = 1
         Try
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 'one time only to get cmd = "IMAGE"
                 parse_image_cmd &= Mid(command_line, x, 1)
                 x = x + 1
             Loop
             'set up for filename to x to value of next comma
             x = x + 1
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 parse_image_file_id &= Mid(command_line, x, 1)
                 x = x + 1
             Loop
@@ -354,19 +358,19 @@ Public Class PrintFile
             parse_image_file_id = Trim(parse_image_file_id)
             'x is current posotion = "," value
             x = x + 1
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 parse_image_x &= Mid(command_line, x, 1)
                 x = x + 1
             Loop
             parse_image_x = Trim(parse_image_x)
             x = x + 1
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 parse_image_y &= Mid(command_line, x, 1)
                 x = x + 1
             Loop
             parse_image_y = Trim(parse_image_y)
             x = x + 1
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 parse_image_w &= Mid(command_line, x, 1)
                 x = x + 1
             Loop
@@ -383,8 +387,7 @@ Public Class PrintFile
         End Try
     End Sub
     ''' <summary>
-    ''' The name is everything after the first comma, untrimmed, so "FONTNAME, Arial" gives " Arial"
-    ''' with a leading space.
+    ''' The name is everything after the first comma, trimmed, so "FONTNAME, Arial" gives "Arial".
     ''' </summary>
     Private Sub parse_Fontname_Line(ByVal command_line)
         parse_fontname_cmd = Nothing
@@ -402,6 +405,7 @@ Public Class PrintFile
                 parse_fontname_name += Mid(command_line, x, 1)
                 x = x + 1
             Loop
+            parse_fontname_name = Trim(parse_fontname_name)
         Catch ex As Exception
             MsgBox("parse_Fontname_Line rtn failed: {0} " + ex.ToString + " ABORTING")
         End Try
@@ -496,9 +500,10 @@ Public Class PrintFile
         Dim cgroup As String
 
         'ALWAYS print out default image definition if present and exist
-        Dim MyDefaultFont As System.Drawing.Font = New System.Drawing.Font(parse_fontname_name, CType(parse_fontsize_point, Single), FontStyle.Regular)
+        Dim MyDefaultFont As System.Drawing.Font = Nothing
         'while end of file is not reached
         Try
+            MyDefaultFont = New System.Drawing.Font(parse_fontname_name, CType(parse_fontsize_point, Single), FontStyle.Regular)
             defaultLineLenth = e.MarginBounds.Height / MyDefaultFont.GetHeight(e.Graphics)
             If default_image_file_id <> Nothing Then
                 print_image_file_id = default_image_file_id
@@ -520,12 +525,13 @@ Public Class PrintFile
                     print_image_h = default_image_h
                     what_page_to_print()
                     If do_i_print_this_page Then
-                        Dim objImage As Image = Image.FromFile(default_image_file_id)
+                        Using objImage As Image = Image.FromFile(default_image_file_id)
                         ' The parsed strings are converted to Single here. In the printer
                         ' Graphics' default unit, hundredths of an inch, 655,260 puts the image
                         ' 6.55 in across and 2.6 in down.
                         Dim objBounds As New RectangleF(print_image_x, print_image_y, print_image_w, print_image_h)
                         e.Graphics.DrawImage(objImage, objBounds)
+                        End Using
                     End If
                 Else
                     MsgBox("Default image not found " & vbCr & Chr(34) & default_image_file_id & Chr(34) & vbCr & " processing continues.")
@@ -574,9 +580,10 @@ Public Class PrintFile
                             print_image_h = parse_image_h
                             what_page_to_print()
                             If do_i_print_this_page Then
-                                Dim objImage As Image = Image.FromFile(print_image_file_id)
+                                Using objImage As Image = Image.FromFile(print_image_file_id)
                                 Dim objBounds As New RectangleF(print_image_x, print_image_y, print_image_w, print_image_h)
                                 e.Graphics.DrawImage(objImage, objBounds)
+                                End Using
                             End If
                         End If
                         ' A new name takes effect only from the next page, because MyDefaultFont
