@@ -1035,7 +1035,7 @@ Public Class Routines
             b_found_count = 0
             ' Btrieve updates the record last fetched on this file. A read of the same parcel must
             ' come first, and DBuf(1) must still hold the changed record.
-            b_univers_db(1).BtrvCall(BOper, DBuf(1), BLen, BKey, BKeyNum)
+            BStat = b_univers_db(1).BtrvCall(BOper, DBuf(1), BLen, BKey, BKeyNum)
             b_series_card_present = False
             ' Series cards are only updated when byte 123 of the selection line is zero.
             If Asc(Mid(temp_selfil_line, 123, 1)) = 0 Then   ' Accepts an update for both fields
@@ -1324,11 +1324,11 @@ Public Class Routines
                         , BKey _
                         , BKeyNum)
                 ' The record count is read from bytes 7 to 9 of the Stat buffer, taken as b7 +
-                ' b8*256 + b9*4096. For example, bytes 16, 1, 2 give 8464. It is set only on the
+                ' b8*256 + b9*65536. For example, bytes 16, 1, 2 give 131344. It is set only on the
                 ' call that opens the tables; later calls leave b_max_base_rcds unchanged.
                 b_max_base_rcds = Asc(Mid(DBuf(1), 7, 1))
                 b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 8, 1)) * 256)
-                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 4096)
+                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 65536)
             End If
             BOper = op_code
             b_which_table = 1
@@ -1432,7 +1432,7 @@ Public Class Routines
                         , BKeyNum)
                 b_max_base_rcds = Asc(Mid(DBuf(1), 7, 1))
                 b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 8, 1)) * 256)
-                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 4096)
+                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 65536)
             End If
             BOper = op_code
             b_which_table = b_which_card
@@ -1522,7 +1522,7 @@ Public Class Routines
                         , BKeyNum)
                 b_max_base_rcds = Asc(Mid(DBuf(1), 7, 1))
                 b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 8, 1)) * 256)
-                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 4096)
+                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 65536)
             End If
             BOper = op_code
             b_which_table = b_which_card
@@ -1610,7 +1610,7 @@ Public Class Routines
                         , BKeyNum)
                 b_max_base_rcds = Asc(Mid(DBuf(1), 7, 1))
                 b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 8, 1)) * 256)
-                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 4096)
+                b_max_base_rcds = b_max_base_rcds + (Asc(Mid(DBuf(1), 9, 1)) * 65536)
             End If
             BOper = op_code
             b_which_table = b_which_card
@@ -1696,9 +1696,11 @@ Public Class Routines
             FileClose(9)
 
         Catch ex As Exception
-            ' Errors are only logged. Callers still set b_initialized and go on with whatever
-            ' values the layout arrays already hold.
+            ' Errors are logged and passed on, so callers leave b_initialized False and load
+            ' the layout again on the next call.
             My.Application.Log.WriteException(ex, TraceEventType.Critical, "Process_NC_Data()")
+            FileClose(9)
+            Throw
         End Try
     End Sub
 
@@ -2029,6 +2031,7 @@ Public Class Routines
                 ErrCode = 0
                 retries = 0
             Catch ex As Exception
+                If Erl() > 115 Then FileClose(FN)
                 retries = retries - 1
                 System.Threading.Thread.Sleep(1000)
                 ErrCode = -1
