@@ -75,6 +75,7 @@ Public Class TableIndex
 
 	Private MyLSN As Byte
 	Private indexRecs As List(Of String) ' each string has the structure of RecordType in module IxroliaDotNet  
+	Private recNos As New List(Of Integer) ' file record number of each entry in indexRecs
 	Private formattedRecs As List(Of String)
        ' so to use it, declare a String variable this way: <var> = IxroliaDotNet.RecordType()    
        ' the indexRecs list is not yet sorted.  The indexList() property will put out an array of sorted strings (maybe better for frmIndex than a collection or list)
@@ -156,10 +157,8 @@ Public Class TableIndex
 			indexRecs(myPtr) = Routines.Pad_With_Nulls(Value, _indxLen)
 			Dim fnum As Integer = FreeFile()
 			FileOpen(fnum, _indxFile, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, _indxLen)
-			' List index myPtr maps to file record myPtr + 2, because record 1 is the header
-			' and file records start at 1. Every positional write relies on indexRecs staying
-			' in file order.
-			FilePut(fnum, indexRecs(myPtr), 2 + myPtr, True)
+			' recNos holds the file record of list entry myPtr; record 1 is the header.
+			FilePut(fnum, indexRecs(myPtr), recNos(myPtr), True)
 			FileClose(fnum)
 		End Set
 	End Property
@@ -200,6 +199,7 @@ Public Class TableIndex
 	'----------private routines in class TableIndex --------------------
 	Private Sub reLoad()
 		indexRecs.Clear()
+		recNos.Clear()
 		' FileGet into a String reads as many characters as the string holds, so the buffer is
 		' sized to one record.
 		_indxBuf = Space(_indxLen)
@@ -215,9 +215,11 @@ Public Class TableIndex
 			For i = 2 To _indxCount + 1 'Starts at record 2 (first property), and quit when the last property done
 				FileGet(fnum, _indxBuf, i, True)
 				' Records whose number falls outside "001" to "999" are left out of the list
-				' and the count, but the header on disk is not rewritten here.
+				' and the count, but the header on disk is not rewritten here. recNos keeps the
+				' file record of each listed entry.
 				If Mid(_indxBuf, 2, 3) >= "001" And Mid(_indxBuf, 2, 3) <= "999" Then
 					indexRecs.Add(_indxBuf)
+					recNos.Add(i)
 				Else
 					_indxCount -= 1
 				End If
@@ -287,6 +289,7 @@ Public Class TableIndex
 				indexRecs.Insert(foundPos - 2, newRec)
 			End If
 			FileClose(fnum)
+			recNos = Enumerable.Range(2, indexRecs.Count).ToList()
 			Return True
 		Else
 			Return False
@@ -320,6 +323,7 @@ Public Class TableIndex
 			FileClose(fnum)
 			'remove deleted record from collection
 			indexRecs.RemoveAt(myPtr)
+			recNos = Enumerable.Range(2, indexRecs.Count).ToList()
 			Return True
 		Else
 			Return False
@@ -336,7 +340,7 @@ Public Class TableIndex
 			Mid(_thisRecord, 5, 40) = Routines.Pad_With_Nulls(descr, 40)
 			indexRecs(myPtr) = _thisRecord
 			FileOpen(fnum, _indxFile, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, _indxLen)
-			FilePut(fnum, _thisRecord, myPtr + 2, True)
+			FilePut(fnum, _thisRecord, recNos(myPtr), True)
 			FileClose(fnum)
 			Return True
 		Else
@@ -353,7 +357,7 @@ Public Class TableIndex
 			FileOpen(fnum, _indxFile, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, _indxLen)
 			' The lock byte is read from disk, not from indexRecs, so the current holder is
 			' reported. A return of 0 means either unlocked or no such entry.
-			FileGet(fnum, _indxBuf, myPtr + 2, True) 'because recNo includes header record in count, myPtr must be adjusted
+			FileGet(fnum, _indxBuf, recNos(myPtr), True)
 			Dim LockedBy As Byte = Asc(Mid(_indxBuf, 1, 1))
 			FileClose(fnum)
 			Return LockedBy
@@ -386,7 +390,7 @@ Public Class TableIndex
 		'Quit the subroutine and close the files for this property
 		Dim myPtr As Integer = ptr(num)
 		If myPtr > -1 Then
-			Return lockAction(True, myPtr + 2)
+			Return lockAction(True, recNos(myPtr))
 		Else
 			Return False
 		End If
@@ -396,7 +400,7 @@ Public Class TableIndex
 		Dim myPtr As Integer = ptr(num)
 		If myPtr > -1 Then
 			' Under Option Strict Off, 0 converts to False, so this releases the lock.
-			lockAction(0, myPtr + 2)
+			lockAction(0, recNos(myPtr))
 		End If
 	End Sub
 
@@ -470,7 +474,7 @@ Public Class TableIndex
 		If Len(str) <> 2 Then Return "" 'builtin protection for bad data
 		Dim charCode1, charCode2 As Integer
 		Dim bigYear, weekNum, dayNum As Integer
-		charCode1 = AscW(Mid(str, 1, 1))
+		charCode1 = Asc(Mid(str, 1, 1))
 		charCode2 = Asc(Mid(str, 2, 1))
 		' Years that were moved back 100 years on encoding decode into the earlier century.
 		bigYear = 1900 + Int(charCode1 / 2)
