@@ -186,7 +186,7 @@ Module Update
             uv.GetCrd(Secur, KeyItm, KeyLen, KeyAtr, TotTyp, CrdTyp, SecErr)
 
 42:
-            For I As Integer = 1 To TotTyp
+            For I = 1 To TotTyp
                 ' Mid(Str(I), 2) drops the leading sign space that Str adds, so 5 becomes "5" and
                 ' the section is CARD_5.
                 TMP = uv.GetIniFileParm(SysIni, "CARD_" & Mid(Str(I), 2), "PPN_2")
@@ -200,7 +200,7 @@ Module Update
 43:
             ' Card 1 has no SERIES_CARD item. ExtractData only looks for one on cards after 1.
             SeriesCardItem(1) = 0
-            For I As Integer = 2 To TotTyp
+            For I = 2 To TotTyp
                 TMP = uv.GetIniFileParm(SysIni, "CARD_" & Mid(Str(I), 2), "SERIES_CARD")
                 If TMP = vbNullString Then
                     Err.Raise(vbObjectError + 1116)
