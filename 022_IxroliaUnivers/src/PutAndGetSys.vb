@@ -12,11 +12,24 @@ Module PutAndGetSys
         h = ((Rcrd - 1) Mod 4) + 1
         ' wait until the record is unlocked
         Do
+            LockLockRecord(g)
             FileGet(1, Buf, g, True)
+            Unlock(1, g)
             If Asc(Mid(Buf, h)) <= 0 Then Exit Do
             Threading.Thread.Sleep(100)
         Loop
         FileGet(1, Buf, Rcrd, True)
+    End Sub
+    Private Sub LockLockRecord(ByVal g As Integer)
+        ' holds lock record g for one read-modify-write, waiting while another process holds it
+        Do
+            Try
+                Lock(1, g)
+                Exit Sub
+            Catch ex As IO.IOException
+                Threading.Thread.Sleep(50)
+            End Try
+        Loop
     End Sub
     Public Function PutSys(ByVal Rcrd As Integer, ByVal OldBuf As String, ByRef Buf As String, ByRef lsn As Integer) As Boolean
 
@@ -43,8 +56,10 @@ Module PutAndGetSys
         h = ((Rcrd - 1) Mod 4) + 1
         ' lock the system record get buf apply changed fields do put the record go home 
         Do
+            LockLockRecord(g)
             FileGet(1, Buf, g, True)
             If Asc(Mid(Buf, h)) > 0 Then
+                Unlock(1, g)
                 Threading.Thread.Sleep(500)
                 GoTo SleepNow
             End If
@@ -53,6 +68,7 @@ Module PutAndGetSys
             FilePut(1, Buf, g, True)
             ' Rcrd is locked; recheck to insure the record was assigned to this lsn
             FileGet(1, Buf, g, True)
+            Unlock(1, g)
             ' Re-read after writing: if another user wrote their lsn at the same moment, only the
             ' one whose byte stayed owns the lock. lsn must be nonzero or the lock is never seen.
             If Asc(Mid(Buf, h)) = lsn Then Exit Do
@@ -80,9 +96,11 @@ SleepNow:
     ' write and unlock the Rcrd
 LeaveOwner:
         ' Re-read before clearing, since the other bytes lock other records.
+        LockLockRecord(g)
         FileGet(1, Buf, g, True)
         Mid(Buf, h, 1) = Chr(0)
         FilePut(1, Buf, g, True)
+        Unlock(1, g)
         PutSys = BufOverlayedByAnotherProcess
         Buf = LocalBuf_Renamed
     End Function
