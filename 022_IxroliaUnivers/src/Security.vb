@@ -134,8 +134,8 @@ Public Class Security
         'secAdmin is always the first entry
         Initial = Routines.Convert_Integer_to_String(Me.compressInitials(secAdmin)) & StrDup(16, New String(vbNullChar, 1))
 
-        PsWd = passWord & StrDup(Asc(MinPWLen) - Len(passWord), New String(vbNullChar, 1)) &
-            StrDup(8 * Asc(MinPWLen), New String(vbNullChar, 1))
+        PsWd = passWord & StrDup(CInt(Val(MinPWLen)) - Len(passWord), New String(vbNullChar, 1)) &
+            StrDup(8 * CInt(Val(MinPWLen)), New String(vbNullChar, 1))
         RWLvl = StrDup(1, Chr(255)) & StrDup(8, New String(vbNullChar, 1))
         ModAcc = StrDup(34, New String(vbNullChar, 1))
         Const Customer As String = "  Univers -- (c) 1988, 2015 -- Brook-Lane-Systems Co.  "
@@ -339,7 +339,7 @@ Public Class Security
         If (PasswordMerge) Then
             Dim AUX As String = GetCurrentPwsds()
             Dim CheckFlag As String = StrDup(Len(Initial) \ 2, Chr(255))
-            For I = 1 To Len(CheckFlag) - 1
+            For I = 1 To Len(CheckFlag)
                 Dim J As Integer = 1
                 Do
                     J = InStr(J, OldInitial, Mid(Initial, 2 * I - 1, 2))
@@ -348,10 +348,10 @@ Public Class Security
                     J = J + 1
                 Loop
                 J = (J \ 2) + 1
-                If Mid(PsWd, I * 6 - 5, 6) = Mid(OldPsWd, J * 6 - 5, 6) Then Mid(CheckFlag, J, 1) = vbNullChar
+                If Mid(PsWd, I * 6 - 5, 6) = Mid(OldPsWd, J * 6 - 5, 6) Then Mid(CheckFlag, I, 1) = vbNullChar
 
             Next I
-            For I = 1 To Len(CheckFlag) - 1
+            For I = 1 To Len(CheckFlag)
                 If Mid(CheckFlag, I, 1) <> Chr(255) Then
                     Dim J As Integer = 1
                     Do
