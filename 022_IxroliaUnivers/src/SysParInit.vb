@@ -154,10 +154,12 @@ Module SysParInit
                 ' The count is written back only after both checks pass, so a refused logon leaves
                 ' byte 49 unchanged.
                 If cur_user_num > user_capacity Then
+                    FileClose(sys_filenumber)
                     Throw New ApplicationException _
                             ("Maximum number of users already on system.")
                 End If
                 If enter_mode > 0 Then
+                    FileClose(sys_filenumber)
                     Throw New ApplicationException _
                             ("Database shut down for configuration editing.")
                 End If
@@ -306,7 +308,8 @@ Module SysParInit
 
         Catch ex As Exception
 
-            ' Errors are only logged, and Clear_Index_Rtn carries on with the lock files.
+            ' Errors are logged and any open file is closed, and Clear_Index_Rtn carries on with the lock files.
+            FileClose(syspar_filenumber)
             My.Application.Log.WriteException(ex, TraceEventType.Critical, "ResetSysPar()")
 
         End Try
