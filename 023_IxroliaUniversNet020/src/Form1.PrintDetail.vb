@@ -223,6 +223,10 @@ next_card:
         Catch oops As Exception
             ' Any failure shows the exception text, and this page ends where it stopped.
             MsgBox("Print_Detail rtn failed: " & oops.ToString)
+        Finally
+            If tp_pen IsNot Nothing Then
+                tp_pen.Dispose()
+            End If
         End Try
 
     End Sub
