@@ -100,6 +100,7 @@ Public Class FactorDisplay
         If ListBox1.SelectedIndex > -1 Then
             cats.DataGridView1.Rows.Clear()
             ' File numbers 1 and 2 must not be open elsewhere; record lengths are 2 and 14 bytes.
+            Try
             FileOpen(1, form1.rtn.nl_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 2)
             FileOpen(2, form1.rtn.nv_pathfile, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 14)
             ns = form1.nf_level_seg(nc_index, ListBox1.SelectedIndex)
@@ -118,8 +119,10 @@ Public Class FactorDisplay
                     n = n + 1
                 Next
             End If
+            Finally
             FileClose(1)
             FileClose(2)
+            End Try
             cats.Show()
             cats.Activate()
         End If
