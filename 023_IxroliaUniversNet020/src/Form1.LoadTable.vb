@@ -191,6 +191,7 @@ Partial Public Class Form1
             Call Process_Level_Names()
 
         Catch ex As Exception
+            FileClose(1)            'close NC file
             MsgBox("Load_Table rtn failed: " & ex.ToString)
         End Try
 
