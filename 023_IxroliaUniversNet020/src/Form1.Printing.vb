@@ -20,9 +20,10 @@ Partial Public Class Form1
                 RSet(CStr(Asc(Mid(nc_last_mod_date(x), 1, 1))) + "/" + CStr(Asc(Mid(nc_last_mod_date(x), 2, 1))) + "/" + CStr(Asc(Mid(nc_last_mod_date(x), 3, 1)) + 1900), 10) + Space(4) + _
                 RSet(CStr(Asc(Mid(nc_creation_date(x), 1, 1))) + "/" + CStr(Asc(Mid(nc_creation_date(x), 2, 1))) + "/" + CStr(Asc(Mid(nc_creation_date(x), 3, 1)) + 1900), 10))
             Next
-            ListBox1.EndUpdate()
         Catch exc As Exception
             MsgBox("Populate_List_Box rtn failed: " & exc.ToString)
+        Finally
+            ListBox1.EndUpdate()
         End Try
     End Sub
     Public Sub Process_Print_Button()
@@ -52,6 +53,7 @@ Partial Public Class Form1
             Else
                 PrintDocument1.DefaultPageSettings.Landscape = False
             End If
+            If printFont IsNot Nothing Then printFont.Dispose()
             printFont = New System.Drawing.Font("Courier New", 7)
             nc_index = 1
             If doing_preview = True Then
