@@ -15,7 +15,7 @@ Partial Public Class Form1
             Dim prin_count As Integer = 0
             Dim left_margin As Single = 10
             Dim top_margin As Single = 50
-            Dim myPen As New Pen(Drawing.Color.Black, 1)
+            Using myPen As New Pen(Drawing.Color.Black, 1)
             Dim loop_counter As Integer
 
             Do While True
@@ -120,6 +120,7 @@ Partial Public Class Form1
                 End If
 
             Loop
+            End Using
 
         Catch Exp As Exception
             ' Any failure, such as missing cards, ends the page with this message.
