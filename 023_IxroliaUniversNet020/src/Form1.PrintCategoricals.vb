@@ -180,6 +180,8 @@ Sort_out_page_number:
 
             MsgBox("Print_Categoricals rtn failed: " & ex.ToString)
 
+        Finally
+            If drawPen IsNot Nothing Then drawPen.Dispose()
         End Try
     End Sub
 
