@@ -43,7 +43,7 @@ Public Class Form2
     ''' <summary>
     ''' Becomes True the first time the user accepts the data loss warning, and stays True for the
     ''' rest of the session. While it is True, Unload_Factors resets the data files of the flagged
-    ''' cards, and Insert and Delete return at once.
+    ''' cards, and Insert and Delete skip the warning.
     ''' </summary>
     Dim data_loss_ok As Boolean
     ''' <summary>
@@ -188,18 +188,16 @@ Public Class Form2
             ' will have to be re-initialized
 
             ' security
-            If data_loss_ok = True Then
-                Exit Sub
-            End If
+            If data_loss_ok = False Then
+                ' issue warning
+                Dim msgbox_result As MsgBoxResult = MsgBox("Data file for this card will be lost. " + Chr(13) + _
+                "Do you want to continue?", MsgBoxStyle.YesNo, "Warning")
 
-            ' issue warning
-            Dim msgbox_result As MsgBoxResult = MsgBox("Data file for this card will be lost. " + Chr(13) + _
-            "Do you want to continue?", MsgBoxStyle.YesNo, "Warning")
-
-            If msgbox_result = MsgBoxResult.Yes Then
-            Else
-                Button_Modify.Focus()
-                Exit Sub
+                If msgbox_result = MsgBoxResult.Yes Then
+                Else
+                    Button_Modify.Focus()
+                    Exit Sub
+                End If
             End If
             data_loss_ok = True
             ' The current card is flagged before any shifting, so the data file reset happens on
@@ -267,18 +265,16 @@ Public Class Form2
             ' UNIMOD    Form2(Factor Editor)    Button_Delete_Click()
 
             ' security
-            If data_loss_ok = True Then
-                Exit Sub
-            End If
+            If data_loss_ok = False Then
+                ' issue warning
+                Dim msgbox_result As MsgBoxResult = MsgBox("Data file for this card will be lost. " + Chr(13) + _
+                "Do you want to continue?", MsgBoxStyle.YesNo, "Warning")
 
-            ' issue warning
-            Dim msgbox_result As MsgBoxResult = MsgBox("Data file for this card will be lost. " + Chr(13) + _
-            "Do you want to continue?", MsgBoxStyle.YesNo, "Warning")
-
-            If msgbox_result = MsgBoxResult.Yes Then
-            Else
-                Button_Modify.Focus()
-                Exit Sub
+                If msgbox_result = MsgBoxResult.Yes Then
+                Else
+                    Button_Modify.Focus()
+                    Exit Sub
+                End If
             End If
             data_loss_ok = True
             which_card_to_rebuild(form1.nc_index) = True
@@ -855,7 +851,7 @@ Public Class Form2
 
             ' UNIMOD    Form2(Factor Editor)    lb_format_Leave()
 
-            If lb_format.SelectedIndex = form1.nf_format(form1.nc_index, CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3)) - 1) - 1 Then
+            If lb_format.SelectedIndex = form1.nf_format(form1.nc_index, CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3)) - 1) - CInt(IIf(form1.nf_type(form1.nc_index, CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3)) - 1) = 1, 0, 1)) Then
                 Exit Sub
             End If
 
@@ -1301,6 +1297,7 @@ Public Class Form2
 
         Catch ex As Exception
             MsgBox("Unload_Factors rtn failed: " + ex.ToString)
+            abort_save = True
         End Try
 
     End Sub
