@@ -19,6 +19,7 @@ Public Class Form3
     Private main_form As Form1
     Private something_changed_with_formats As Boolean
     Private modified_index As Integer
+    Private unload_failed As Boolean
     Private Sub Form3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Populate_List_Box()
@@ -54,6 +55,7 @@ Public Class Form3
             End If
 
             Unload_Formats()
+            If unload_failed Then Exit Sub
             MsgBox("Format Data Saved")
             something_changed_with_formats = False
 
@@ -187,12 +189,13 @@ Public Class Form3
         Dim reached_end As Boolean
 
         Try
+            unload_failed = False
             i = 255
             reached_end = False
             ' Scans down from 255 to the last non-empty entry so trailing empty slots are not
             ' written. Comparing a String to Nothing with = is also true for "", so blank entries
             ' count as empty.
-            Do While reached_end = False
+            Do While reached_end = False And i > 0
                 If main_form.nr_format(i) = Nothing Then
                     i = i - 1
                 Else
@@ -250,6 +253,7 @@ Public Class Form3
 
 
         Catch ex As Exception
+            unload_failed = True
             MsgBox("Unload_Formats rtn failed: " & ex.ToString)
         End Try
     End Sub
