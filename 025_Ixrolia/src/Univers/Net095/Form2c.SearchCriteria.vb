@@ -231,13 +231,13 @@ Partial Public Class Form2c
                 Exit Sub
             End If
             'check that last line is an END line
-            If cbo_srch_card_type1.SelectedIndex = 0 AndAlso _
-               cbo_srch_card_type2.SelectedIndex = 0 AndAlso _
-               cbo_srch_card_type3.SelectedIndex = 0 AndAlso _
-               cbo_srch_card_type4.SelectedIndex = 0 AndAlso _
+            If cbo_srch_card_type1.SelectedIndex <> 0 OrElse _
+               cbo_srch_card_type2.SelectedIndex <> 0 OrElse _
+               cbo_srch_card_type3.SelectedIndex <> 0 OrElse _
+               cbo_srch_card_type4.SelectedIndex <> 0 OrElse _
                cbo_srch_card_type5.SelectedIndex <> 0 Then
-                ' Under the condition above, slot 5 is the only slot in use, so only its relation
-                ' code can have set end_line_found.
+                ' Under the condition above, at least one slot is in use, and only the relation
+                ' codes of slots in use can have set end_line_found.
                 If end_line_found = False Then
                     MsgBox("Last Line must be an End line", MsgBoxStyle.Exclamation)
                     gb_srch.Focus()
