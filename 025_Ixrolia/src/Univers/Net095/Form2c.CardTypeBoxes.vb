@@ -538,7 +538,7 @@ Partial Public Class Form2c
     ''' </summary>
     Private Sub txt_selfil_low_value_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_selfil_low_value.Leave
 
-        If txt_selfil_low_value.Text = Strings.Left(Mid(temp_selfil_line, 45, 30), (InStr(Mid(temp_selfil_line, 45, 30), Chr(0)) - 1)) Then Exit Sub
+        If txt_selfil_low_value.Text = Strings.Left(Mid(temp_selfil_line, 45, 30), (InStr(Mid(temp_selfil_line, 45, 30) & Chr(0), Chr(0)) - 1)) Then Exit Sub
         something_changed = True
         ' The Mid statement replaces only as many characters as the new text has. Clearing first
         ' ensures that a shorter value does not keep the tail of the old one, and that a NUL
