@@ -24,7 +24,7 @@ Partial Public Class Form2c
     End Sub
 
     Private Sub txt_selfil_high_value_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_selfil_high_value.Leave
-        If txt_selfil_high_value.Text <> Microsoft.VisualBasic.Left(Mid(temp_selfil_line, 75, 30), (InStr(Mid(temp_selfil_line, 45, 30), Chr(0)) - 1)) Then
+        If txt_selfil_high_value.Text <> Microsoft.VisualBasic.Left(Mid(temp_selfil_line, 75, 30), (InStr(Mid(temp_selfil_line, 75, 30) & Chr(0), Chr(0)) - 1)) Then
             something_changed = True
             ' "High", "High Value" and "High Values", in any case, all mean thirty Chr(255) bytes.
             If txt_selfil_high_value.Text.ToUpper = "HIGH VALUE" Or txt_selfil_high_value.Text.ToUpper = "HIGH" Or txt_selfil_high_value.Text.ToUpper = "HIGH VALUES" Then
@@ -250,7 +250,7 @@ invalid_selection:
         If Mid$(Me.cbo_srch_card_type1.SelectedItem.ToString, 1, 1) = "0" Then
             'check if we've already recorded a select for cbo_srch_card_type2'
             If Me.cbo_srch_card_type2.SelectedItem = Nothing Then
-                Exit Sub
+                If Asc(Mid$(Me.temp_selfil_line, 136, 1)) = 0 Then Exit Sub
             Else
                 Me.cbo_srch_card_type2.SelectedIndex = 0
                 Me.cbo_srch_card_type2.Visible = False
