@@ -21,9 +21,9 @@ Partial Public Class Form2c
         End If
         If Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1) = "0" Then
             If cbo_srch_card_type5.SelectedItem = Nothing Then
-                Exit Sub
             Else
                 cbo_srch_card_type5.SelectedIndex = 0
+            End If
                 cbo_srch_card_type5.Visible = False
                 ' Binary open does not truncate, so an older, longer file would leave stale bytes
                 ' behind the 305-byte record that are read back in.
@@ -63,7 +63,6 @@ Partial Public Class Form2c
                 lb_srch_relation5.SelectedItem = Nothing
                 txt_srch_string5.Text = Nothing
                 cbo_srch_line5.SelectedItem = Nothing
-            End If
         Else
             cbo_srch_card_type5.Visible = True
         End If
