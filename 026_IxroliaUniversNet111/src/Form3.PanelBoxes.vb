@@ -177,12 +177,14 @@ Partial Public Class Form3
             Button_Next.Enabled = False
             Button_Save.Enabled = False
 
-            Process_Get()
-            ' DoEvents processes pending window messages before the buttons are enabled again.
-            System.Windows.Forms.Application.DoEvents()
-
-            Button_Next.Enabled = True
-            Button_Save.Enabled = True
+            Try
+                Process_Get()
+                ' DoEvents processes pending window messages before the buttons are enabled again.
+                System.Windows.Forms.Application.DoEvents()
+            Finally
+                Button_Next.Enabled = True
+                Button_Save.Enabled = True
+            End Try
 
         Catch ex As Exception
             MsgBox("Button_Next_Click rtn failed: " & ex.ToString)
