@@ -12,6 +12,7 @@ Public Class Form3
     Dim disp_line(24) As String
     Private calcStats As Boolean
     Private previewMode As Boolean
+    Private viewBusy As Boolean
     Private which_summary_to_print As Integer
     Private which_break_am_i_on As Integer
     Dim print_page_count As Integer
@@ -249,8 +250,8 @@ Public Class Form3
                     Loop
                 End If
 
-                ' The footer rule and text always go at row 80, whatever the page height.
-                count = 80
+                ' The footer rule and text go at the last row that fits in the margins.
+                count = CInt(Int(e.MarginBounds.Height / printFont.GetHeight(e.Graphics)))
                 y_pos = top_margin + (count * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
@@ -292,6 +293,8 @@ Public Class Form3
             Loop
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            myPen.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -300,6 +303,8 @@ Public Class Form3
     ''' </summary>
     Private Sub Process_View()
         Dim line_cnt As Integer = 0
+        If viewBusy Then Return
+        viewBusy = True
 
         Try
             Do
@@ -329,9 +334,14 @@ Public Class Form3
                 If line_cnt > 23 Then Exit Do
 
             Loop
+            For i As Integer = line_cnt + 1 To 24
+                disp_line(i) = ""
+            Next
             If line_cnt > 0 Then Display_Lines()
 
         Catch ex As Exception
+        Finally
+            viewBusy = False
         End Try
     End Sub
 
