@@ -189,11 +189,11 @@ Public Class Form4
         Populate_lb_selfil_access_key()           ' show the selected access key
         selfil_low_value = Mid(temp_selfil_line, 45, 30)
         ' A leading NUL means no lower bound. Otherwise the text runs up to the first NUL, so the
-        ' value must hold a NUL within its 30 characters.
+        ' value keeps all 30 characters when it holds no NUL.
         If Mid(selfil_low_value, 1, 1) = Chr(0) Then
             txt_selfil_low_value.Text = "Low Value"
         Else
-            txt_selfil_low_value.Text = Microsoft.VisualBasic.Left(selfil_low_value, InStr(selfil_low_value, Chr(0)) - 1)
+            txt_selfil_low_value.Text = Microsoft.VisualBasic.Left(selfil_low_value, InStr(selfil_low_value & Chr(0), Chr(0)) - 1)
         End If
 
         selfil_high_value = Mid(temp_selfil_line, 75, 30)
@@ -202,7 +202,7 @@ Public Class Form4
         If Mid(selfil_high_value, 1, 1) = Chr(255) Then
             txt_selfil_high_value.Text = "High Value"
         Else
-            txt_selfil_high_value.Text = Microsoft.VisualBasic.Left(selfil_high_value, InStr(selfil_high_value, Chr(0)) - 1)
+            txt_selfil_high_value.Text = Microsoft.VisualBasic.Left(selfil_high_value, InStr(selfil_high_value & Chr(0), Chr(0)) - 1)
         End If
 
         ' The find count is two bytes, low byte first. For example, bytes 44 and 1 give 44 + 1*256
@@ -292,7 +292,8 @@ Public Class Form4
     '---------------------------------------------------------------------
     Sub Populate_lb_selfil_access_key()
         Try
-            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) ' only need lower byte
+            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) ' lower byte first
+            selfil_access_key = selfil_access_key + Asc(Mid(temp_selfil_line, 44, 1)) * 256
 
             ' Key numbers from 9 upward all fall to the last case.
             Select Case selfil_access_key
@@ -381,6 +382,7 @@ Public Class Form4
             ListBox2.EndUpdate()  ' Allows the control to redraw the ListBox control
 
         Catch ex As Exception
+            ListBox2.EndUpdate()  ' Allows the control to redraw the ListBox control
             MsgBox("Populate_selfil_srch_info rtn failed: " & ex.ToString)
             Exit Sub
         End Try
