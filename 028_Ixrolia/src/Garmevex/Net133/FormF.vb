@@ -226,6 +226,7 @@ Public Class FormF
             ' 0-based, so the row is ud - 1.
             curr_row = form2.ud
             Call chk_for_unchecked_srch_fields()
+            If form2.flash_error = True Then Exit Sub
             ' "00" and "000" pad to the widths FormF_Load reads back. Type 3, item 12 and name
             ' WEIGHT give "C-Type 03 Item 012 WEIGHT".
             Dim temp_ud_data As String = "C-Type " & Format(ud_data_card_type, "00") & _
