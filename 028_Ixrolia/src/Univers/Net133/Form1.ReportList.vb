@@ -263,7 +263,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ListBox1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBox1.MouseDoubleClick
-        Run_Report()
+        If (ListBox1.SelectedIndex > -1) Then
+            Run_Report()
+        End If
     End Sub
 
 
