@@ -401,6 +401,7 @@ Partial Public Class Form1
             FileClose(1)
             MsgBox("Export completed successfully" + vbCrLf + univers_external_pathfile, MsgBoxStyle.Information, "Export Complete")
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Process_Extrnl_Left rtn failed: " + ex.ToString)
         End Try
     End Sub
@@ -409,6 +410,7 @@ Partial Public Class Form1
         Dim msgBoxAnswer As MsgBoxResult
         Dim a_byte As Byte 'One-byte to read the next entry type
         Dim idx As String 'three numbers (312 for example)
+        Dim entryLocked As Boolean = False
         Dim x As Integer = 1
         Dim work_line As String
         Dim msgStyle As MsgBoxStyle
@@ -458,12 +460,19 @@ Partial Public Class Form1
                         FileClose(1)
                         Exit Sub
                     End If
+                    entryLocked = True
                 End If
             Else
                 ' A new entry takes the first 40 characters of the imported header, which begin
                 ' with the description. addEntry adds only under the index lock.
-                tblIdx.lockIndex()
-                tblIdx.addEntry(idx, Mid(bypass_buffer, 1, 40))
+                If tblIdx.lockIndex Then
+                    tblIdx.addEntry(idx, Mid(bypass_buffer, 1, 40))
+                    entryLocked = True
+                Else
+                    MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation, "Table Locked")
+                    FileClose(1)
+                    Exit Sub
+                End If
                 tblIdx.unlockIndex()
             End If
             work_line = tblIdx.indexRec(idx)
@@ -512,9 +521,12 @@ Partial Public Class Form1
             ' the local table when the user chose to overwrite.
             editorForm.Unload_Table()
             tblIdx.unlockEntry(idx)
+            entryLocked = False
             Me.Populate_List_Box()
             MsgBox("Import completed successfully.", MsgBoxStyle.Information, "Import Completed")
         Catch ex As Exception
+            FileClose(1)
+            If entryLocked Then tblIdx.unlockEntry(idx)
             MsgBox("Process_Extrnl_Right rtn failed: " + ex.ToString)
         End Try
     End Sub
