@@ -53,7 +53,7 @@ Partial Public Class Form1
     ''' new sheet.
     ''' </summary>
     Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
-        Dim somePen As Drawing.Pen
+        Dim somePen As Drawing.Pen = Nothing
         Dim max_lines As Integer
         Dim line_number As Single
         Dim some_Y As Single
@@ -201,6 +201,10 @@ Partial Public Class Form1
 
         Catch ex As Exception
             MsgBox("Print_Detail rtn failed: " & ex.ToString)
+        Finally
+            If somePen IsNot Nothing Then
+                somePen.Dispose()
+            End If
         End Try
     End Sub
 
