@@ -13,6 +13,8 @@ Partial Public Class Form1
 	''' </summary>
 	Sub Print_Calculations(ByRef sender As Object, ByRef e As Object)
 
+		Dim penWhite As Pen = Nothing
+
 		Try
 
 			Dim leftMargin As Single
@@ -20,7 +22,6 @@ Partial Public Class Form1
 			Dim count As Integer
 			Dim yPos As Single
 			Dim linesPerPage As Single
-			Dim penWhite As Pen
             Dim opcode As String
             Dim entered1 As String
             Dim entered2 As String
@@ -225,6 +226,8 @@ Partial Public Class Form1
 			' Any failure is reported here, and HasMorePages keeps whatever value it had when the
 			' error occurred.
 			MsgBox("Print_Calculations rtn failed: " & ex.ToString)
+		Finally
+			If penWhite IsNot Nothing Then penWhite.Dispose()
 		End Try
 	End Sub
 
