@@ -17,6 +17,7 @@ Partial Public Class Form1
     ''' </summary>
     Sub Print_Summary(ByRef sender As System.Object, _
                          ByRef e As System.Object)
+        Dim p As New Pen(Color.Black, 1)
         Try
             Dim line_max As Single = 0
             Dim ptr As Single = 0
@@ -24,7 +25,6 @@ Partial Public Class Form1
             Dim line_margin_x As Single = 10
             Dim line_margin_y As Single = 50
 
-            Dim p As New Pen(Color.Black, 1)
             While True
 
                 e.HasMorePages = False
@@ -68,7 +68,9 @@ Partial Public Class Form1
 
                         ptr = line_margin_y + (i * printFont.GetHeight(e.Graphics))
 
-                        e.Graphics.DrawString(line, printFont, Brushes.Black, line_margin_x, ptr, New StringFormat)
+                        If do_i_print_this_page = True Then
+                            e.Graphics.DrawString(line, printFont, Brushes.Black, line_margin_x, ptr, New StringFormat)
+                        End If
 
                         i += 1
                     End If
@@ -124,7 +126,7 @@ Partial Public Class Form1
                     Else
                         ' Once a page at or after FromPage has been drawn, return so the print
                         ' system asks for the next one.
-                        If what_page_am_i_on > PrintDialog1.PrinterSettings.FromPage Then
+                        If what_page_am_i_on > PrintDialog1.PrinterSettings.FromPage OrElse e.HasMorePages = False Then
                             Exit Sub
                         Else 'Get ready to print next page.
                             ' Reset the layout to lay out the next page on the same Graphics.
@@ -142,6 +144,8 @@ Partial Public Class Form1
         Catch ex As Exception
             MsgBox("Print_Summary rtn failed: " + _
                     ex.ToString)
+        Finally
+            p.Dispose()
         End Try
 
     End Sub
