@@ -31,6 +31,8 @@ Public Class Form2
     Friend univers_calc_data_max_tables As Short
     Friend which_type As String
     Private print_line_lgth_error As Boolean
+    Private table_load_failed As Boolean
+    Friend table_save_failed As Boolean
 
     Private temp_byte As Byte
     Private temp_buffer As String
@@ -136,6 +138,7 @@ Public Class Form2
             ' While flash_error is set, nothing is written.
             If flash_error Then Exit Sub
             Call Unload_Table()
+            If table_save_failed Then Exit Sub
             MsgBox("Report Generator Data Saved")
             something_changed = False
         Catch ex As Exception
@@ -151,6 +154,7 @@ Public Class Form2
     Friend Sub Load_Table()
         Dim ident As Integer = 1
         Try
+            table_load_failed = False
             FileOpen(1, univers_data_pathfile, OpenMode.Binary)
             univers_data_first_buffer = Space(48)
             FileGet(1, univers_data_first_buffer)
@@ -182,6 +186,8 @@ Public Class Form2
 
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
+            table_load_failed = True
             MsgBox("Load_Table rtn failed: " & ex.ToString)
         End Try
     End Sub
@@ -194,6 +200,8 @@ Public Class Form2
         Dim ident As Integer = 1
         Dim nada As String
         Try
+            table_save_failed = False
+            If table_load_failed Then Throw New IOException("The table file was not read completely, so it was not saved.")
             If File.Exists(univers_data_pathfile) Then File.Delete(univers_data_pathfile)
             FileOpen(1, univers_data_pathfile, OpenMode.Binary, OpenAccess.Write)
 
@@ -230,6 +238,8 @@ Public Class Form2
             form1.tblIdx.indexRec(form1.ul) = nada
 
         Catch ex As Exception
+            FileClose(1)
+            table_save_failed = True
             MsgBox("Unload_Table rtn failed: " & ex.ToString)
         End Try
     End Sub
@@ -536,8 +546,8 @@ Restart:
             Call Populate_List_Box()
             something_changed = True
 
-            If ListBox1.SelectedIndex > 0 Then           'Move highlight up 
-                ListBox1.SelectedIndex = within_delete_ud - 1
+            If ListBox1.Items.Count > 0 Then           'Move highlight up 
+                ListBox1.SelectedIndex = Math.Min(within_delete_ud - 1, ListBox1.Items.Count - 1)
             End If
 
         Catch ex As Exception
