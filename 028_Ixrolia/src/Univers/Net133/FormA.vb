@@ -154,6 +154,7 @@ Partial Public Class FormA
                 ' Do it...
                 Dim f As New FormType(form2)
                 f.ShowDialog()
+                f.Dispose()
 
                 ' ShowDialog blocks until FormType closes, so which_type is already set when read
                 ' here.
