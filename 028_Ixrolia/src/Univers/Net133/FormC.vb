@@ -115,6 +115,7 @@ Public Class FormC
 
                 Dim FormType As New FormType(form2)
                 FormType.ShowDialog()
+                FormType.Dispose()
 
                 ' "C" means the type was kept; clearing yes re-enters this handler, which does
                 ' nothing because Checked is then False.
