@@ -67,7 +67,7 @@ Public Class FormD
                 Else
                     ' if no factor selected in cbo item no - similar to AA in ci i312 (set selected index 1), then the selected index = -1, then when the selected index changes from -1 to 0 (first factor) it will trigger the validate_item_nr
                     ud_data_card_type = Mid(cbo_srch_card_type1.SelectedItem.ToString, 1, InStr(cbo_srch_card_type1.SelectedItem.ToString, " ") - 1)
-                    If cbo_srch_item_nr1.Items.Count <> 0 Then
+                    If cbo_srch_item_nr1.Items.Count > 1 Then
                         cbo_srch_item_nr1.SelectedIndex = 1
                     End If
                     Call Populate_cbo_srch_item_nr(1)
@@ -232,6 +232,7 @@ Public Class FormD
             ' after the one just saved.
             save_ud = parent_form.ud
             Call chk_for_unchecked_srch_fields()
+            If parent_form.flash_error Then Exit Sub
             save_ud_data = "C-Type " & Format(ud_data_card_type, "00") & " Item " & Format(ud_data_item_nr, "000") & " " & ud_data_card_item_format
             parent_form.ud_data = save_ud_data
             parent_form.Process_Done_Logic()
