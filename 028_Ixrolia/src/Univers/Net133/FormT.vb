@@ -86,6 +86,7 @@ Public Class FormT
 
             ud_save = form2.ud
             chk_for_unchecked_srch_fields()
+            If form2.flash_error = True Then Exit Sub
             Dim pretend As String
             ' The first three characters of the item are its code.
             pretend = "T-Calc " & Mid$(cbo_calculation.SelectedItem, 1, 3)
@@ -149,6 +150,7 @@ Public Class FormT
             If rb_change_type_yes.Checked = True Then
                 Dim formtype As New FormType(form2)
                 formtype.ShowDialog()
+                formtype.Dispose()
                 ' Type "T" (no new type) keeps this dialog open, and unchecking Yes does not reopen the type
                 ' dialog; any other type closes it.
                 If form2.which_type = "T" Then
