@@ -153,7 +153,7 @@ exit_cbo_value_table4:
             ' This runs the item handler against the old list, so ud_data_item_nr becomes that
             ' entry's number. The rebuild below then reselects it if the new card has that many
             ' items.
-            If cbo_srch_item_nr1.Items.Count <> 0 Then cbo_srch_item_nr1.SelectedIndex = 1
+            If cbo_srch_item_nr1.Items.Count > 1 Then cbo_srch_item_nr1.SelectedIndex = 1
             Populate_cbo_srch_item_nr(1)
 
             form2.something_changed = True
@@ -346,6 +346,7 @@ exit_cbo_srch_item_nr_changed:
             Dim temp_ud As Integer = form2.ud
             'this writes the data out to the file as a repeat with the data changed from the original
             chk_for_unchecked_srch_fields()
+            If form2.flash_error Then Exit Sub
             'put all of the changed fields inside of the form2's ud_data so that they can be processed correctly
             form2.ud_data = "C-Type " & Format(ud_data_card_type, "00") & _
                 " Item " & Format(ud_data_item_nr, "000") & _
