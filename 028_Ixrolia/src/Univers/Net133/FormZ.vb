@@ -28,7 +28,7 @@ Public Class FormZ
             cbo_zero.BackColor = Color.White
             ' The mode is the item text before its first space, e.g. "Off " gives "Off". An item
             ' with no space gives a length of -1, which makes Mid throw.
-            If Not Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1) = ud_data_zero Then
+            If Not Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1) = RTrim(ud_data_zero) Then
                 ud_data_zero = Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1)
                 frm2.something_changed = True
             End If
