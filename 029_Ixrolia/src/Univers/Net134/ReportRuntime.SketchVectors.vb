@@ -429,7 +429,7 @@ exit_this:
                                 ' down on current point x2,y2
                                 current_x2 = current_x1
                                 current_y2 = current_y1 + (prev_sketch_line * sketch_scale * 100)
-                                coord_y = coord_y - sketch_line
+                                coord_y = coord_y - prev_sketch_line
                                 print_no_dimension = True
                                 Put_E_Graphics(sender, e)
                                 ' left 
@@ -450,7 +450,7 @@ exit_this:
                                 ' left on current point x2,y2
                                 current_x2 = current_x1 - (prev_sketch_line * sketch_scale * 100)
                                 current_y2 = current_y1
-                                coord_x = coord_x - sketch_line
+                                coord_x = coord_x - prev_sketch_line
                                 print_no_dimension = True
                                 Put_E_Graphics(sender, e)
                                 ' up
@@ -471,7 +471,7 @@ exit_this:
                                 ' up on current point x2,y2
                                 current_x2 = current_x1
                                 current_y2 = current_y1 - (prev_sketch_line * sketch_scale * 100)
-                                coord_y = coord_y + sketch_line
+                                coord_y = coord_y + prev_sketch_line
                                 print_no_dimension = True
                                 Put_E_Graphics(sender, e)
                                 ' right
@@ -492,7 +492,7 @@ exit_this:
                                 ' right on current point x2,y2
                                 current_x2 = current_x1 + (prev_sketch_line * sketch_scale * 100)
                                 current_y2 = current_y1
-                                coord_x = coord_x + sketch_line
+                                coord_x = coord_x + prev_sketch_line
                                 print_no_dimension = True
                                 Put_E_Graphics(sender, e)
                                 ' down
