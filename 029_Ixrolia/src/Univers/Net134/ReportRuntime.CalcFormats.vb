@@ -72,7 +72,7 @@ Partial Public Class ReportRuntime
             Else
                 ' A negative round keeps that many decimals; for example 3.14159 with round -2
                 ' becomes 314.159 + 0.5 = 314.659, is cut to 314, then scaled back to 3.14.
-                x = Str((Val(x) * 10 ^ -ud_calc_round) + 0.5)
+                If Val(x) < 0 Then x = Str((Val(x) * 10 ^ -ud_calc_round) - 0.5) Else x = Str((Val(x) * 10 ^ -ud_calc_round) + 0.5)
             End If
             ' Cuts at the first "." to drop the fraction. The extra "." makes sure a point is
             ' found when Str gives a whole number. Str always uses "." whatever the culture, which
@@ -148,7 +148,7 @@ Partial Public Class ReportRuntime
             End Select
         End If
         Exit Sub
-    Catch ex As Exception : MsgBox("Get_Calc_Card_Item rtn failed: " & ex.ToString) : Exit Sub
+    Catch ex As Exception : calc_card_item_double = 0 : MsgBox("Get_Calc_Card_Item rtn failed: " & ex.ToString) : Exit Sub
     End Try
     End Sub
 
