@@ -154,6 +154,8 @@ Public Class Form2
 
         Catch ex As Exception
             MsgBox("Load_Table rtn failed: " & ex.ToString)
+            FileClose(1)
+            Button_Save.Enabled = False
 
         End Try
 
@@ -180,6 +182,8 @@ Public Class Form2
 
         Catch ex As Exception
             MsgBox("Unload_Table rtn failed: " & ex.ToString)
+            FileClose(1)
+            Throw
 
         End Try
 
@@ -683,6 +687,7 @@ Public Class Form2
 
         Catch ex As Exception
             MsgBox("Update_UD_Items_To_Table rtn failed: " & ex.ToString)
+            Throw
 
         End Try
 
