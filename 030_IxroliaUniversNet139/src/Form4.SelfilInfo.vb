@@ -102,7 +102,7 @@ Partial Public Class Form4
         Else
             ' The shown text is cut at the first Chr(0). A first character of Chr(0) means the
             ' range has no lower limit.
-            txt_selfil_low_value.Text = Strings.Left(selfil_low_value, InStr(selfil_low_value, Chr(0)) - 1)
+            txt_selfil_low_value.Text = Strings.Left(selfil_low_value, InStr(selfil_low_value & Chr(0), Chr(0)) - 1)
         End If
         selfil_high_value = Mid(temp_selfil_line, 75, 30)
         ' A first character of Chr(255) means no upper limit. Otherwise the text is cut at the
@@ -110,7 +110,7 @@ Partial Public Class Form4
         If Mid(selfil_high_value, 1, 1) = Chr(255) Then
             txt_selfil_high_value.Text = "High Value"
         Else
-            txt_selfil_high_value.Text = Strings.Left(selfil_high_value, InStr(selfil_high_value, Chr(0)) - 1)
+            txt_selfil_high_value.Text = Strings.Left(selfil_high_value, InStr(selfil_high_value & Chr(0), Chr(0)) - 1)
         End If
 
         ' The count is stored low byte first at 301, then high byte at 302. For example, bytes 44
