@@ -520,7 +520,7 @@ NextPage:
                     Format_Print_Line()
 
                     '<><><><><><><><> Return if below cutoff value <><><><><><><><>
-                    If PDIF < editorForm.ud_print_pct Then
+                    If line Is Nothing OrElse PDIF < editorForm.ud_print_pct Then
 
                         ' Not this one - no need to keep going on this line
                     Else
@@ -723,6 +723,8 @@ PrintFooter:
 
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            myPen.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -763,7 +765,7 @@ PrintFooter:
                             editorForm.ud_factor1_item_nr)
             End If
             ' CDbl raises an exception for non-numeric text. The Catch below then reports it, and
-            ' this record's line stays partly built.
+            ' this record is left out of the report.
             FC_Double(2) = CDbl(temp_export_field)
 
             'Third Item
@@ -1112,6 +1114,7 @@ ExitDoIf:
         Catch ex As Exception
 
             MsgBox("Format_Print_Line rtn failed: " & ex.ToString)
+            line = Nothing
 
         End Try
 
