@@ -55,10 +55,10 @@ Partial Public Class Form4
 				If VF12 - INV12 - 1 <> 0 Then
 					abs_score = (Sqrt((SDPD - (VF12 - INV12) * (ABS_MEAN_DEV ^ 2)) / (VF12 - INV12 - 1)))
 				End If
-				' t = sqrt(VF12 - 1) * mean / deviation, e.g. VF12=10, mean 3, deviation 2 gives
-				' 4.5. It stays 0 whenever the deviation is 0, including the single-case case.
+				' t = sqrt(VF12) * mean / deviation, e.g. VF12=10, mean 3, deviation 2 gives
+				' about 4.74. It stays 0 whenever the deviation is 0, including the single-case case.
 				If abs_stdev <> 0 Then
-					abs_t_value = Sqrt((VF12 - 1)) * per_absmean / abs_stdev
+					abs_t_value = Sqrt(VF12) * per_absmean / abs_stdev
 				End If
 			End If
 
@@ -222,7 +222,7 @@ Partial Public Class Form4
 			End If
 			count = count + 2
 
-			' Matches the sqrt(VF12 - 1) factor in the t-value. It prints -1 when VF12 is 0.
+			' The t-value has VF12 - 1 degrees of freedom. It prints -1 when VF12 is 0.
 			line = VB.LSet("Degrees of Freedom ", 60) & VB.RSet(CStr(VF12 - 1), 14)
 			yPos = topMargin + count * printFont.GetHeight(e.Graphics)
 			what_page_to_print()
