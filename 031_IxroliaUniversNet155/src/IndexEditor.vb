@@ -259,6 +259,15 @@ Public Class IndexEditor
             lbl_generate_error.Text = "Static Index Generated and In Use"
             gb_selfil_selection.Enabled = True
             generated = True
+        ElseIf dirty And generated Then
+            ' The changed field slots no longer match the criteria and index file from the last
+            ' generation, so both are removed as Button_OK does.
+            Mid(indexForm.tblIdx.indexRec(ud), 173) = StrDup(247, Chr(0))
+            Dim fname As String = indexForm.data_path & "U155N" & Format(indexForm.ul, "000")
+            If IO.File.Exists(fname) Then IO.File.Delete(fname)
+            lbl_generate_error.Text = "Static Index Not Yet Generated"
+            gb_selfil_selection.Enabled = False
+            generated = False
         End If
         ' This is cleared even when generation is cancelled, because the field slots were already
         ' written to the record.
@@ -387,6 +396,8 @@ Public Class IndexEditor
             place += 25
             DataGridView1.Rows.Add(rowdata)
         Next
+        ' Five loaded rows fill every field slot, so no further rows may be added.
+        If DataGridView1.RowCount = 6 Then DataGridView1.AllowUserToAddRows = False
 
 
         'Lets see if we have ANY selfil search information
@@ -889,10 +900,10 @@ Public Class IndexEditor
             ' A leading null stands for the lowest value. Otherwise the text is cut at the first
             ' null.
             If Mid(ud_sf_low_value, 1, 1) = Chr(0) Then txt_selfil_low_value.Text = "Low Value" _
-            Else txt_selfil_low_value.Text = Strings.Left(ud_sf_low_value, InStr(ud_sf_low_value, Chr(0)) - 1)
+            Else txt_selfil_low_value.Text = Strings.Left(ud_sf_low_value, InStr(ud_sf_low_value & Chr(0), Chr(0)) - 1)
             ' A leading Chr(255) stands for the highest value.
             If Mid(ud_sf_high_value, 1, 1) = Chr(255) Then txt_selfil_high_value.Text = "High Value" _
-            Else txt_selfil_high_value.Text = Strings.Left(ud_sf_high_value, InStr(ud_sf_high_value, Chr(0)) - 1)
+            Else txt_selfil_high_value.Text = Strings.Left(ud_sf_high_value, InStr(ud_sf_high_value & Chr(0), Chr(0)) - 1)
 
             ' A find count of 0 means no limit.
             If (ud_sf_find_nr = 0) Then txt_selfil_nr_of_finds.Text = "All" Else txt_selfil_nr_of_finds.Text = ud_sf_find_nr
