@@ -19,7 +19,7 @@ Public Class NewIndexDialog
             ' "012".
             indexNumber = Val(add_table_number.Text).ToString("000")
             ' Zero-padded strings order like numbers, so "008" fails and "009" passes.
-            If indexNumber < "009" Then
+            If indexNumber < "009" OrElse indexNumber.Length > 3 Then
                 MsgBox("Static Indexes must be numbered from 009 - 999", MsgBoxStyle.Exclamation, "Invalid Static Index Number")
                 Return False
             End If
