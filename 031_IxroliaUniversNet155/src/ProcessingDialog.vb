@@ -142,6 +142,7 @@ Public Class ProcessingDialog
 
             Dim OutFile As Integer = FreeFile()
             FileOpen(OutFile, filePath, OpenMode.Binary, OpenAccess.Write, OpenShare.LockReadWrite)
+            Try
             For Each parcel As String In parcels
                 ' Each record is the last three characters of the key, which is the PSTR appended
                 ' at 238, followed by a Chr(1) separator. The sort fields are used only for
@@ -150,7 +151,9 @@ Public Class ProcessingDialog
                 FilePut(OutFile, SeqPSTR)
                 If Pos < Max Then Pos += 1
             Next
-            FileClose(OutFile)
+            Finally
+                FileClose(OutFile)
+            End Try
             Pos = Max
             enableOK()
             disableCancel()
