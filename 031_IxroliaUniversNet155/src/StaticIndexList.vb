@@ -325,9 +325,9 @@ Public Class StaticIndexList
          If (lockby = 0) Or (lockby = lsn) Then
 
             ' The whole-index lock is held across removing the entry and deleting its file, and is
-            ' released only after both are done.
+            ' released once both are done or either one fails.
             If tblIdx.lockIndex() Then
-
+               Try
                tblIdx.deleteEntry(ultext)
 
                ' Delete equivalent table file if exists 
@@ -336,8 +336,9 @@ Public Class StaticIndexList
                ' "U155N012".
                Dim structureFileID As String = data_path & "U155N" & ultext
                If System.IO.File.Exists(structureFileID) Then System.IO.File.Delete(structureFileID)
-
+               Finally
                tblIdx.unlockIndex()
+               End Try
             Else
                MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Table Locked")
             End If
