@@ -256,9 +256,11 @@ Partial Public Class Form1
         selfil_low_value = Mid$(temp_selfil_line, 45, 30)
         If Mid$(selfil_low_value, 1, 1) = Chr(0) Then
             txt_selfil_low_value.Text = "Low Value"
+        ElseIf InStr(selfil_low_value, Chr(0)) = 0 Then
+            txt_selfil_low_value.Text = selfil_low_value
         Else
-            ' The field must contain a Chr(0) within its 30 characters. Without one, InStr returns
-            ' 0 and Left is passed -1.
+            ' The text ends at the first Chr(0) within the field's 30 characters. A field with no
+            ' Chr(0) is shown whole.
             txt_selfil_low_value.Text = Microsoft.VisualBasic.Left(selfil_low_value, (InStr(selfil_low_value, Chr(0)) - 1))
         End If
 
@@ -383,7 +385,7 @@ Partial Public Class Form1
     Public Sub Populate_lb_selfil_access_key()
 
         Try
-            selfil_access_key = Asc(Mid$(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid$(temp_selfil_line, 43, 1)) + Asc(Mid$(temp_selfil_line, 44, 1)) * 256
 
             Select Case selfil_access_key
                 Case 0
