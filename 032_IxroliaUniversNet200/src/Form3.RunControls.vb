@@ -83,15 +83,15 @@ Partial Public Class Form3
                 End If
             Loop
 
+        Catch exc As Exception
+            MsgBox("Load_Data_Table rtn failed: " & exc.ToString)
+        Finally
             ' u was incremented once per record read, so this is the record count. A file holding
             ' only the header gives 0 lines, 0 labels and 0 includes.
             univers_data_max_tables = u - 1
             udl_max = _universDataLabelIndex - 1
             udi_max = udi - 1
             FileClose(1)
-
-        Catch exc As Exception
-            MsgBox("Load_Data_Table rtn failed: " & exc.ToString)
         End Try
 
     End Sub
