@@ -214,7 +214,7 @@ Partial Public Class Form3
                         ' left-aligned field.
                         temp_pos2 = InStr(Mid(temp_arg4, temp_pos1 + 1), "\") + temp_pos1
                         temp_format_part1 = Mid(temp_arg4, i, temp_pos1 - i)
-                        If temp_pos2 > 0 Then
+                        If temp_pos2 > temp_pos1 Then
                             If temp_pos2 = temp_last_pos Then
                                 temp_format_part2 = vbNullString
                             Else
@@ -237,7 +237,7 @@ Partial Public Class Form3
                             If temp_pos1 = temp_last_pos - i + 1 Then
                                 temp_format_part2 = vbNullString
                             Else
-                                temp_format_part2 = Mid(temp_arg4, i + temp_pos1 + 1)
+                                temp_format_part2 = Mid(temp_arg4, i + temp_pos1)
                             End If
                             ' A value of a single space prints only the surrounding format text.
                             If temp_arg1.ToString = " " Then
@@ -263,7 +263,7 @@ Partial Public Class Form3
                         Else
                             'no variable to place in the format expression - just print out the remaining format characters 
                             print_buffer = print_buffer & Mid(temp_arg4, i)
-                            last_print_pos = last_print_pos + temp_last_pos - i
+                            last_print_pos = last_print_pos + temp_last_pos - i + 1
                         End If
                     End If
                 End If
