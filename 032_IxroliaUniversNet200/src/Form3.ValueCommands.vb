@@ -105,7 +105,11 @@ Partial Public Class Form3
 					temp_arg1 = Str(Val(temp_arg1) / 10 ^ temp_arg2 + 0.5)
 				End If
 			Else
-				temp_arg1 = Str(Val(temp_arg1) * 10 ^ -temp_arg2 + 0.5)
+				If Val(temp_arg1) < 0 Then
+					temp_arg1 = Str(Val(temp_arg1) * 10 ^ -temp_arg2 - 0.5)
+				Else
+					temp_arg1 = Str(Val(temp_arg1) * 10 ^ -temp_arg2 + 0.5)
+				End If
 			End If
 			
 			
