@@ -134,6 +134,7 @@ Partial Public Class Form3
 
             ' The answer was already copied into update_arg_value above.
             response_dialog.txt_response.Text = ""
+            response_dialog.Dispose()
 
             Update_Storage_Value()
 
