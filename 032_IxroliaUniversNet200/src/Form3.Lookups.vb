@@ -280,12 +280,12 @@ Partial Public Class Form3
                 If found_table_lookup_error Then Exit Sub
                 If row_col_sw = 1 Then  'check index value
                     ' Indexes run 0 to count - 1. A count of 5 allows rows 0 through 4.
-                    If uit_found_row > uit_row_count(_universTableIndex) - 1 Then
+                    If uit_found_row > uit_row_count(_universTableIndex) - 1 Or uit_found_row < 0 Then
                         found_table_lookup_error = True
                         Exit Sub
                     End If
                 Else
-                    If uit_found_col > uit_col_count(_universTableIndex) - 1 Then
+                    If uit_found_col > uit_col_count(_universTableIndex) - 1 Or uit_found_col < 0 Then
                         found_table_lookup_error = True
                         Exit Sub
                     End If
