@@ -22,9 +22,8 @@ Partial Public Class Form3
             Form_Debug_Variables_Listbox.BeginUpdate()
 
             For index = 1 To 999
-                ' Slots equal to Nothing are not listed. Under VB comparison this includes empty
-                ' strings.
-                If Not univers_data_ms(index) = Nothing Then
+                ' Unset slots and empty strings are not listed.
+                If univers_data_ms(index) IsNot Nothing AndAlso CStr(univers_data_ms(index)) <> "" Then
                     dtype = univers_data_ms(index).GetType().Name
                     Select Case dtype
                         Case "String" : dtype = "String"
@@ -217,7 +216,7 @@ Partial Public Class Form3
                         ' example, "a123" gives arg_ind "a" and arg_value 123.
                         arg_value(current_arg) = Val(Mid(curr_val, 2, 4))
                         Select Case arg_type
-                            Case 1 To 9
+                            Case "1" To "9"
                                 Get_Card_Item_Data(arg_ind(current_arg), arg_value(current_arg), current_arg)
                             Case "a"                                    ' 4 char abs num success! no getting 4 char storage or item by "num num num w" or "w num num num".
                             Case "@"
@@ -511,7 +510,7 @@ Partial Public Class Form3
             '
             which_arg = 2
             Get_Storage_or_Absolute_Value()                 ' temp arg will have current arg 2 value.
-            answer1 = temp_arg.ToString
+            answer1 = CStr(temp_arg)
             If answer1 = Nothing Then answer1 = ""          ' replace Nothing with blanks.
             ' Val returns 0 for text with no leading number, so a non-numeric operand counts as 0
             ' in arithmetic.
@@ -527,7 +526,7 @@ Partial Public Class Form3
             '
             which_arg = 4
             Get_Storage_or_Absolute_Value()
-            answer2 = temp_arg.ToString
+            answer2 = CStr(temp_arg)
             If answer2 = Nothing Then answer2 = ""
             temp_arg4 = Val(temp_arg)
             '
