@@ -234,6 +234,8 @@ Partial Public Class Form1
     Sub Process_Copy_Table(ByVal descr As String)
 
         Dim envnt_base As String
+        ' 1 after the index entry is added, 2 after the table file is copied, 3 after both copies.
+        Dim copy_stage As Integer = 0
 
         ' Exceptions end here with a message, so CopyRequest still reaches unlockIndex after a
         ' failed copy.
@@ -242,6 +244,7 @@ Partial Public Class Form1
             ' new entry below moves SelectedItem away from the table being copied.
             envnt_base = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             tblIdx.addEntry(ultext, descr)
+            copy_stage = 1
             Populate_List_Box()
             ListBox1.SelectedIndex = tblIdx.ptr(ultext)
 
@@ -250,12 +253,23 @@ Partial Public Class Form1
             ' Both the table file and its .USR companion are copied to the new number, padded to
             ' three digits, so 7 becomes U202N007.
             File.Copy(xtable, data_path & "U202N" & Format(ul, "000"))
+            copy_stage = 2
             xtable = xtable & ".USR"
             File.Copy(xtable, data_path & "U202N" & Format(ul, "000") & ".USR")
+            copy_stage = 3
             showEditor()
 
         Catch ex As Exception
             MsgBox("Process_Copy_Table rtn failed: " & ex.ToString)
+            If copy_stage > 0 And copy_stage < 3 Then
+                Try
+                    If copy_stage = 2 Then File.Delete(data_path & "U202N" & Format(ul, "000"))
+                    tblIdx.deleteEntry(ultext)
+                    Populate_List_Box()
+                Catch ex2 As Exception
+                    MsgBox("Process_Copy_Table rtn failed: " & ex2.ToString)
+                End Try
+            End If
         End Try
 
     End Sub
@@ -263,6 +277,7 @@ Partial Public Class Form1
     Private Sub RenameRequest()
         Dim descr As String
         If tblIdx.lockIndex Then
+            Try
             ' Characters 2 to 4 of the list text hold the three-digit table number.
             ultext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             ' ul takes the same three characters converted to Integer, so "007" becomes 7.
@@ -278,8 +293,12 @@ Partial Public Class Form1
                 tblIdx.renameEntry(ultext, descr)
                 Populate_List_Box()
             End If
-            ' Runs whether or not the description changed.
-            tblIdx.unlockIndex()
+            Catch ex As Exception
+                MsgBox("RenameRequest rtn failed: " & ex.ToString)
+            Finally
+                ' Runs whether or not the description changed.
+                tblIdx.unlockIndex()
+            End Try
         Else
             MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation, "Table Locked")
         End If
@@ -299,6 +318,7 @@ Partial Public Class Form1
             ' session's lsn; the index lock is taken after this check.
             If locker = 0 Or locker = lsn Then
                 If tblIdx.lockIndex Then
+                    Try
                     tblIdx.deleteEntry(ultext)
                     ' The item is removed from the list directly instead of refilling it from the
                     ' index.
@@ -312,7 +332,11 @@ Partial Public Class Form1
                     If File.Exists(strpath) Then
                         File.Delete(strpath)
                     End If
-                    tblIdx.unlockIndex()
+                    Catch ex As Exception
+                        MsgBox("DeleteRequest rtn failed: " & ex.ToString)
+                    Finally
+                        tblIdx.unlockIndex()
+                    End Try
                 Else
                     MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation, "Table Locked")
                 End If
