@@ -39,7 +39,7 @@ Partial Public Class Form1
             ' a 15-unit font height, RecHdr 3 gives Y = 50 + 3 * 15 = 95.
             XPositn = 50
 
-            Dim pen As New Pen(Color.Black, 1)
+            Using pen As New Pen(Color.Black, 1), lineFormat As New StringFormat()
 
             ' Each pass first clears HasMorePages. The paging step near the end sets it again, so
             ' an exception in between leaves it False.
@@ -62,7 +62,7 @@ Partial Public Class Form1
                 line = Space(35) & "Table: " & Format(ul, "000") & " " & WipeOut(Mid(tblIdx.indexRec(ul), 5, 40))
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 'Column Header Description
@@ -87,7 +87,7 @@ Partial Public Class Form1
                     "Col Search: " & ColH_SearchMethod
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 'Row Header Description
@@ -110,7 +110,7 @@ Partial Public Class Form1
                       "Row Search: " & RowH_SearchMethod
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 'Cell Description
@@ -132,7 +132,7 @@ Partial Public Class Form1
                 Next
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 ' Adds two lines, leaving one blank line before the grid.
                 RecHdr += 2
 
@@ -174,7 +174,7 @@ Partial Public Class Form1
                 Next
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 ' Top of the Page across is then Column Header Values
@@ -200,7 +200,7 @@ Partial Public Class Form1
                 Next
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 ' under the cells dashes to the element length
@@ -210,7 +210,7 @@ Partial Public Class Form1
                 Next
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                 RecHdr += 1
 
                 ' How many lines will go on this page
@@ -303,7 +303,7 @@ Partial Public Class Form1
                         Next
                         YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                         what_page_to_print()
-                        If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                        If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                         RecHdr += 1
 
                         ' how many Lines on each Page
@@ -336,7 +336,7 @@ Partial Public Class Form1
                     Next
                     YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                     what_page_to_print()
-                    If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                    If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
                     RecHdr += 1
 
                     ' how many Lines on each Page
@@ -373,7 +373,7 @@ Partial Public Class Form1
                 line = "VALUE TABLE DETAIL" & Space(87) & "Page " & Format(print_page_count, "##")
                 YPositn = XPositn + (RecHdr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
-                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, New StringFormat())
+                If do_i_print_this_page Then e.Graphics.DrawString(line, printFont, Brushes.Black, Point, YPositn, lineFormat)
 
                 ' Both counters advance even for pages not drawn, so page numbers follow the full
                 ' document.
@@ -405,6 +405,7 @@ Partial Public Class Form1
                 XPositn = 50
 
             Loop
+            End Using
 
         Catch ex As Exception
 
