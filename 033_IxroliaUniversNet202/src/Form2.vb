@@ -195,7 +195,11 @@ Public Class Form2
                 ele_ele_i = 0
                 ud_cell_element_type(ele_ele_i) = 1
                 ud_cell_element_desc(ele_ele_i) = "0"
-                ud_element(row_row_i, col_col_i, ele_ele_i) = CType(0, Int16)
+                For ui = 0 To ud_row_count - 1
+                    For ai = 0 To ud_col_count - 1
+                        ud_element(ui, ai, ele_ele_i) = CType(0, Int16)
+                    Next ai
+                Next ui
                 ' Set to -1 so the selection below, ud + 1, lands on index 0.
                 ud = -1
             Else
@@ -1490,6 +1494,12 @@ Loop_Again:
 
         Catch ex As Exception
             MsgBox("Process_Import_Value_Table rtn failed: " & ex.ToString)
+            If import_file_opened = True Then
+                Dim ff(0) As Integer
+                ff(0) = 1
+                FileClose(ff)
+                import_file_opened = False
+            End If
         End Try
     End Sub
 
@@ -1510,7 +1520,7 @@ Loop_Again:
                 ' A quote counts as opening only while the field is still empty. The terminator
                 ' then becomes the quote, so delimiters inside the quotes do not end the field.
                 If buf = Chr(34) Then  'if doublequote encountered then look again
-                    If delimited_data = Nothing Then
+                    If delimited_data = Nothing AndAlso br_delimited_char <> Chr(34) Then
                         br_delimited_char = Chr(34)
                         buf = " "
                     Else
@@ -1565,8 +1575,8 @@ Loop_Again:
             cell_value = form1.ul.ToString
             Put_Excel_Cell()
             For col = 0 To ud_col_count - 1
-                ' Column letters advance one character at a time from B, one per table column.
-                cell_letter = Chr(Asc(cell_letter) + 1)
+                ' Column letters run from B, one per table column, going on to two letters after Z.
+                cell_letter = Excel_Col_Letter(col + 2)
                 cell_value = ud_col_hdr_value(col).ToString
                 Put_Excel_Cell()
             Next col
@@ -1580,7 +1590,7 @@ Loop_Again:
                     cell_value = ud_row_hdr_value(row).ToString
                     Put_Excel_Cell()
                     For col = 0 To ud_col_count - 1
-                        cell_letter = Chr(Asc(cell_letter) + 1)
+                        cell_letter = Excel_Col_Letter(col + 2)
                         If ud_cell_element_type(ele) > 2 Then
                             cell_value = Chr(34) & ud_element(row, col, ele) & Chr(34)
                         Else
@@ -1655,7 +1665,7 @@ Loop_Again:
             Next col
 
             For col = 0 To ud_col_count - 1
-                cell_letter = Chr(Asc(cell_letter) + 1)
+                cell_letter = Excel_Col_Letter(col + 2)
                 Get_Excel_Cell()
                 If ud_col_hdr_type = 1 Then
                     ud_col_hdr_value(col) = CType(cell_value, Short)
@@ -1687,7 +1697,7 @@ Loop_Again:
                         End If
                     End If
                     For col = 0 To ud_col_count - 1
-                        cell_letter = Chr(Asc(cell_letter) + 1)
+                        cell_letter = Excel_Col_Letter(col + 2)
                         Get_Excel_Cell()
                         If ud_cell_element_type(ele) = 1 Then
                             ud_element(row, col, ele) = CType(cell_value, Int16)
@@ -1695,6 +1705,7 @@ Loop_Again:
                             ud_element(row, col, ele) = CType(cell_value, Single)
                         Else
                             If ud_cell_element_type(ele) > 99 Then
+                                If Len(cell_value) >= 2 AndAlso Mid(cell_value, 1, 1) = Chr(34) AndAlso Mid(cell_value, Len(cell_value), 1) = Chr(34) Then cell_value = Mid(cell_value, 2, Len(cell_value) - 2)
                                 If Len(cell_value) > 25 Then
                                     ud_element(row, col, ele) = Mid(RTrim(WipeOut(cell_value)), 1, 25)
                                 Else
@@ -1735,9 +1746,18 @@ Loop_Again:
         End Try
     End Sub
 
+    Private Function Excel_Col_Letter(ByVal n As Integer) As String
+        Dim s As String = ""
+        Do While n > 0
+            s = Chr(65 + (n - 1) Mod 26) & s
+            n = (n - 1) \ 26
+        Loop
+        Return s
+    End Function
+
     Public Sub Sort_Row_Hdr()
         Try
-            Array.Sort(ud_row_hdr_value, 0, ud_row_count - 1)
+            Array.Sort(ud_row_hdr_value, 0, ud_row_count)
             Exit Sub
         Catch ex As Exception
             MsgBox("Sort_Row_Hdr rtn failed: " & ex.ToString)
@@ -1746,7 +1766,7 @@ Loop_Again:
 
     Public Sub Sort_Col_Hdr()
         Try
-            Array.Sort(ud_col_hdr_value, 0, ud_col_count - 1)
+            Array.Sort(ud_col_hdr_value, 0, ud_col_count)
             Exit Sub
         Catch ex As Exception
             MsgBox("Sort_Col_Hdr rtn failed: " & ex.ToString)
