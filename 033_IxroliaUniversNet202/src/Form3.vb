@@ -159,7 +159,7 @@ Public Class Form3
             reset_index = 98
             eor = False
             While (eor = False)
-                If Not (editorForm.ud_row_hdr_value(reset_index) = Nothing) Then
+                If Not (editorForm.ud_row_hdr_value(reset_index) Is Nothing) Then
                     eor = True
                 Else
                     reset_index -= 1
@@ -200,7 +200,7 @@ Public Class Form3
             If (ListBox1.Items.Count > 0) Then
                 ' The original position is reselected, which now holds the entry that moved up
                 ' into it.
-                ListBox1.SelectedIndex = reset_index1
+                ListBox1.SelectedIndex = Math.Min(reset_index1, ListBox1.Items.Count - 1)
             End If
         Catch liverror As Exception
             MsgBox("Button_Delete1_Click rtn failed: " & liverror.ToString)
@@ -234,7 +234,7 @@ Public Class Form3
             reset_index2 = 98
             eoc = False
             While (eoc = False)
-                If Not (editorForm.ud_col_hdr_value(reset_index2) = Nothing) Then
+                If Not (editorForm.ud_col_hdr_value(reset_index2) Is Nothing) Then
                     eoc = True
                 Else
                     reset_index2 -= 1
@@ -271,7 +271,7 @@ Public Class Form3
             Me.something_changed = True
             Me.need_to_redo_data = True
             If (ListBox2.Items.Count > 0) Then
-                ListBox2.SelectedIndex = reset_index3
+                ListBox2.SelectedIndex = Math.Min(reset_index3, ListBox2.Items.Count - 1)
             End If
         Catch liverror As Exception
             MsgBox("Button_Delete2_Click rtn failed: " & liverror.ToString)
@@ -418,12 +418,13 @@ Public Class Form3
                     editorForm.ud_row_hdr_value(0) = "0"
                 End If
                 reset_index = -1
+                uf = -1
             Else
                 uf = ListBox1.SelectedIndex
                 reset_index = 98
                 eor = False
                 While (eor = False)
-                    If Not (editorForm.ud_row_hdr_value(reset_index) = Nothing) Then
+                    If Not (editorForm.ud_row_hdr_value(reset_index) Is Nothing) Then
                         eor = True
                     Else
                         reset_index -= 1
@@ -488,12 +489,13 @@ Public Class Form3
                     editorForm.ud_col_hdr_value(0) = "0"
                 End If
                 reset_index1 = -1
+                uf = -1
             Else
                 uf = ListBox2.SelectedIndex
                 reset_index1 = 98
                 eoc = False
                 While (eoc = False)
-                    If Not (editorForm.ud_col_hdr_value(reset_index1) = Nothing) Then
+                    If Not (editorForm.ud_col_hdr_value(reset_index1) Is Nothing) Then
                         eoc = True
                     Else
                         reset_index1 -= 1
