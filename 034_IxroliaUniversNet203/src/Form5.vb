@@ -16,9 +16,9 @@ Public Class Form5
 
         Try
             If num_goto.Value <> 0 Then
-                ' Numbers past univers_data_max_tables fall back to index univers_data_max_tables
-                ' - 2.
-                If num_goto.Value > form2.univers_data_max_tables Then
+                ' univers_data_max_tables counts the header too, so the last line is index
+                ' univers_data_max_tables - 2; numbers past the last line fall back to it.
+                If num_goto.Value >= form2.univers_data_max_tables Then
                     form2.ListBox1.SelectedIndex = (form2.univers_data_max_tables) - 2
                 Else
                     form2.ListBox1.SelectedIndex = CInt(num_goto.Value - 1)
