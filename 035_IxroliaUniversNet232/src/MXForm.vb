@@ -152,7 +152,7 @@ Public Class MXForm
         If confirmClear("Clear Extract Format Without Saving?") Then
             mx.reset()
             DataGridView1.Rows.Clear()
-            Array.Clear(_savedRowData, 0, 7)
+            Array.Clear(_savedRowData, 0, _savedRowData.Length)
             UndoToolStripMenuItem.Enabled = False
             formatIndex = ""
             Me.Text = _title
@@ -167,7 +167,7 @@ Public Class MXForm
                 formatIndex = index.selectedIndex
                 mx.Load(formatIndex)
                 DataGridView1.Rows.Clear()
-                Array.Clear(_savedRowData, 0, 7)
+                Array.Clear(_savedRowData, 0, _savedRowData.Length)
                 _UserAddedRowIndex = -1
                 UndoToolStripMenuItem.Enabled = False
 
