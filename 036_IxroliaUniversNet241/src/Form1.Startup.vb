@@ -296,11 +296,11 @@ Partial Public Class Form1
                 '--
             Loop
             '--------------------
-            FileClose(1)
-            FileClose(2)
-
         Catch oerr As Exception
             MsgBox("error in Process_Factor_Names rtn " & oerr.ToString)
+        Finally
+            FileClose(1)
+            FileClose(2)
         End Try
     End Sub
 #End Region
