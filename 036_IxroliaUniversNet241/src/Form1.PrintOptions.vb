@@ -19,13 +19,13 @@ Partial Public Class Form1
 
 #Region " Print Option(s) "
     Public Sub Print_Options(ByRef sender As Object, ByRef e As Object)
+        Dim theBkg As Pen = New Pen(Color.Black, 1)
         Try
             Dim LinesPerPage As Single = 0.0
             Dim yPos As Single = 0.0
             Dim Count As Integer = 0
             Dim LeftMargin As Single = 10
             Dim TopMargin As Single = 50
-            Dim theBkg As Pen = New Pen(Color.Black, 1)
 
             ' Set first so an exception still ends the print job.
             e.HasMorePages = False
@@ -116,6 +116,8 @@ Partial Public Class Form1
             e.HasMorePages = False
         Catch ex As Exception
             MsgBox("Print_Options rtn failed: " & ex.ToString)
+        Finally
+            theBkg.Dispose()
         End Try
     End Sub
 
