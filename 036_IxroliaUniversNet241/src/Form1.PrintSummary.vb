@@ -11,13 +11,13 @@ Partial Public Class Form1
     ''' the table list where the previous page stopped.
     ''' </summary>
     Public Sub Print_Summary(ByRef sender As Object, ByRef e As Object)
+        Dim blackPen As New System.Drawing.Pen(Drawing.Color.Black, 1)
         Try
             Dim pageBttm As Single = 0
             Dim pageTop As Single = 0
             Dim page_start As Int32 = 0
             Dim indent_start As Single = 10
             Dim printline As Single = 50
-            Dim blackPen As New System.Drawing.Pen(Drawing.Color.Black, 1)
             While True
                 e.HasMorePages = False
                 ' Number of text rows that fit in the margin height, e.g. 1000 / 16 = 62.5 rows.
@@ -48,7 +48,10 @@ Partial Public Class Form1
                     If sc(ul) <> Nothing Then
                         line = sc(ul)
                         pageTop = printline + (page_start * printFont.GetHeight(e.Graphics))
-                        e.Graphics.DrawString(line, printFont, Brushes.Black, indent_start, pageTop, New StringFormat)
+                        what_page_to_print()
+                        If do_i_print_this_page = True Then
+                            e.Graphics.DrawString(line, printFont, Brushes.Black, indent_start, pageTop, New StringFormat)
+                        End If
                         page_start += 1
                     End If
                     ul += 1
@@ -66,8 +69,8 @@ Partial Public Class Form1
                 Else
                     e.HasMorePages = False
                 End If
-                ' The footer is always placed at row 80, whatever pageBttm is.
-                page_start = 80
+                ' The footer is placed on the last two rows that fit above pageBttm.
+                page_start = CInt(Int(pageBttm)) - 2
                 pageTop = printline + (page_start * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
@@ -104,6 +107,8 @@ Partial Public Class Form1
             End While
         Catch ex As Exception
             MsgBox("Print_Summary rtn failed: " + ex.ToString)
+        Finally
+            blackPen.Dispose()
         End Try
     End Sub
     ''' <summary>
