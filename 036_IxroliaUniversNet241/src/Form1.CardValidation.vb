@@ -155,6 +155,7 @@ Partial Public Class Form1
                 j = Asc(Mid(selfil_line(sl), 109, 1)) : Validate_This_Card(j)
             End If
         Catch ex As Exception
+            FileClose(1, 3)
             MsgBox("Validate_Using_Cards rtn failed: " + ex.ToString)
         End Try
     End Sub
