@@ -798,6 +798,7 @@ Public Class ParametersDialog
     Private Sub cbo_parcel_id_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_parcel_id_card_type.SelectedValueChanged
 
         ' An index of -1 (no selection) gives 0, the "not set" code.
+        If cbo_parcel_id_card_type.SelectedIndex + 1 <> ud_parm_parcel_id_card_type Then ud_parm_parcel_id_item_nr = 0
         ud_parm_parcel_id_card_type = cbo_parcel_id_card_type.SelectedIndex + 1
         Call Populate_cbo_parcel_id_item_nr()
         ' Reselects the stored item number on the newly built list. 0 gives -1, which clears the
@@ -1289,7 +1290,7 @@ Public Class ParametersDialog
 
         ' Decimal text keeps one decimal place, so three characters cover "d.d". Example: 1.5 ->
         ' "1.5".
-        ud_parm_minkowski = Mid(num_minkowski.Value.ToString, 1, 3)
+        ud_parm_minkowski = Mid(num_minkowski.Value.ToString("0.0"), 1, 3)
         ' A leading zero is blanked so values below 1 still fit three characters: 0.3 -> " .3".
         If Mid(ud_parm_minkowski, 1, 1) = "0" Then
             Mid(ud_parm_minkowski, 1, 1) = " " ' was 0.5, changed to ' .5'
