@@ -192,10 +192,10 @@ Partial Public Class CompSelection
                                     TOT_ADJ(B) = TOT_ADJ(B) + ADJUSTMENT
                                     If S_DIST(B) <= MaxDist And B <= NO_COMP Then
                                         If PARM(20) = "Yes" Then
-                                            line = line + LSet(Format(Asc(C_FAC(B, A)), "#0") + "-" + Mid(C_FAC(B, A), 4, 12), 20)
+                                            line = line + LSet(If(Len(C_FAC(B, A)) > 0, Format(Asc(C_FAC(B, A)), "#0") + "-" + Mid(C_FAC(B, A), 4, 12), ""), 20)
                                             line = line + RSet(Format(ADJUSTMENT, "#######0"), 8) + "  "
                                         Else
-                                            line = line + LSet(Format(Asc(C_FAC(B, A)), "#0") + "-" + Mid(C_FAC(B, A), 4, 12), 30)
+                                            line = line + LSet(If(Len(C_FAC(B, A)) > 0, Format(Asc(C_FAC(B, A)), "#0") + "-" + Mid(C_FAC(B, A), 4, 12), ""), 30)
                                         End If
                                     End If
                                 Next B
