@@ -12,7 +12,7 @@ Partial Public Class CompSelection
         If page_is_to_be_printed() Then
             If printToText Then
                 If form1.runParms.ud_parm_output_device = 4 Then
-                    _txtStream.WriteLine(StrDup(132, "-"))
+                    _txtStream.WriteLine(StrDup(205, "-"))
                 Else
                     _txtStream.WriteLine(StrDup(132, "-"))
                 End If
