@@ -115,6 +115,7 @@ Friend Class EditorData
             FileClose(1)
             Call Pre_Format_Data_Lines()
         Catch errExcept As Exception
+            FileClose(1)
             MsgBox("Load_Table rtn failed: " & errExcept.ToString)
         End Try
     End Sub
