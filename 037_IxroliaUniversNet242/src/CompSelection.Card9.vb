@@ -302,11 +302,11 @@ Partial Public Class CompSelection
                 Get_Sales_Set_Data()
                 FileClose(15)
                 ' The stored set length must equal the length loadtype computed from the current
-                ' selections. fatal_error_msg is set whichever button is pressed.
+                ' selections. fatal_error_msg is set unless OK is pressed.
                 If existing_sales_set_len <> TOT_LEN Then
                     c = MsgBox("Comparable Format has Changed, Sales Set File must be Generated Again" & Chr(13) & _
                                "To override Press Ok, Press Cancel to ABORT.", MsgBoxStyle.OkCancel)
-                    fatal_error_msg = True
+                    If c <> MsgBoxResult.Ok Then fatal_error_msg = True
                 End If
             Else
                 ' With no sales file the counts are zero, so file15_rcd_len becomes 0.
@@ -316,6 +316,7 @@ Partial Public Class CompSelection
             End If
             file15_rcd_len = existing_sales_set_len
         Catch ex As Exception
+            FileClose(15)
             MsgBox("opensales rtn failed: " + ex.ToString)
         End Try
 
