@@ -70,13 +70,16 @@ Partial Public Class CompSelection
                     ' The header holds two values, each as long as nbhd_string, read in sequence:
                     ' the group count, then the group length. Records are that length plus 8.
                     FileOpen(2, univers_nbhd_pathfile, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
-                    FileGet(2, nbhd_string, -1, False)
-                    'distinct neighborhood/group IDs - combination of any neighborhoods/groups
-                    TOT_CLUST = Convert_String_to_Integer(nbhd_string)
-                    FileGet(2, nbhd_string, -1, False)
-                    nbhd_grp_lgth = Convert_String_to_Integer(nbhd_string)
-                    file14_rcd_len = nbhd_grp_lgth + 8
-                    FileClose(2)
+                    Try
+                        FileGet(2, nbhd_string, -1, False)
+                        'distinct neighborhood/group IDs - combination of any neighborhoods/groups
+                        TOT_CLUST = Convert_String_to_Integer(nbhd_string)
+                        FileGet(2, nbhd_string, -1, False)
+                        nbhd_grp_lgth = Convert_String_to_Integer(nbhd_string)
+                        file14_rcd_len = nbhd_grp_lgth + 8
+                    Finally
+                        FileClose(2)
+                    End Try
                     ' -1 is the True value for this flag.
                     CLUST_FLG = -1
                 Else
