@@ -173,7 +173,7 @@ Partial Public Class CompSelection
                         For k = 1 To 5
                             ADJUSTMENT = AdjustCalc(k, i)
                             TOT_ADJ(k) = TOT_ADJ(k) + ADJUSTMENT
-                            If S_DIST(k) <= MaxDist And k <= NO_COMP And ItemsProcessed < MaxItems And ScrnFac(i) Then display_string = display_string & LSet(Format(Asc(C_FAC(k, i)), "#0") & "-" & Mid(C_FAC(k, i), 4, 9), 12) & "  "
+                            If S_DIST(k) <= MaxDist And k <= NO_COMP And ItemsProcessed < MaxItems And ScrnFac(i) Then display_string = display_string & LSet(If(Len(C_FAC(k, i)) > 0, Format(Asc(C_FAC(k, i)), "#0") & "-" & Mid(C_FAC(k, i), 4, 9), ""), 12) & "  "
                         Next k
 111:
 
@@ -257,7 +257,7 @@ Partial Public Class CompSelection
                 ' Negative results are clamped to 0, and RatioEstStats treats a zero as having no
                 ' ratio.
                 If ADJ_SALE(k) < 0 Then ADJ_SALE(k) = 0
-                If S_DIST(k) <= MaxDist And k <= NO_COMP Then
+                If S_DIST(k) <= MaxDist And k <= NO_COMP And k <= 4 Then
                     display_string = display_string & RSet(Format(RND100(ADJ_SALE(k), 1), "##,###,##0"), 14)
                 End If
             Next k
@@ -289,7 +289,7 @@ Partial Public Class CompSelection
             ' The first three characters of PARM(24) name the estimate used as the ratio
             ' numerator.
             row_value = 16 : col_value = 1 : display_string = "Ratio with " & Strings.Left(PARM(24), 3) & " Estimate:"
-            For k = 1 To 5
+            For k = 1 To 4
                 If S_DIST(k) <= MaxDist And k <= NO_COMP Then
                     display_string = display_string & RSet(Format(RatioEst(k), "0.00000"), 14)
                 End If
@@ -437,7 +437,7 @@ Partial Public Class CompSelection
             NumRatios = 0
             For i = 1 To 5
                 ' Only positive ratios are counted, so NumRatios can be anywhere from 0 to 5.
-                If RatioEst(i) > 0 And S_DIST(i) < MaxDist Then
+                If RatioEst(i) > 0 And S_DIST(i) <= MaxDist And i <= NO_COMP Then
                     TotRatioEst = TotRatioEst + RatioEst(i)
                     TotRatioEstSq = TotRatioEstSq + RatioEst(i) ^ 2
                     TotRatioAbt1Sq = TotRatioAbt1Sq + (RatioEst(i) - 1) ^ 2
