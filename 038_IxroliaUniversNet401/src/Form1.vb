@@ -192,14 +192,15 @@ Public Class Form1
             Next : FileClose(1)
         Catch ex As Exception
             MsgBox("Unload_Table rtn failed: " & ex.ToString)
+            dirty = True : SaveToolStripMenuItem.Enabled = True
         End Try
     End Sub
 
 #Region " MenuStrip1 Event Handlers "
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
-        Unload_Table()
         dirty = False
         SaveToolStripMenuItem.Enabled = False
+        Unload_Table()
     End Sub
 #End Region
 
@@ -464,6 +465,12 @@ Public Class Form1
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
         End Try
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each run of the document, including a print from the preview window, starts afresh.
+        ul = 1
+        print_page_count = 1 : what_page_am_i_on = 1 : do_i_print_this_page = True
     End Sub
 #End Region
 
