@@ -275,7 +275,8 @@ Public Class Form2
                 something_changed = True
                 ' The item list is rebuilt before the new card type is stored. Its selection is
                 ' cleared two lines below, so the user must pick an item for the new card. Until
-                ' they do, ud_vertical_item_nr keeps its old number.
+                ' they do, ud_vertical_item_nr is 0.
+                ud_vertical_item_nr = 0
                 Populate_cbo_srch_item_nr(1)
                 ud_vertical_card_type = Mid(cbo_srch_card_type1.SelectedItem.ToString, 1, 1)
                 cbo_srch_item_nr1.SelectedItem = Nothing
@@ -302,6 +303,7 @@ Public Class Form2
             ' Same sequence as for the vertical factor, applied to the horizontal card and item.
             If Mid(cbo_srch_card_type2.SelectedItem.ToString, 1, 1) <> ud_horizontal_card_type Then
                 something_changed = True
+                ud_horizontal_item_nr = 0
                 Populate_cbo_srch_item_nr(2)
                 ud_horizontal_card_type = Mid(cbo_srch_card_type2.SelectedItem.ToString, 1, 1)
                 cbo_srch_item_nr2.SelectedItem = Nothing
@@ -328,6 +330,7 @@ Public Class Form2
             ' Same sequence as for the vertical factor, applied to the statistics card and item.
             If Mid(cbo_srch_card_type3.SelectedItem.ToString, 1, 1) <> ud_statistics_card_type Then
                 something_changed = True
+                ud_statistics_item_nr = 0
                 Populate_cbo_srch_item_nr(3)
                 ud_statistics_card_type = Mid(cbo_srch_card_type3.SelectedItem.ToString, 1, 1)
                 cbo_srch_item_nr3.SelectedItem = Nothing
@@ -839,12 +842,13 @@ Public Class Form2
                 txt_vertical_break1.Focus()
                 Exit Sub
             End If
-' Bubble sort on Val, repeated until a pass makes no swap. Empty and non-numeric entries have Val
-' 0. Swaps happen only on a strict >, so entries that tie keep their input order.
+' Bubble sort on Val, repeated until a pass makes no swap. Empty entries sort after all others;
+' non-numeric entries have Val 0. Swaps happen only on a strict >, so entries that tie keep their
+' input order.
 TRY_AGAIN:
             try_again = False
             For i = 0 To 5
-                If Val(ud_vertical_break(i)) > Val(ud_vertical_break(i + 1)) Then
+                If ud_vertical_break(i + 1) <> Nothing AndAlso (ud_vertical_break(i) = Nothing OrElse Val(ud_vertical_break(i)) > Val(ud_vertical_break(i + 1))) Then
                     try_again = True
                     temp_break = ud_vertical_break(i)
                     ud_vertical_break(i) = ud_vertical_break(i + 1)
@@ -860,9 +864,8 @@ TRY_AGAIN:
                     Exit For
                 End If
             Next
-            ' Shifts left i times so the empty slots, which sorted to the front, end up at the
-            ' back. For example, "30", "", "10" sorts to five empties then "10", "30"; here i = 5,
-            ' and five shifts give "10", "30", then five empties.
+            ' Shifts left i times so any empty slots ahead of the first filled one end up at the
+            ' back. The sort already places empty slots last, so i is normally 0.
             Do While i <> 0
                 For j = i To 6
                     ud_vertical_break(j - 1) = ud_vertical_break(j)
@@ -912,7 +915,7 @@ TRY_AGAIN:
             try_again = False
             ' Compares pairs up to index 4, so the last pair is slots 4 and 5.
             For i = 0 To 4
-                If Val(ud_horizontal_break(i)) > Val(ud_horizontal_break(i + 1)) Then
+                If ud_horizontal_break(i + 1) <> Nothing AndAlso (ud_horizontal_break(i) = Nothing OrElse Val(ud_horizontal_break(i)) > Val(ud_horizontal_break(i + 1))) Then
                     try_again = True
                     temp_break = ud_horizontal_break(i)
                     ud_horizontal_break(i) = ud_horizontal_break(i + 1)
