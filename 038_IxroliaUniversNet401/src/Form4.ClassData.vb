@@ -257,16 +257,15 @@ Partial Public Class Form4
         If Mid(selfil_low_value, 1, 1) = vbNullChar Then
             txt_selfil_low_value.Text = "Low Value"
         Else
-            ' Text runs up to the first null; with no null in the 30 characters InStr gives 0,
-            ' Left gets -1 and raises an error, which Form1_Load catches.
-            txt_selfil_low_value.Text = Strings.Left(selfil_low_value, InStr(selfil_low_value, vbNullChar) - 1)
+            ' Text runs up to the first null, or takes all 30 characters when there is none.
+            txt_selfil_low_value.Text = Split(selfil_low_value, vbNullChar)(0)
         End If
         selfil_high_value = Mid(temp_selfil_line, 75, 30)
         ' A leading Chr(255) marks the highest possible key.
         If Mid(selfil_high_value, 1, 1) = CStr(Chr(255)) Then
             txt_selfil_high_value.Text = "High Value"
         Else
-            txt_selfil_high_value.Text = Strings.Left(selfil_high_value, InStr(selfil_high_value, vbNullChar) - 1)
+            txt_selfil_high_value.Text = Split(selfil_high_value, vbNullChar)(0)
         End If
         ' Two bytes, low byte first: 44 and 1 give 44 + 1 * 256 = 300. A high byte of 128 or more
         ' exceeds the Int16 range and CShort raises an overflow.
