@@ -188,11 +188,9 @@ Partial Public Class Form4
                     Exit Do
                 End If
 
-                ' Once the page counter passes FromPage the job is ended.
+                ' Once the page counter passes FromPage each entry goes on its own page.
                 If what_page_am_i_on > PrintDialog1.PrinterSettings.FromPage Then
-                    e.HasMorePages = False
-
-                    Exit Sub
+                    Exit Do
                 End If
 
                 'force a new page
@@ -215,6 +213,10 @@ Partial Public Class Form4
         Catch ex As Exception
 
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+
+        Finally
+
+            blackPen.Dispose()
 
         End Try
 
