@@ -72,7 +72,7 @@ Partial Public Class Form4
 
             '   New code for variable Y in aggrigate columns
             If CrdNum(K, 3) <> 0 Then
-                line = line & Space(17) & "AGGREGATE STATISTICS INCLUDED for Third Factor:     Card: " & Str(CtPos(K, 3)) & "     Item: " & Str(ItmNum(K, 3))
+                line = line & Space(17) & "AGGREGATE STATISTICS INCLUDED for Third Factor:     Card: " & Str(CrdNum(K, 3)) & "     Item: " & Str(ItmNum(K, 3))
                 line = line & Space(96 - Len(line)) & "Name:  " & ItmNam(K, 3)
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
                 Call what_page_to_print()
