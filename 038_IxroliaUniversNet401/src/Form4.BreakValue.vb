@@ -11,8 +11,9 @@ Partial Public Class Form4
             Next S
             StringBreak = RTrim(StringBreak)
             PadLength = 30 - Len(StringBreak)
-            ' Over 30 characters makes PadLength negative; StrDup then throws, leaving the label
+            ' Over 30 characters would make PadLength negative; such a label is left
             ' trimmed but unpadded.
+            If PadLength < 0 Then PadLength = 0
             StringBreak = StrDup(PadLength, Chr(32)) + StringBreak
 
         Catch ex As Exception
