@@ -50,6 +50,7 @@ Public Class Form1
     Private print_page_count_2 As Integer = 1
     Private brk_line_count As Integer
     Private return_value As String
+    Private print_preview As Boolean
 
 
     Public Sub New(ByVal uv As Routines, ByVal menu As MainMenu)
@@ -214,6 +215,7 @@ Public Class Form1
             FileClose(1)
         Catch ex As Exception
             MsgBox("Load_Table rtn failed: " & ex.ToString)
+            FileClose(1)
         End Try
     End Sub
 
@@ -232,7 +234,7 @@ Public Class Form1
                     ' Bytes 41 and 42 of an entry hold the packed creation date. date1 = (year -
                     ' 1900) * 2 + month \ 8 and date2 = (month mod 8) * 32 + day. For example,
                     ' 06/15/2012 packs to 224 and 207, and 12/31/2012 packs to 225 and 159.
-                    sales_ratio_date1 = AscW(Mid(sales_ratio_line(srl), 41, 1))
+                    sales_ratio_date1 = Asc(Mid(sales_ratio_line(srl), 41, 1))
                     sales_ratio_date2 = Asc(Mid(sales_ratio_line(srl), 42, 1))
                     sales_ratio_date_yr = 1900 + Int(sales_ratio_date1 / 2)
                     sales_ratio_date_mo = (sales_ratio_date1 Mod 2) * 8 + Int(sales_ratio_date2 / 32)
@@ -598,7 +600,9 @@ Public Class Form1
         Process_Print_Button()
     End Sub
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
+        print_preview = True
         Process_Print_Button()
+        print_preview = False
     End Sub
     Private Sub Process_Print_Button()
         Dim exp_ans As Microsoft.VisualBasic.MsgBoxResult
@@ -611,7 +615,7 @@ Public Class Form1
                     printFont = New Font("Courier New", 7)
                     ' srl carries across PrintPage calls and is advanced there page by page.
                     srl = 1
-                    PrintDocument1.Print()
+                    Start_Print(PrintDocument1)
                 End If
             Else
                 exp_ans = MsgBox("You have selected report number " & Mid(ListBox1.SelectedItem.ToString, 2, 3) & " to be printed", MsgBoxStyle.YesNo, "Print Selection")
@@ -622,12 +626,37 @@ Public Class Form1
                     ' Reset so the first page prints the item detail before the breaks.
                     doing_multi_pages_2 = False
                     print_page_count_2 = 1
-                    PrintDocument2.Print()
+                    Start_Print(PrintDocument2)
                 End If
             End If
         Catch ex As Exception
             MsgBox("Button_Print_Click rtn failed: " & ex.ToString)
         End Try
+    End Sub
+
+    Private Sub Start_Print(ByVal doc As PrintDocument)
+        If print_preview Then
+            Using dlg As New System.Windows.Forms.PrintPreviewDialog
+                dlg.Document = doc
+                dlg.ShowDialog(Me)
+            End Using
+        Else
+            doc.Print()
+        End If
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        srl = 1
+    End Sub
+
+    Private Sub PrintDocument2_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument2.BeginPrint
+        doing_multi_pages_2 = False
+        print_page_count_2 = 1
+    End Sub
+
+    Private Sub PrintDocument2_EndPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument2.EndPrint
+        ' The break file may still be open if printing stopped before its last page.
+        FileClose(1)
     End Sub
 
 
@@ -670,7 +699,7 @@ Public Class Form1
             End If
             While count < linesPerPage
                 If sales_ratio_line(srl) <> vbNullString Then
-                    sales_ratio_date1 = AscW(Mid(sales_ratio_line(srl), 41, 1))
+                    sales_ratio_date1 = Asc(Mid(sales_ratio_line(srl), 41, 1))
                     sales_ratio_date2 = Asc(Mid(sales_ratio_line(srl), 42, 1))
                     sales_ratio_date_yr = 1900 + Int(sales_ratio_date1 / 2)
                     sales_ratio_date_mo = (sales_ratio_date1 Mod 2) * 8 + Int(sales_ratio_date2 / 32)
