@@ -77,6 +77,7 @@ Partial Public Class SalesRatioRuntime
             Loop
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Load_Table failed: " & ex.ToString)
         End Try
 
@@ -177,6 +178,12 @@ Partial Public Class SalesRatioRuntime
 
             Me.Close()
         Catch ex As Exception
+            FileClose(13)
+            FileClose(12)
+            FileClose(16)
+            If System.IO.File.Exists(sales_ratio_temp_pathfile) Then System.IO.File.Delete(sales_ratio_temp_pathfile)
+            If System.IO.File.Exists(sales_ratio_temp_break_pathfile) Then System.IO.File.Delete(sales_ratio_temp_break_pathfile)
+            If System.IO.File.Exists(sales_ratio_chi_pathfile) Then System.IO.File.Delete(sales_ratio_chi_pathfile)
             MsgBox("Process_Start_Button rtn failed: " & ex.ToString)
         End Try
 
@@ -390,9 +397,9 @@ Partial Public Class SalesRatioRuntime
                     End If
 
                     ' The page breaks six lines short of the page height, which keeps the last
-                    ' lines clear. With 90 lines per page, the break comes once linesPrinted
-                    ' passes 84.
-                    If linesPrinted > (linesPerPage - 6) Then
+                    ' lines clear. It also breaks before line 80, where the footer is drawn, so
+                    ' with 90 lines per page the break comes once linesPrinted reaches 80.
+                    If linesPrinted > (linesPerPage - 6) OrElse linesPrinted >= 80 Then
 
 #Region "Increment Page"
                         '------------------
