@@ -12,7 +12,7 @@ Partial Public Class SalesRatioRuntime
                 line = line & RSet(Format(BASS, "$###,###,##0"), 12) & Space(2)
                 line = line & RSet(Format(BSP, "$###,###,##0"), 12) & Space(3)
                 If BSP = 0 Then
-                    line = line & Space(7)
+                    line = line & Space(8)
                 Else
                     line = line & RSet(Format(BASS / BSP * 100, "##0.00"), 6) & Space(2) 'ratio
                 End If
