@@ -216,7 +216,9 @@ NextLoop0:
 			Else
 				If SalesInStudy / 2 <= 0 Then
 					Median = 0
-					Exit Sub
+					CODM = 0
+					CODMEAN = 0
+					GoTo 16380
 				ElseIf SalesInStudy Mod 2 <> 0 Then
 					' The median index is shifted past the leading blank records. With 7 sales
 					' and SRT1 = 10, II = 4 reads record 4 + 10 - 7 = 7.
@@ -306,6 +308,7 @@ NextLoop0:
 
 			' The temporary file is deleted and reopened empty, so the next call starts with
 			' no records.
+16380:
 			FileClose(12)
 			File.Delete(sales_ratio_temp_break_pathfile)
 			FileOpen(12, sales_ratio_temp_break_pathfile, OpenMode.Binary)
