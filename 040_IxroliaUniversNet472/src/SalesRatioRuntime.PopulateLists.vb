@@ -288,6 +288,7 @@ Partial Public Class SalesRatioRuntime
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Load_Data_Table rtn failed: " & ex.ToString)
         End Try
 
@@ -454,7 +455,7 @@ Partial Public Class SalesRatioRuntime
         If Mid(selfil_low_value, 1, 1) = vbNullChar Then
             txt_selfil_low_value.Text = "Low Value"
         Else
-            txt_selfil_low_value.Text = VB.Left(selfil_low_value, InStr(selfil_low_value, vbNullChar) - 1)
+            txt_selfil_low_value.Text = VB.Left(selfil_low_value, InStr(selfil_low_value & vbNullChar, vbNullChar) - 1)
         End If
         selfil_high_value = Mid(temp_selfil_line, 75, 30)
         ' The high value counts as unset when its first byte is Chr(255), not NUL. Otherwise it is
@@ -462,7 +463,7 @@ Partial Public Class SalesRatioRuntime
         If Mid(selfil_high_value, 1, 1) = Chr(255) Then
             txt_selfil_high_value.Text = "High Value"
         Else
-            txt_selfil_high_value.Text = VB.Left(selfil_high_value, InStr(selfil_high_value, vbNullChar) - 1)
+            txt_selfil_high_value.Text = VB.Left(selfil_high_value, InStr(selfil_high_value & vbNullChar, vbNullChar) - 1)
         End If
 
         selfil_nr_of_finds = Asc(Mid(temp_selfil_line, 301, 1))
