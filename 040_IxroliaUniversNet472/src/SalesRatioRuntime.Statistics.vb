@@ -368,8 +368,8 @@ Partial Public Class SalesRatioRuntime
     ''' NumArray refers to the caller's array, so the sort below reorders it in place. Data sits in
     ''' elements 1 to UBound; element 0 is not part of the statistics.
     ''' </summary>
-    Public Sub Stats(ByVal NumArray() As Single, ByVal Mean As Single, ByVal Median As Single,
-    ByVal StanDev As Single, ByVal Min As Single, ByVal Max As Single)
+    Public Sub Stats(ByVal NumArray() As Single, ByRef Mean As Single, ByRef Median As Single,
+    ByRef StanDev As Single, ByRef Min As Single, ByRef Max As Single)
 
         Dim SumSquared As Single		' SumSquared as Single
         Dim ArrayCount As Integer		' ArrayCount as Integer
