@@ -187,6 +187,7 @@ Public Class Form1
             Process_Factor_Formats()
 
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Load_Table rtn failed: " & ex.ToString)
         End Try
 
@@ -247,6 +248,8 @@ Public Class Form1
             FileClose(2)
 
         Catch ex As Exception
+            FileClose(1)
+            FileClose(2)
             MsgBox("error in Process_Factor_Names rtn " & ex.ToString)
         End Try
 
@@ -645,15 +648,15 @@ Public Class Form1
             ' its selection.
             Dim xultext As String = Mid(ListBox1.SelectedItem.ToString, 2, 3)
 
-            tblIdx.addEntry(ultext, descr)
-            Populate_List_Box()
-            ListBox1.SelectedIndex = tblIdx.ptr(ultext)
-
             Dim fileId As String = "U811N" & xultext
             Dim pathfile As String = data_path & fileId
             ' File.Copy without overwrite raises if the target already exists. The Catch then
-            ' reports it, while the index entry added above stays.
+            ' reports it before any index entry is added.
             File.Copy(pathfile, data_path & "U811N" & ultext)
+
+            tblIdx.addEntry(ultext, descr)
+            Populate_List_Box()
+            ListBox1.SelectedIndex = tblIdx.ptr(ultext)
             showEditor()
 
         Catch ex As Exception
@@ -751,14 +754,16 @@ Public Class Form1
     Public Sub Process_Print_Button()
         Dim dr As System.Windows.Forms.DialogResult
         Dim box_response As MsgBoxResult
+        Dim openEditor As Form2 = Nothing
 
         Try
 
-            ' When an editor is already open, its instance is reused and reloaded below instead of
-            ' a new one being made.
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me, False)
+            ' When an editor is already open, it keeps its own data; printing works on a separate
+            ' instance and the reference to the open editor is restored afterwards.
+            If Not formNotOpen("Form2") Then
+                openEditor = editorForm
             End If
+            editorForm = New Form2(Me, False)
 
             ' No selection means the summary of all tables.
             If ListBox1.SelectedItem = Nothing Then
@@ -859,6 +864,10 @@ Public Class Form1
 
         Catch ex As Exception
             MsgBox("Process_Print_Button rtn failed: " & ex.ToString)
+        Finally
+            If openEditor IsNot Nothing Then
+                editorForm = openEditor
+            End If
         End Try
 
     End Sub
@@ -1050,6 +1059,18 @@ Public Class Form1
         End Try
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each job, including one started from the preview window, starts from the first row and page.
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+        If which_to_print = "s" Then
+            ul = 1
+        ElseIf which_to_print = "d" Then
+            editorForm.ud = 1
+        End If
+    End Sub
+
     Public Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
         Dim linesPerPage As Single
         Dim count As Integer
@@ -1230,7 +1251,10 @@ Public Class Form1
                             LSet(highRange, 10) & Space(2) & LSet(defRange, 10)
 
                         yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
-                        e.Graphics.DrawString(line, printFont, System.Drawing.Brushes.Black, leftMargin, yPos, New StringFormat)
+                        what_page_to_print()
+                        If do_i_print_this_page = True Then
+                            e.Graphics.DrawString(line, printFont, System.Drawing.Brushes.Black, leftMargin, yPos, New StringFormat)
+                        End If
                         '
                         count += 1
                     End If
@@ -1784,6 +1808,7 @@ Public Class Form1
             ' end validations on primary and chained selfil records.  
             ' initial utilization of sales ratio cards complete
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Validate_Using_Cards rtn failed: " & ex.ToString)
         End Try
 
