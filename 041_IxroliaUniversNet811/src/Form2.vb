@@ -392,6 +392,9 @@ Public Class Form2
         ' points back at the line just finished, so the next copy is made from it.
         Dim save_ud As Integer = ud
         Process_Done_Logic()
+        If flash_error = True Or print_line_lgth_error = True Then
+            Exit Sub
+        End If
         ud = save_ud
         ' ud - 1 turns the 1-based record number back into a list index.
         ListBox1.SelectedIndex = ud - 1
