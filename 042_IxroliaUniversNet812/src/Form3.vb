@@ -156,6 +156,7 @@ Public Class Form3
         Dim OpenFileDialog1 As New OpenFileDialog
 
         Try
+            OpenFileDialog1.CheckFileExists = False
             If txt_export_pathfile.Text = Nothing Then
                 OpenFileDialog1.InitialDirectory = form1.MyPath
             Else
@@ -535,6 +536,7 @@ Public Class Form3
 
         Catch excpt As Exception
             MsgBox("Export_Data rtn failed: " & excpt.ToString)
+            user_abort = True
         End Try
 
     End Sub
@@ -637,7 +639,7 @@ Public Class Form3
             form1.Populate_List_Box()
             Me.Close()
         Catch excpt As Exception
-            MsgBox("Button_Quit rtn failed: " & e.ToString)
+            MsgBox("Button_Quit rtn failed: " & excpt.ToString)
         End Try
 
     End Sub
@@ -734,7 +736,7 @@ Public Class Form3
             End If
 
         Catch excpt As Exception
-            MsgBox("Populate_Delimited_Area rtn failed: " & System.Math.E.ToString)
+            MsgBox("Populate_Delimited_Area rtn failed: " & excpt.ToString)
         End Try
     End Sub
 
@@ -755,14 +757,14 @@ Public Class Form3
         If Mid(selfil_low_value, 1, 1) = vbNullChar Then
             txt_selfil_low_value.Text = "Low Value"
         Else
-            txt_selfil_low_value.Text = Strings.Left(selfil_low_value, InStr(selfil_low_value, vbNullChar) - 1)
+            txt_selfil_low_value.Text = Strings.Left(selfil_low_value, InStr(selfil_low_value & vbNullChar, vbNullChar) - 1)
         End If
 
         selfil_high_value = Mid(temp_selfil_line, 75, 30)
         If Mid(selfil_high_value, 1, 1) = Chr(255) Then
             txt_selfil_high_value.Text = "High Value"
         Else
-            txt_selfil_high_value.Text = Strings.Left(selfil_high_value, InStr(selfil_high_value, vbNullChar) - 1)
+            txt_selfil_high_value.Text = Strings.Left(selfil_high_value, InStr(selfil_high_value & vbNullChar, vbNullChar) - 1)
         End If
 
         ' The number of finds is two bytes, low byte first. Example: bytes 16 and 2 give 16 +
