@@ -55,9 +55,11 @@ Partial Public Class Form11
             which_card = 1
             which_factor = 1
             Call Get_First()
-            ' A nonzero status from the first read is shown, but the pass still goes on.
+            ' A nonzero status from the first read is shown and ends the pass.
             If form1.rtn.BStat Then
                 MsgBox(form1.rtn.BStat)
+                uscc_error = 102
+                GoTo display_error
             End If
 
             sw.WriteLine("")
@@ -346,13 +348,13 @@ display_error:
                         " in operation" & Str(op_code)
                 Case 103
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX SUB CARD"
                 Case 104
                     print_msg = "Invalid value (" & LTrim(Str(MaxSubCard)) & ") for MAX SUB CARD"
                 Case 105
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for LCI"
                 Case 106
                     print_msg = "MAX SUB CARD item number not found in system initialization file"
@@ -378,23 +380,23 @@ display_error:
 
                 Case 122
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX LAND CARD"
                 Case 123
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX RES BLDG CARD"
                 Case 124
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX RES OBY CARD"
                 Case 125
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX COM BLDG CARD"
                 Case 126
                     print_msg = "Unexpected data type" & _
-                        Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & _
+                        Str(form1.nf_type(which_card - 1, which_factor - 1)) & _
                         " for MAX COM OBY CARD"
 
                 Case Else
@@ -405,12 +407,15 @@ display_error:
             print_msg = Microsoft.VisualBasic.Left(print_msg, 64)
             sw.WriteLine(print_msg)
 
+            Call form1.rtn.Btrieve_Close(0, 0)
             Call Process_Fatal_Msg()
+            SectionBusy = False
 
         Catch ex As Exception
             ' Clearing the flag here lets the pass be started again after an exception.
             MsgBox("Update_Sub_Card_Counts rtn failed: " & ex.ToString)
             SectionBusy = False
+            Call form1.rtn.Btrieve_Close(0, 0)
         End Try
 
     End Sub
