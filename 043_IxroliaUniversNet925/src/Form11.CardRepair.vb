@@ -269,7 +269,7 @@ CMC_Error:
                 Case 101
                     print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(i_card)
                 Case 102
-                    print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(CardNum)
+                    print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(which_card)
                     print_msg = print_msg & " (PPN =" & Str(Parcel) & ")"
                 Case 103
                     print_msg = "Unexpected data type" & Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & " for MAX SUB CARD"
@@ -299,6 +299,7 @@ CMC_Error:
             GoTo Fine
         Catch ex As Exception
             MsgBox("Create_Missing_Cards rtn failed: " & ex.ToString)
+            form1.rtn.Btrieve_Close(0, 0)
             SectionBusy = False
         End Try
     End Sub
@@ -481,7 +482,7 @@ CMC_Error:
 
                         print_msg = "No corresponding base card entry for PPN =" & Str(PPN_Delete(CardNum))
                         DG_PrintLine()
-                        Deleted(CardNum) = Deleted(CardNum) + 1
+                        Deleted(Math.Min(CardNum, 10)) = Deleted(Math.Min(CardNum, 10)) + 1
                         DeleteBRecord()
                     Loop
                     k = 85
@@ -490,7 +491,7 @@ CMC_Error:
                     Do While PPN_Delete(CardNum) = PPN_Delete(1) And SeriesCard(CardNum) = 0 And BFileEnd(CardNum) = 0
                         print_msg = "Series card number 0 not allowed"
                         DG_PrintLine()
-                        Deleted(CardNum) = Deleted(CardNum) + 1
+                        Deleted(Math.Min(CardNum, 10)) = Deleted(Math.Min(CardNum, 10)) + 1
                         DeleteBRecord()
                     Loop
 
@@ -514,7 +515,7 @@ CMC_Error:
 
                         print_msg = "Series card number higher than allowed"
                         DG_PrintLine()
-                        Deleted(CardNum) = Deleted(CardNum) + 1
+                        Deleted(Math.Min(CardNum, 10)) = Deleted(Math.Min(CardNum, 10)) + 1
                         DeleteBRecord()
                     Loop
                 Next CardNum
@@ -548,7 +549,7 @@ Delete_Ghost_Continued:   ' delete any possible ghosts after base files ends
                     Do While BFileEnd(CardNum) = 0
                         print_msg = "No corresponding base card entry for PPN =" & Str(PPN_Delete(CardNum))
                         DG_PrintLine()
-                        Deleted(CardNum) = Deleted(CardNum) + 1
+                        Deleted(Math.Min(CardNum, 10)) = Deleted(Math.Min(CardNum, 10)) + 1
                         DeleteBRecord()
                     Loop
                 Next CardNum
@@ -605,6 +606,7 @@ Dg_Error:
             GoTo Fine
         Catch ex As Exception
             MsgBox("Delete_Ghost_Records rtn failed: " & ex.ToString)
+            form1.rtn.Btrieve_Close(0, 0)
             Doing_Delete = False
             SectionBusy = False
         End Try
