@@ -261,7 +261,7 @@ Partial Public Class Form11
 						log_line = VB.RSet(VB.Format(CardxPPN, "#######0"), 8) & VB.Space(3) & VB.RSet(VB.Format(CardNum, "#0"), 2)
 						log_line = log_line & VB.Space(3)
 						If ChgPPN2 Then
-							log_line = log_line & VB.RSet(VB.Format(OldPPN2, "#######0"), 8) & VB.Space(2) & VB.RSet(VB.Format(NewPPN2, "#####0"), 6)
+							log_line = log_line & VB.RSet(VB.Format(OldPPN2, "#######0"), 8) & VB.Space(2) & VB.RSet(VB.Format(NewPPN2, "#######0"), 8)
 						End If
 						log_line = log_line & VB.Space(5)
 						If ChgSerCrd Then
@@ -325,11 +325,11 @@ Err100:
 				Case 102
 					print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(CardNum)
 				Case 103
-					print_msg = "Unexpected data type" & Str(Asc(form1.nf_type(which_card - 1, which_factor - 1))) & " for PPN_2 for card" & Str(a)
+					print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for PPN_2 for card" & Str(a)
 				Case 105
-					print_msg = "Unexpected data type" & Str(Asc(form1.nf_type(which_card - 1, which_factor - 1))) & " for SERIES_CARD for card" & Str(a)
+					print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for SERIES_CARD for card" & Str(a)
 				Case 108
-					print_msg = "Unexpected data type" & Str(Asc(form1.nf_type(which_card - 1, which_factor - 1))) & " for SEQUENCE_NUMBER for card 2"
+					print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for SEQUENCE_NUMBER for card 2"
 				Case Else
 					print_msg = "unknown error"
 			End Select
@@ -343,6 +343,7 @@ Err100:
 		Catch ex As Exception
 			MsgBox("ODBC_Keys rtn failed: " & ex.ToString())
 			SectionBusy = False
+			form1.rtn.Btrieve_Close(0, 0)
 		End Try
 		
 	End Sub
