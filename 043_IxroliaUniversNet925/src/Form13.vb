@@ -441,7 +441,8 @@ fatal_bottom_error:
             End Select
             print_msg = print_msg & " (PPN =" & Str(Parcel) & ")"
             sw.WriteLine(Space(CInt(indent)) + print_msg)
-' Every error path ends here: the message is written cut to 64 characters, then the run finishes
+            GoTo finish_bottom
+' Every other error path ends here: the message is written cut to 64 characters, then the run finishes
 ' with the display update and the summary.
 print_bottom_error:
             print_msg = Microsoft.VisualBasic.Left(print_msg, 64)
