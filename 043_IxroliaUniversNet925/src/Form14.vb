@@ -255,6 +255,8 @@ Public Class Form12
             fm = New LoginForm1()
             If fm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 MunisPassword = fm.PasswordTextBox.Text
+            Else
+                go_to_exit = True
             End If
         End If
 
