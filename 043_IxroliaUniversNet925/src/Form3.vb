@@ -292,6 +292,13 @@ Private Function GetFileVersion(ByVal progpath As String) As String
 
   End Sub
 
+  Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+    ud = 1
+    print_page_count = 1
+    what_page_am_i_on = 1
+    do_i_print_this_page = True
+  End Sub
+
 #Region "print detail version of univers report"
 
   ''' <summary>
@@ -346,7 +353,8 @@ Private Function GetFileVersion(ByVal progpath As String) As String
 
         ' Three lines are kept clear at the foot of the page. Example: a margin height of 900 and
         ' a line height of 11 give about 81.8 lines, so rows stop once count reaches 79.
-        Do While count < lines_per_page - 3
+        If ud > Me.univers_data_max_tables Then line = Nothing
+        Do While count < lines_per_page - 3 AndAlso ud <= Me.univers_data_max_tables
 
           ' Empty rows use no print line, but ud still advances past them.
           If univers_data(ud - 1) <> Nothing Then
@@ -366,7 +374,10 @@ Private Function GetFileVersion(ByVal progpath As String) As String
 
             yPos = topMargin + (count * Me.printFont.GetHeight(e.Graphics))
 
-            e.Graphics.DrawString(line, printFont, Brushes.Black, leftMargin, yPos, New StringFormat())
+            what_page_to_print()
+            If do_i_print_this_page = True Then
+              e.Graphics.DrawString(line, printFont, Brushes.Black, leftMargin, yPos, New StringFormat())
+            End If
 
             count += 1
 
@@ -389,7 +400,7 @@ Private Function GetFileVersion(ByVal progpath As String) As String
         End If
 
         ' print Bottom line here value has not chaged so we should still have correct number
-        count = 80
+        count = Math.Max(80, count)
         yPos = topMargin + (count * Me.printFont.GetHeight(e.Graphics))
 
         what_page_to_print()
@@ -414,6 +425,10 @@ Private Function GetFileVersion(ByVal progpath As String) As String
         If PrintDialog1.PrinterSettings.FromPage <> 0 Then
           If PrintDialog1.PrinterSettings.ToPage < print_page_count Then
             e.HasMorePages = False
+            Exit Do
+          End If
+
+          If e.HasMorePages = False Then
             Exit Do
           End If
 
