@@ -96,6 +96,7 @@ Public Class Form7
             ListBox1.EndUpdate()
 
         Catch ex As Exception
+            ListBox1.EndUpdate()
             MsgBox("Populate_List_Box rtn failed: " & ex.ToString)
         End Try
     End Sub
