@@ -96,6 +96,10 @@ Public Class RecapList
             MsgBox("Recap File Loaded", MsgBoxStyle.Information, "Recap Selection")
         Catch ex As Exception
             MsgBox("ListBox1_Click rtn failed: " & ex.ToString())
+        Finally
+            If sr IsNot Nothing Then
+                sr.Close()
+            End If
         End Try
     End Sub
 
