@@ -152,7 +152,7 @@ Module ValidKey
         End Try
     End Sub
     Public Sub ReadBRecord(ByVal CardNum As Integer, ByVal BRecLen As Integer, ByVal ParcelKeyNum As Integer, ByVal ParcelKeyValue As String, _
-                           ByRef RecBuf As String, ByVal BOper As Integer, ByRef BStat As Integer)
+                           ByRef RecBuf As String, ByRef BOper As Integer, ByRef BStat As Integer)
         ' Str(100 + CardNum) gives " 101" for card 1, and Right keeps "01". This holds for cards 0
         ' to 99. Btrieve expects a null-terminated name.
         Dim BFileName As String = uv.z_data_path & "U020NB" & Right(Str(100 + CardNum), 2) & ".MKD" & vbNullChar
@@ -172,7 +172,10 @@ Module ValidKey
         ' Btrieve key numbers start at zero, while ParcelKeyNum starts at 1.
         BKeyNbr = ParcelKeyNum - 1
         BStat = VstBKey.BtrvCall(BOper, tmpRecBuf, BRecLen, BKey, BKeyNbr)
-        If BStat Then Exit Sub
+        If BStat Then
+            Dim CloseStat As Integer = VstBKey.Close
+            Exit Sub
+        End If
         RecBuf = tmpRecBuf
         BStat = VstBKey.Close
         If BStat Then Exit Sub
