@@ -336,9 +336,8 @@ Module Update
                         FileGet(3, NDX1Buf, 64 + PPNItem, True) 'Get the pointer to the U020NF record
                         ErrCode = Convert_String_To_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, ErrCode, True) 'Get the U020NF record
-                        ' The PPN item must have type 0. Any other type raises runtime error 110,
-                        ' which the handler reports through its generic branch.
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Error 110
+                        ' The PPN item must have type 0.
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Err.Raise(vbObjectError + 1110)
                         FactorPosition = Convert_String_To_Integer(Mid(NDX2Buf, 5, 2))
                         'Extract the ppn data from the base record
                         PPN = Mid$(RecBuf, FactorPosition, 3)
@@ -374,9 +373,8 @@ Module Update
                         FileGet(3, NDX1Buf, 64 + LCIItem, True) 'Get the pointer to the U020NF record
                         ErrCode = Convert_String_To_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, ErrCode, True) 'Get the U020NF record
-                        ' The LCI item must have type 1. Any other type raises runtime error 105,
-                        ' which is reported through the generic branch.
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Error 105
+                        ' The LCI item must have type 1.
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1105)
                         FactorPosition = Convert_String_To_Integer(Mid(NDX2Buf, 5, 2))
                         LCI = UCase(Mid(RecBuf, FactorPosition, 1))  'Get the conversation indicator. Force uppercase
 
