@@ -65,6 +65,8 @@ Public Class GARTests
     <Fact>
     Public Sub AreasAreSummedByCodeAndWrittenToCards3And6()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        ' Without CALC_A0_CODES in SYSTEM.INI the run goes on as with NO.
+        IO.File.WriteAllLines(uv.system_ini_path, IO.File.ReadAllLines(uv.system_ini_path).Where(Function(l) Not l.StartsWith("CALC_A0_CODES")))
         Dim status As String = Run(uv, True, False)
         Assert.Matches("Residential +6 +6 +6", status)
         Assert.Matches("Commercial +4 +4 +4", status)
@@ -72,6 +74,21 @@ Public Class GARTests
         ' Code 10 main area 1120 into bucket 2, garage 192 into bucket 22; TLA 1120 + 25 % (STORY_PCT 1, item 7 = 3) of 1120.
         Assert.Equal("1120 192 1400 1120 1400  1120", res(0))
         Assert.Equal("MAIN FLOOR        4800  |600", res.Last())
+    End Sub
+
+    <Fact>
+    Public Sub A0CodesGiveAOneStoryHouseOfStyle7NoUpperFloor()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        IO.File.WriteAllText(uv.system_ini_path, IO.File.ReadAllText(uv.system_ini_path).Replace("CALC_A0_CODES=NO", "CALC_A0_CODES=YES"))
+        Dim first As Boolean = True
+        Cards(uv, Function(s)
+                      If first Then s.putByteField(7, 3, 5) : s.DB(3).BtrvCall(3, s.DBuf(3), s.rec_lengths(2), Left(s.DBuf(3), 6), 0)
+                      first = False
+                      Return Nothing
+                  End Function)
+        Run(uv, True, False)
+        ' PPN 1, 1 story: codes "20" (mid1) and no fourth code, so bucket 5 (field 108) stays empty.
+        Assert.Equal("1120 0", CStr(Cards(uv, Function(s) s.getIntField(3, 107) & " " & s.getIntField(3, 108))(0)))
     End Sub
 
     <Fact>
