@@ -401,7 +401,7 @@ Public Class Security
 		If PasswordMerge Then 'Set passwords in current (old) file to use in new version
 			mergePsWd = GetCurrentPwsds() 'passwords currently in the file
 			Dim mergestring As String = StrDup(Len(Initial) \ 2, Chr(255))
-			For J As Integer = 1 To Len(mergestring) - 1
+			For J As Integer = 1 To Len(mergestring)
 				Dim K As Integer = 1
 				Do
 					K = InStr(K, OldInitial, Mid(Initial, J * 2 - 1, 2))
@@ -410,10 +410,10 @@ Public Class Security
 				Loop
 				K = (K \ 2) + 1
 				If Mid(PsWd, 6 * J - 5, 6) = Mid(OldPsWd, K * 6 - 5, 6) Then
-					Mid(mergestring, K, 1) = Chr(0) 'flag that the password is unchanged here
+					Mid(mergestring, J, 1) = Chr(0) 'flag that the password is unchanged here
 				End If
 			Next J
-			For J As Integer = 1 To Len(mergestring) - 1
+			For J As Integer = 1 To Len(mergestring)
 				If Mid(mergestring, J, 1) <> Chr(255) Then
 					Dim K As Integer = 1
 					Do
