@@ -81,6 +81,20 @@ Public Class Net015Tests
     End Sub
 
     <Fact>
+    Public Sub SaveKeepsThePasswordAUserChangedMeanwhile()
+        Dim uv As Routines = StartStation()
+        Dim sec As New Security(uv)
+        sec.Initialize("ADM", "SECRET")
+        Assert.True(sec.addUser("BOB", "PASS", Chr(238)))
+        sec.PutSecur(True)
+        Dim admin As New Security(uv)
+        Dim desktop As New Security(New Routines With {.z_data_path = uv.z_data_path, .lsn = 2})
+        Assert.True(desktop.changePassword("BOB", "MINE"))
+        admin.PutSecur(True)
+        Assert.True(New Security(uv).PasswordCheck("BOB", "MINE"))
+    End Sub
+
+    <Fact>
     Public Sub ModuleAccessLevelsSaved()
         Dim uv As Routines = StartStation()
         Dim sec As New Security(uv)
