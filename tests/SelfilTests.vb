@@ -106,6 +106,16 @@ Public Class SelfilTests
     End Sub
 
     <Fact>
+    Public Sub ValueListPassesOnAnyValueOrWithTheAndFlagOnEveryValue()
+        Dim uv As Routines = MakeData()
+        Put(uv.z_data_path & "U095NX70.USR", Pad(vbNullChar & S2(2), 309) &
+            Entry("001", "Land up to 100 or 500", Chr(1) & Chr(2), Line(2, 3, 6, "100,500")) &
+            Entry("002", "Land over 500 and 300", Chr(1) & Chr(2), Pad(Chr(2) & Chr(3) & Chr(3) & Chr(8) & "500,300", 33)))
+        Assert.Equal(New Integer() {1, 2, 3, 4, 5}, Run(New Selfil(uv, Parms(uv, "001"))))
+        Assert.Equal(New Integer() {6, 7, 8, 9, 10}, Run(New Selfil(uv, Parms(uv, "002"))))
+    End Sub
+
+    <Fact>
     Public Sub SampleRateTakesEveryNthMatchingParcel()
         Dim uv As Routines = MakeData()
         Dim p As Selfil.SelfilParms = Parms(uv, "003")
