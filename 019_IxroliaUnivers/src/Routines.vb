@@ -1073,11 +1073,12 @@ Public Class Routines
                 b_initialized = True
             End If
             ' This opens all nine tables whether or not card_type lists them. The first failure
-            ' stops the loop and leaves b_opened False.
+            ' closes the tables opened before it, stops the loop and leaves b_opened False.
             For i As Integer = 1 To 9
                 b_univers_db(i) = New Btrv(b_univers_file(i))
                 BStat = b_univers_db(i).Bstat
                 If BStat <> 0 Then
+                    For j As Integer = 1 To i - 1 : b_univers_db(j).Close() : Next j
                     MsgBox("Failed Btrieve Open of " & b_univers_table(i))
                     Exit Sub
                 End If
@@ -1302,6 +1303,9 @@ Public Class Routines
                         b_univers_db(card_index) = New Btrv(b_univers_file(card_index))
                         BStat = b_univers_db(card_index).Bstat
                         If BStat <> 0 Then
+                            For j As Integer = 0 To i - 1
+                                If card_type(j) <> 0 Then b_univers_db(card_type(j)).Close()
+                            Next j
                             MsgBox("Failed Btrieve Open of " & b_univers_table(card_type(i)))
                             Abort = -1
                             Exit Sub
@@ -1409,6 +1413,9 @@ Public Class Routines
                         b_univers_db(card_index) = New Btrv(b_univers_file(card_index))
                         BStat = b_univers_db(card_index).Bstat
                         If BStat <> 0 Then
+                            For j As Integer = 0 To i - 1
+                                If card_type(j) <> 0 Then b_univers_db(card_type(j)).Close()
+                            Next j
                             MsgBox("Failed Btrieve Open of " & b_univers_table(card_type(i)))
                             Abort = -1
                             Exit Sub
@@ -1499,6 +1506,9 @@ Public Class Routines
                         b_univers_db(card_index) = New Btrv(b_univers_file(card_index))
                         BStat = b_univers_db(card_index).Bstat
                         If BStat <> 0 Then
+                            For j As Integer = 0 To i - 1
+                                If card_type(j) <> 0 Then b_univers_db(card_type(j)).Close()
+                            Next j
                             MsgBox("Failed Btrieve Open of " & b_univers_table(card_type(i)))
                             Abort = -1
                             Exit Sub
@@ -1587,6 +1597,9 @@ Public Class Routines
                         b_univers_db(card_index) = New Btrv(b_univers_file(card_index))
                         BStat = b_univers_db(card_index).Bstat
                         If BStat <> 0 Then
+                            For j As Integer = 0 To i - 1
+                                If card_type(j) <> 0 Then b_univers_db(card_type(j)).Close()
+                            Next j
                             MsgBox("Failed Btrieve Open of " & b_univers_table(card_type(i)))
                             Abort = -1
                             Exit Sub
