@@ -394,7 +394,7 @@ Public Class PrintFile
         parse_fontname_name = Nothing
         Dim x As Integer = 1
         Try
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 'one time only to get cmd = "FONTNAME ="
                 parse_fontname_cmd &= Mid(command_line, x, 1)
                 x = x + 1
@@ -419,7 +419,7 @@ Public Class PrintFile
         parse_fontsize_point = Nothing
         Dim x As Integer = 1
         Try
-            Do Until Mid(command_line, x, 1) = ","
+            Do Until x > Len(command_line) OrElse Mid(command_line, x, 1) = ","
                 'one time only to get cmd = "FONTSIZE="
                 parse_fontsize_cmd &= Mid(command_line, x, 1)
                 x = x + 1
