@@ -115,7 +115,7 @@ Partial Public Class Form2c
                 cbo_srch_line5.SelectedItem = Nothing
 
             Else
-                Exit Sub
+                If Asc(Mid(temp_selfil_line, 169, 1)) = 0 Then Exit Sub
             End If
         Else                                            'Not 0 or blank
             ' A nonzero type opens the next criteria line for input.
@@ -271,7 +271,7 @@ Partial Public Class Form2c
                 cbo_srch_line5.SelectedItem = Nothing
 
             Else
-                Exit Sub
+                If Asc(Mid(temp_selfil_line, 202, 1)) = 0 Then Exit Sub
             End If
         Else                                            'Not 0 or blank
             cbo_srch_card_type4.Visible = True
