@@ -551,7 +551,7 @@ LastLine:
             If Mid(selfil_low_value, 1, 1) = Chr(0) Then
                 disp_selfil_low_value = "Low Value"
             Else
-                disp_selfil_low_value = Strings.Left(selfil_low_value, InStr(selfil_low_value, Chr(0)) - 1)
+                disp_selfil_low_value = Strings.Left(selfil_low_value, InStr(selfil_low_value & Chr(0), Chr(0)) - 1)
             End If
 
             line = "Start search with   : " & disp_selfil_low_value
@@ -565,7 +565,7 @@ LastLine:
             If Mid(selfil_high_value, 1, 1) = Chr(255) Then
                 disp_selfil_high_value = "High Value"
             Else
-                disp_selfil_high_value = Strings.Left(selfil_high_value, InStr(selfil_high_value, Chr(0)) - 1)
+                disp_selfil_high_value = Strings.Left(selfil_high_value, InStr(selfil_high_value & Chr(0), Chr(0)) - 1)
             End If
 
             line = "End   search with   : " & disp_selfil_high_value
