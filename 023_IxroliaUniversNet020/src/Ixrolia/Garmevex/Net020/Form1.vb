@@ -140,6 +140,8 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Any failure is shown to the user and not rethrown, so this page ends here.
             MsgBox("Print_Formats rtn failed: " & ex.ToString)
+        Finally
+            If myPen IsNot Nothing Then myPen.Dispose()
         End Try
     End Sub
     Sub what_page_to_print()
