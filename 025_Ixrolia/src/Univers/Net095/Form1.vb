@@ -365,6 +365,7 @@ Public Class Form1
                 If response = MsgBoxResult.Yes Then
                     ' Both PrintPage handlers draw with printFont, so it must be set before Print
                     ' is called. Courier New keeps the columns aligned.
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New Font("Courier New", 7)
                     ' sl is a form field that carries the next table number from one PrintPage
                     ' call to the next, so it must be reset to 1 before each print.
@@ -375,6 +376,7 @@ Public Class Form1
             End If
             response = MsgBox("You have selected Selfil number " & Mid(ListBox1.SelectedItem.ToString, 2, 3) & " to be printed?", msgbxstyle, "Print Selection")
             If response = MsgBoxResult.Yes Then
+                If printFont IsNot Nothing Then printFont.Dispose()
                 printFont = New Font("Courier New", 7)
                 sl = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
                 PrintDocument2.Print()
@@ -471,6 +473,8 @@ LastLine:
             End If
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            printPen.Dispose()
         End Try
     End Sub
 
@@ -760,6 +764,8 @@ LastLine:
 
         Catch ex As Exception
             MsgBox("PrintDocument2_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            printPen.Dispose()
         End Try
     End Sub
 
