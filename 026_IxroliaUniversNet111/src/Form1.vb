@@ -609,6 +609,7 @@ Public Class Form1
             If ListBox1.SelectedItem = Nothing Then            'printing all Data
                 msg_box_ret_code = MsgBox("You have selected to print all Table Listings", MsgBoxStyle.YesNo, "Print Selection")
                 If msg_box_ret_code = MsgBoxResult.Yes Then
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New Font("Courier New", 7)
                     ' Summary printing walks the index from its first entry, position 0; ul then advances across
                     ' PrintPage calls.
@@ -620,6 +621,7 @@ Public Class Form1
             Else                                        'printing selected table
                 msg_box_ret_code = MsgBox("You have selected entry nr " & Mid(ListBox1.SelectedItem.ToString, 2, 3) & " to be printed", MsgBoxStyle.YesNo, "Print Selection")
                 If msg_box_ret_code = MsgBoxResult.Yes Then
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New Font("Courier New", 7)
                     ul = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
                     return_ul = ListBox1.SelectedIndex
@@ -653,6 +655,7 @@ Public Class Form1
             Else
                 PrintDocument1.DefaultPageSettings.Landscape = False
             End If
+            If printFont IsNot Nothing Then printFont.Dispose()
             printFont = New Font("Courier New", 7)
             If doing_preview Then
                 PrintPreviewDialog1.Document = PrintDocument1
@@ -822,6 +825,8 @@ Public Class Form1
         Catch ex As Exception
             msg = "Print_Detail rtn failed: " & ex.ToString
             MsgBox(msg)
+        Finally
+            blackPen.Dispose()
         End Try
     End Sub
 
@@ -933,6 +938,8 @@ Public Class Form1
         Catch ex As Exception
             msg = "Print_Summary rtn failed: " & ex.ToString
             MsgBox(msg)
+        Finally
+            blackPen.Dispose()
         End Try
     End Sub
 
