@@ -547,6 +547,7 @@ Public Class Form1
                 If MsgBox("You have selected to print all Table Listings", _
                           MsgBoxStyle.YesNo, "Print Selection") = MsgBoxResult.Yes Then
 
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New System.Drawing.Font("Courier New", 7)
                     ' The listing starts at the first entry of indexList, and
                     ' PrintDocument1_PrintPage advances ul across pages.
@@ -560,6 +561,7 @@ Public Class Form1
                 If MsgBox("You have selected Quick Print number " & Mid(ListBox1.SelectedItem.ToString, 2, 3) & " to be printed", _
                         MsgBoxStyle.YesNo, "Print Selection") = MsgBoxResult.Yes Then
 
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New System.Drawing.Font("Courier New", 7)
                     Me.ul = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
 
@@ -665,6 +667,8 @@ Public Class Form1
             End If
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            penGrey.Dispose()
         End Try
 
     End Sub
@@ -826,6 +830,8 @@ Handles PrintDocument2.PrintPage
             'Close files, otherwise may effect next program
             If base_file_open Then FileClose(1)
             If table_file_open Then FileClose(1)
+        Finally
+            penGrey.Dispose()
         End Try
 
     End Sub
