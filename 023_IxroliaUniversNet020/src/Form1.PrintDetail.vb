@@ -179,7 +179,7 @@ Partial Public Class Form1
                     e.HasMorePages = False
                 End If
 next_card:
-                detail_line_nbr = 80
+                detail_line_nbr = CInt(Int(total_pages))
                 detail_Y = tp_line_y + (detail_line_nbr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
