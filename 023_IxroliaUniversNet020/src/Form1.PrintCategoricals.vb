@@ -123,7 +123,7 @@ Sort_out_page_number:
 
                 '----------------------  this points to the bottom of the page
                 '   add the page number.
-                LineCount = 80
+                LineCount = CInt(Int(LinesPerPage))
 
                 yPos = topMargin + (LineCount * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
