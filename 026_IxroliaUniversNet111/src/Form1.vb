@@ -898,7 +898,7 @@ Public Class Form1
                 Else
                     e.HasMorePages = False
                 End If
-                count = 80                     '=bottom of page
+                count = CInt(Int(ft))          '=bottom of page
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
                 what_page_to_print()                   'are we printing it?
