@@ -209,6 +209,21 @@ Public Class Net020Tests
     End Sub
 
     <Fact>
+    Public Sub FactorEditorInsertsAndDeletesAgainAfterTheDataLossWarning()
+        Using f As Form1 = Open(TestData.Workstation(TestData.Sample()))
+            Dim ed As Form2 = Editor(f, 7) ' NOTE: 5 items
+            ed.ListBox1.SelectedIndex = 3
+            Using New Answerer("Yes")
+                ed.Button_Insert.PerformClick()
+            End Using
+            ed.Button_Insert.PerformClick()
+            Assert.Equal(7, ed.ListBox1.Items.Count)
+            ed.Button_Delete.PerformClick()
+            Assert.Equal(6, ed.ListBox1.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FormatEditorSavesAStyleToTheDictionaryAndTheCatFolder()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using f As Form1 = Open(uv)
