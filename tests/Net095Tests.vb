@@ -185,6 +185,15 @@ Public Class Net095Tests
             Type(ed.txt_selfil_high_value, "0102", ed.txt_selfil_low_value)
             ed.Button_OK.PerformClick()
             Assert.Equal("key 2 finds 25 0101-0102: 1,7", Run(uv, "001"))
+
+            ' A start value of the full 30 characters, left a second time, stays whole.
+            list.ListBox1.SelectedIndex = 0
+            list.ButtonModify.PerformClick()
+            ed = Editor(list)
+            Type(ed.txt_selfil_low_value, StrDup(30, "0"), ed.txt_selfil_high_value)
+            Type(ed.txt_selfil_low_value, StrDup(30, "0"), ed.txt_selfil_high_value)
+            ed.Button_OK.PerformClick()
+            Assert.StartsWith("key 2 finds 25 " & StrDup(30, "0") & "-0102:", Run(uv, "001"))
         End Using
     End Sub
 
