@@ -187,6 +187,7 @@ Public Class Form3
 
     Private Sub Button_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Save.Click
         editor.Unload_Table()
+        If editor.table_save_failed Then Exit Sub
         form1.univers_index_max_calc_rcds = editor.univers_calc_data_max_tables
         something_changed = False
         MsgBox("Report Generator Calculations Saved")
