@@ -523,6 +523,7 @@ Partial Public Class Form1
             tblIdx.unlockEntry(idx)
             entryLocked = False
             Me.Populate_List_Box()
+            If editorForm.table_save_failed Then Exit Sub
             MsgBox("Import completed successfully.", MsgBoxStyle.Information, "Import Completed")
         Catch ex As Exception
             FileClose(1)
