@@ -250,6 +250,7 @@ Public Class FormN
             ud = form2.ud
 
             chk_for_unchecked_srch_fields()
+            If form2.flash_error = True Then Exit Sub
 
             temp_buffer = "Add " & RSet(ud_data_addition_line, 2) & " - Name from V-Tbl " & _
                 Format(ud_data_value_table1, "000") & " " & _
