@@ -328,6 +328,7 @@ Public Class FormD
             If rb_change_type_yes.Checked Then
                 frm = New FormType(parent_form)
                 frm.ShowDialog()
+                frm.Dispose()
                 ' If the type is still "D", the dialog stays open and Yes is cleared so it can
                 ' fire again. Any other type closes this dialog.
                 If parent_form.which_type = "D" Then
