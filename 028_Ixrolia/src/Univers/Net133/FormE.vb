@@ -84,6 +84,7 @@ Public Class FormE
             If Me.rb_change_type_yes.Checked = True Then
                 temp_insert = New FormType(form2)
                 temp_insert.ShowDialog()
+                temp_insert.Dispose()
 
                 If form2.which_type = "E" Then
                     ' Unchecking re-enters this handler, which skips because Checked is now False,
