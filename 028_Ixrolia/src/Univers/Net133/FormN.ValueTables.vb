@@ -357,6 +357,7 @@ Public Class FormN
             If rb_change_type_yes.Checked = True Then
                 Dim form As New FormType(form2)
                 form.ShowDialog()
+                form.Dispose()
                 If form2.which_type = "N" Then
                     rb_change_type_yes.Checked = False
                     Exit Sub
