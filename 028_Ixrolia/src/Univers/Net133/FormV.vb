@@ -420,6 +420,7 @@ exit_working_more:
             If rb_change_type_yes.Checked = True Then
                 Dim m As New FormType(form2)
                 m.ShowDialog()
+                m.Dispose()
                 ' If FormType leaves which_type "V", the dialog stays open. Any other choice
                 ' closes it.
                 If form2.which_type = "V" Then rb_change_type_yes.Checked = False Else Me.Close()
