@@ -124,6 +124,7 @@ Public Class FormZ
                 Dim dlg_type As New FormType(frm2)
 
                 dlg_type.ShowDialog()
+                dlg_type.Dispose()
 
                 If frm2.which_type = "Z" Then 'Disc user selected but it did not go thru so reset the CheckBox
 
