@@ -74,6 +74,7 @@ Public Class FormS
             End If
             Dim f As New FormType(caller_form)
             f.ShowDialog()
+            f.Dispose()
             ' Only type "S" (no new type) keeps this dialog open.
             If caller_form.which_type = "S" Then
                 rb_change_type_yes.Checked = False
