@@ -330,6 +330,7 @@ Public Class FormF
             If rb_change_type_yes.Checked = True Then
                 Dim formt = New FormType(form2)
                 Call formt.ShowDialog()
+                formt.Dispose()
 
                 ' When FormType leaves which_type as "F", this dialog stays open. Any other value
                 ' closes it.
