@@ -85,7 +85,7 @@ Public Class FormF
 
                 Call Populate_cbo_srch_item_nr(1)
 
-                If cbo_srch_item_nr1.Items.Count <> 0 Then
+                If cbo_srch_item_nr1.Items.Count > 1 Then
                     ' This fires cbo_srch_item_nr1_SelectedValueChanged, which already records
                     ' item 2 and its name. The next lines set the same values again.
                     cbo_srch_item_nr1.SelectedIndex = 1 'set to second item in list
