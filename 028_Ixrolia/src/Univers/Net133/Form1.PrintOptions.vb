@@ -249,6 +249,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             If do_i_print_this_page = True Then
                 e.Graphics.DrawLine(V_line, last_v_line, cum_page_height, last_v_line + 775, cum_page_height)
             End If
+            V_line.Dispose()
             page_count = page_count + 1
 
 
