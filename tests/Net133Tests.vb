@@ -405,6 +405,18 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickWithNoReportSelectedRunsNothing()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "001", "Parcel sheet")
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = -1
+            GetType(ListBox).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list.ListBox1, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+            Assert.Empty(list.OwnedForms.OfType(Of Ixrolia.Univers.Net134.ReportRuntime))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OptionsSavedAsTheFormShowsThemRun()
         Dim uv As Routines = NoPreview()
         Using list As Form1 = OpenList(uv)
