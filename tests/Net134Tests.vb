@@ -163,6 +163,19 @@ Public Class Net134Tests
     End Sub
 
     <Fact>
+    Public Sub NegativeCalculationRoundsToItsDecimals()
+        Dim lines() As String = {ReportLine(1, 1, 1, "T", "T-Calc 001")}
+        Dim calcs() As String = {CalcLine(1, "LOSS", "###.##", 67, 0, 3, 67, 0, -1.006, 1, 0)}
+        Mid(calcs(0), 47, 2) = Routines.Convert_Integer_to_String(-2)   ' two decimals, as Form3 writes it
+        Dim text As String = TestData.PdfText(TestData.Printout(Sub()
+                                                   Using run As ReportRuntime = OpenRuntime(lines, calcs, "PRC_PREVIEW=NO" & vbCrLf)
+                                                       run.Button_Start.PerformClick()
+                                                   End Using
+                                               End Sub))
+        Assert.Equal("-1.01", text.Split(Chr(12))(0).Trim)
+    End Sub
+
+    <Fact>
     Public Sub EjectContinuesTheSameRecordOnANewPage()
         Dim lines() As String = {ReportLine(1, 1, 1, "D", "C-Type 01 Item 002 "), ReportLine(2, 2, 1, "E", ""), ReportLine(3, 1, 1, "D", "C-Type 01 Item 003 ")}
         Using run As ReportRuntime = OpenRuntime(lines, {}, "PRC_PREVIEW=NO" & vbCrLf)
