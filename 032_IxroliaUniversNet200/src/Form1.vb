@@ -269,6 +269,8 @@ Partial Public Class Form1
         ' end.
         If Mid$(selfil_high_value, 1, 1) = Chr(255) Then
             txt_selfil_high_value.Text = "High Value"
+        ElseIf InStr(selfil_high_value, Chr(0)) = 0 Then
+            txt_selfil_high_value.Text = selfil_high_value
         Else
             txt_selfil_high_value.Text = Microsoft.VisualBasic.Left(selfil_high_value, (InStr(selfil_high_value, Chr(0)) - 1))
         End If
