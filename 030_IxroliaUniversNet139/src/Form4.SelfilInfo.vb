@@ -194,9 +194,9 @@ Partial Public Class Form4
     Sub Populate_lb_selfil_access_key()
         ' ************** Populate access Key ComboBox *************
         Try
-            ' Only the first of the two bytes written at 43 is read here. Every value above 8
+            ' The key number is the two bytes written at 43, low byte first. Every value above 8
             ' shows as "9-999 Static".
-            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) + Asc(Mid(temp_selfil_line, 44, 1)) * 256
             Select Case selfil_access_key
                 Case 0
                     txt_selfil_access_key.Text = "0=Unknown"
