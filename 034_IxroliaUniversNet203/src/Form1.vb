@@ -131,10 +131,13 @@ Public Class Form1
         Dim lockby As Byte = tblIdx.lockCheck(ultext)
         If (lockby = 0) Or (lockby = lsn) Then
             If tblIdx.lockIndex() Then
-                tblIdx.deleteEntry(ultext)
-                If System.IO.File.Exists(data_path & "U203N" & ultext) Then System.IO.File.Delete(data_path & "U203N" & ultext)
-                Populate_List_Box()
-                tblIdx.unlockIndex()
+                Try
+                    tblIdx.deleteEntry(ultext)
+                    If System.IO.File.Exists(data_path & "U203N" & ultext) Then System.IO.File.Delete(data_path & "U203N" & ultext)
+                    Populate_List_Box()
+                Finally
+                    tblIdx.unlockIndex()
+                End Try
             Else
                 MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Table Locked")
             End If
