@@ -655,6 +655,8 @@ Public Class Form2
             FileClose(1)
         Catch ex As Exception
             MsgBox("Load_Table rtn failed: " & ex.ToString)
+            FileClose(1)
+            Button_Save.Enabled = False
         End Try
     End Sub
 #End Region
@@ -694,6 +696,8 @@ skip:
             FileClose(1)
         Catch ex As Exception
             MsgBox("Unload_Table rtn failed: " & ex.ToString)
+            FileClose(1)
+            Throw
         End Try
     End Sub
 #End Region
