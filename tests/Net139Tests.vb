@@ -275,6 +275,7 @@ Public Class Net139Tests
         Assert.Matches("Mean of Comparison Factor #2 +663,200\.00", report)
         Assert.Matches("Mean of Absolute Percentage Difference +11\.11", report)
         Assert.Matches("Number of Absolute Percentage Highlights +- +2 +10\b", report)
+        Assert.Matches("Absolute t - Value for Absolute Difference +3\.07", report)
         ' the difference is written back into card 1 MARKET_VALUE
         Dim sel As New Selfil(uv)
         sel.SetSelection(0)
