@@ -93,6 +93,18 @@ Public Class Net200Tests
     End Sub
 
     <Fact>
+    Public Sub RoundToDecimalsRoundsANegativeValueAwayFromZero()
+        Dim uv As Routines = Valuation("s 3 001 -3.14159", "r 001 -2", "Q")
+        Using run As New Net200.Form1(uv, 1S, New Selfil(uv).selfil_mods), vg As New Net200.Form3(run)
+            vg.current_command_seq_nr = 1
+            Do Until vg.processed_quit
+                vg.Execute_Commands()
+            Loop
+            Assert.Equal(-3.14F, CSng(vg.univers_data_ms(1)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TableLookupInterpolatesBetweenSingleRowHeaders()
         Dim uv As Routines = Valuation("( 002", "s 3 001 1.5", "t 002 003 001 a1 a1 090", "Q")
         Dim head As New IO.BinaryWriter(New IO.MemoryStream)
