@@ -809,6 +809,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_sales_price_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_sales_price_card_type.SelectedValueChanged
 
+        If cbo_sales_price_card_type.SelectedIndex + 1 <> ud_parm_sales_price_card_type Then ud_parm_sales_price_item_nr = 0
         ud_parm_sales_price_card_type = cbo_sales_price_card_type.SelectedIndex + 1
         Call Populate_cbo_sales_price_item_nr()
         cbo_sales_price_item_nr.SelectedIndex = ud_parm_sales_price_item_nr - 1
@@ -816,6 +817,7 @@ Public Class ParametersDialog
     End Sub
     Private Sub cbo_mra_value_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_mra_value_card_type.SelectedValueChanged
 
+        If cbo_mra_value_card_type.SelectedIndex + 1 <> ud_parm_mra_value_card_type Then ud_parm_mra_value_item_nr = 0
         ud_parm_mra_value_card_type = cbo_mra_value_card_type.SelectedIndex + 1
         Call Populate_cbo_mra_value_item_nr()
         cbo_mra_value_item_nr.SelectedIndex = ud_parm_mra_value_item_nr - 1
@@ -824,6 +826,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_nbhd_group_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_nbhd_group_card_type.SelectedValueChanged
 
+        If cbo_nbhd_group_card_type.SelectedIndex + 1 <> ud_parm_nbhd_group_card_type Then ud_parm_nbhd_group_item_nr = 0
         ud_parm_nbhd_group_card_type = cbo_nbhd_group_card_type.SelectedIndex + 1
         Call Populate_cbo_nbhd_group_item_nr()
         cbo_nbhd_group_item_nr.SelectedIndex = ud_parm_nbhd_group_item_nr - 1
@@ -832,6 +835,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_market_estimate_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_market_estimate_card_type.SelectedValueChanged
 
+        If cbo_market_estimate_card_type.SelectedIndex + 1 <> ud_parm_market_estimate_card_type Then ud_parm_market_estimate_item_nr = 0
         ud_parm_market_estimate_card_type = cbo_market_estimate_card_type.SelectedIndex + 1
         Call Populate_cbo_market_estimate_item_nr()
         cbo_market_estimate_item_nr.SelectedIndex = ud_parm_market_estimate_item_nr - 1
@@ -840,6 +844,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_weighted_estimate_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_weighted_estimate_card_type.SelectedValueChanged
 
+        If cbo_weighted_estimate_card_type.SelectedIndex + 1 <> ud_parm_weighted_estimate_card_type Then ud_parm_weighted_estimate_item_nr = 0
         ud_parm_weighted_estimate_card_type = cbo_weighted_estimate_card_type.SelectedIndex + 1
         Call Populate_cbo_weighted_estimate_item_nr()
         cbo_weighted_estimate_item_nr.SelectedIndex = ud_parm_weighted_estimate_item_nr - 1
@@ -847,6 +852,7 @@ Public Class ParametersDialog
     End Sub
     Private Sub cbo_lvd_frame_nr_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_lvd_frame_nr_card_type.SelectedValueChanged
 
+        If cbo_lvd_frame_nr_card_type.SelectedIndex + 1 <> ud_parm_lvd_frame_nr_card_type Then ud_parm_lvd_frame_nr_item_nr = 0
         ud_parm_lvd_frame_nr_card_type = cbo_lvd_frame_nr_card_type.SelectedIndex + 1
         Call Populate_cbo_lvd_frame_nr_item_nr()
         cbo_lvd_frame_nr_item_nr.SelectedIndex = ud_parm_lvd_frame_nr_item_nr - 1
