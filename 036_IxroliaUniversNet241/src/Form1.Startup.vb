@@ -238,6 +238,7 @@ Partial Public Class Form1
             Process_Factor_Formats()
             Process_Level_Names()
         Catch oerr As Exception
+            FileClose(1)
             MsgBox("Load_Table rtn failed: " & oerr.ToString)
         End Try
     End Sub

@@ -85,6 +85,7 @@ Partial Public Class Form1
             FileClose(1)
             FileClose(2)
         Catch ex As Exception
+            FileClose(1, 2)
             MsgBox("error in Process_Level_Names rtn " & ex.ToString)
         End Try
     End Sub
@@ -115,6 +116,7 @@ Partial Public Class Form1
             Next
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             MsgBox("error in Process_Factor_Formats rtn " & ex.ToString)
         End Try
     End Sub
