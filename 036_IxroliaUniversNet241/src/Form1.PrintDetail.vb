@@ -16,6 +16,7 @@ Partial Public Class Form1
     ''' skipped, and the loop runs until a page in range has been drawn.
     ''' </summary>
     Public Sub Print_Detail(ByRef sender As System.Object, ByRef e As Object)
+        Dim my_pen As New Pen(Color.Black, 1)
         Try
 
             Dim myLen As Single
@@ -29,8 +30,6 @@ Partial Public Class Form1
             myline_counter = 0
             leftMargin = 10
             topMargin = 50
-
-            Dim my_pen As New Pen(Color.Black, 1)
 
             editorForm.ud = 1
 
@@ -194,8 +193,8 @@ Partial Public Class Form1
                     e.HasMorePages = False
                 End If
 
-                ' The footer always sits on fixed row 80, whatever number of rows the detail used.
-                myline_counter = 80
+                ' The footer is placed on the last two rows that fit above myLen.
+                myline_counter = CInt(Int(myLen)) - 2
                 correct_position_on_page = topMargin + (myline_counter * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
@@ -238,6 +237,8 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Errors are shown in a message box and not rethrown, which ends this call.
             MsgBox("Print_Detail rtn failed: " & ex.ToString)
+        Finally
+            my_pen.Dispose()
         End Try
     End Sub
 #End Region
