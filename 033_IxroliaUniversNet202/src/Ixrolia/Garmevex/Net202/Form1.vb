@@ -186,7 +186,10 @@ Partial Public Class Form1
                         line = tLine(ul - 1)
                         total_height = x2 + (tIdx * printFont.GetHeight(e.Graphics))
 
-                        e.Graphics.DrawString(line, printFont, Brushes.Black, x1, total_height, New StringFormat)
+                        Call what_page_to_print()
+                        If do_i_print_this_page = True Then
+                            e.Graphics.DrawString(line, printFont, Brushes.Black, x1, total_height, New StringFormat)
+                        End If
 
                         tIdx += 1
                     End If
@@ -207,7 +210,8 @@ Partial Public Class Form1
                     e.HasMorePages = False
                 End If
                 '---------------------- Break Line
-                tIdx = 80
+                ' The footer is placed on the last two rows that fit above y.
+                tIdx = CInt(Int(y)) - 2
                 total_height = x2 + (tIdx * printFont.GetHeight(e.Graphics))
                 Call what_page_to_print()
                 If do_i_print_this_page = True Then
@@ -252,6 +256,8 @@ Partial Public Class Form1
         Catch ex As Exception
             MsgBox("Print_Summary rtn failed: " & ex.ToString)
             Return
+        Finally
+            If tPen IsNot Nothing Then tPen.Dispose()
         End Try
 
     End Sub
