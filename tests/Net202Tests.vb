@@ -148,6 +148,29 @@ Public Class Net202Tests
     End Sub
 
     <Fact>
+    Public Sub IndexEditorInsertsAmongRowsHeadedZero()
+        Dim ws As String = TestData.Sample()
+        Using list As Form1 = OpenList(ws), a As New Answerer("OK", "OK", "OK")
+            list.Button_Index.PerformClick()
+            Dim index As Form3 = list.OwnedForms.OfType(Of Form3).Single()
+            For row As Integer = 0 To 2
+                index.ListBox1.SelectedIndex = row
+                index.Button_Modify1.PerformClick()
+                Type(index.txt_row_value, "0", index.ListBox2)
+                index.Button_Done1.PerformClick()
+            Next
+            index.ListBox1.SelectedIndex = 0
+            index.Button_Insert1.PerformClick()
+            Type(index.txt_row_value, "4", index.ListBox2)
+            index.Button_Done1.PerformClick()
+            index.Button_Save.PerformClick()
+            index.Close()
+        End Using
+        Dim head() As Byte = IO.File.ReadAllBytes(Data(ws) & "U202N001.USR")
+        Assert.Equal({0S, 0S, 0S, 4S}, Enumerable.Range(0, head(0)).Select(Function(i) BitConverter.ToInt16(head, 168 + i * 24)))
+    End Sub
+
+    <Fact>
     Public Sub ExportToTextThenImportBringsTheTableBack()
         Dim ws As String = TestData.Sample()
         Dim file As String = IO.Path.Combine(ws, "table001.txt")
