@@ -128,6 +128,25 @@ Public Class Net241Tests
     End Sub
 
     <Fact>
+    Public Sub ParametersStoreAWholeLambdaRightAligned()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            list.ListBox1.SelectedIndex = 0
+            list.ul = 1
+            Using parms As New ParametersDialog(list)
+                parms.Show()
+                parms.num_minkowski.Focus()
+                Application.DoEvents()
+                parms.num_minkowski.Value = 3
+                parms.num_max_distance.Focus()
+                Application.DoEvents()
+                parms.OK_Button.PerformClick()
+            End Using
+        End Using
+        Assert.Equal("  3", Text.Encoding.ASCII.GetString(Bytes(uv.z_data_path & "U241N001.USR"), 144 + 23, 3))
+    End Sub
+
+    <Fact>
     Public Sub CopyRenameAndDeleteInAFreshList()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
