@@ -193,7 +193,7 @@ Partial Class CompSelection
 
                                 TOT_ADJ(J) = TOT_ADJ(J) + ADJUSTMENT
                                 If S_DIST(J) <= MaxDist And J <= NO_COMP And ItemsProcessed < MaxItems And ScrnFac(I) Then
-                                    display_string = display_string & LSet(Format(Asc(C_FAC(J, I)), "#0") & "-" & Mid(C_FAC(J, I), 4, 9), 12) & "  "
+                                    display_string = display_string & LSet(If(Len(C_FAC(J, I)) > 0, Format(Asc(C_FAC(J, I)), "#0") & "-" & Mid(C_FAC(J, I), 4, 9), ""), 12) & "  "
                                 End If
                             Next J
 
