@@ -203,7 +203,7 @@ Partial Public Class CompSelection
                                 ADJUSTMENT = AdjustCalc(comp, card)
                                 TOT_ADJ(comp) = TOT_ADJ(comp) + ADJUSTMENT
                                 If S_DIST(comp) <= MaxDist And comp <= NO_COMP Then
-                                    line = line & LSet(Format$(Asc(C_FAC(comp, card)), "#0") & "-" & Mid$(C_FAC(comp, card), 4, 12), 18)
+                                    line = line & LSet(If(Len(C_FAC(comp, card)) > 0, Format$(Asc(C_FAC(comp, card)), "#0") & "-" & Mid$(C_FAC(comp, card), 4, 12), ""), 18)
                                 End If
                             Next comp
 
