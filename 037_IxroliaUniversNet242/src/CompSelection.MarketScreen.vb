@@ -326,7 +326,7 @@ Partial Public Class CompSelection
                                 ADJUSTMENT = AdjustCalc(I2, I)
                                 TOT_ADJ(I2) = TOT_ADJ(I2) + ADJUSTMENT
                                 If S_DIST(I2) <= MaxDist And I2 <= NO_COMP And ItemsProcessed < MaxItems And ScrnFac(I) Then _
-                                 display_string = display_string & LSet(Format(Asc(C_FAC(I2, I)), "#0") & "-" & Mid(C_FAC(I2, I), 4, 9), 12) & "  "
+                                 display_string = display_string & LSet(If(Len(C_FAC(I2, I)) > 0, Format(Asc(C_FAC(I2, I)), "#0") & "-" & Mid(C_FAC(I2, I), 4, 9), ""), 12) & "  "
                             Next 'I2
 111:
                         Case 6, 8
