@@ -448,10 +448,9 @@ Partial Class CompSelection
         TotAdjSaleSq = 0.0#
         NumSales = 0
         For K As Integer = 1 To 5
-            ' Strictly below MaxDist here, while the display uses less-or-equal, so a comp at
-            ' exactly MaxDist is shown but not counted. Comps whose adjusted price was held at
-            ' zero are left out.
-            If ADJ_SALE(K) > 0.0! And S_DIST(K) < MaxDist Then
+            ' The comps shown: within MaxDist and among the first NO_COMP. Comps whose adjusted
+            ' price was held at zero are left out.
+            If ADJ_SALE(K) > 0.0! And S_DIST(K) <= MaxDist And K <= NO_COMP Then
                 TotAdjSale = TotAdjSale + ADJ_SALE(K)
                 TotAdjSaleSq = TotAdjSaleSq + ADJ_SALE(K) ^ 2
                 NumSales = NumSales + 1
