@@ -44,6 +44,38 @@ Public Class Net401Tests
         Assert.Matches("Total_Value +158000\.00 +1860000\.00", text)
     End Sub
 
+    <Fact>
+    Public Sub PrintsEveryPageOfTheChosenRange()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & Definition() & String.Concat(Enumerable.Repeat(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), 13)), System.Text.Encoding.GetEncoding(1252))
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.sel.SetSelection("001")
+        Dim printed As New PageCounter
+        Using run As New Form4(list, list.sel.selfil_mods)
+            run.Show()
+            run.CheckBoxPreview.Checked = False
+            run.PrintDocument1.PrintController = printed
+            ' the print dialog asks for pages 1-2: both entries, one page each
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = "Print")
+                                   If dlg Is Nothing Then Exit Sub
+                                   t.Stop()
+                                   Dim range As GroupBox = dlg.Controls.OfType(Of GroupBox).First(Function(g) g.Text = "Print range")
+                                   range.Controls.OfType(Of RadioButton).First(Function(r) r.Text = "Pa&ges").Checked = True
+                                   range.Controls.OfType(Of TextBox).First().Text = "1"
+                                   range.Controls.OfType(Of TextBox).Last().Text = "2"
+                                   dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                               End Sub
+            t.Start()
+            run.Button_Start.PerformClick()
+            t.Dispose()
+        End Using
+        list.Close()
+        Assert.Equal(2, printed.Pages)
+    End Sub
+
     ''' <summary>Types into a box the way a user does: focus, text, then on to the next box (Leave keeps it).</summary>
     Private Shared Sub Type(ByVal box As Control, ByVal value As String, ByVal nextBox As Control)
         box.Focus() : Application.DoEvents()
