@@ -129,6 +129,34 @@ Public Class Net401Tests
         Assert.Equal(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), Mid(data, 867, 433))
     End Sub
     <Fact>
+    Public Sub BreakZeroIsSortedWithTheOtherBreaks()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.DataGridView1.CurrentCell = list.DataGridView1.Rows(1).Cells(1)
+        list.DataGridView1.CurrentCell.Value = "LAND USE BY NBHD"
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim ed As Form2 = Application.OpenForms.OfType(Of Form2).FirstOrDefault
+                                   If ed Is Nothing OrElse Not ed.Visible Then Exit Sub
+                                   timer.Stop()
+                                   Choose(ed.cbo_srch_item_nr1, 13)
+                                   Choose(ed.cbo_srch_item_nr2, 12)
+                                   Choose(ed.cbo_srch_item_nr3, 18)
+                                   Type(ed.txt_vertical_break1, "10", ed.txt_vertical_break2)
+                                   Type(ed.txt_vertical_break2, "0", ed.ButtonOK)
+                                   ed.ButtonOK.PerformClick()
+                               End Sub
+        timer.Start()
+        list.ModifyMenuItem.PerformClick()
+        timer.Dispose()
+        list.SaveToolStripMenuItem.PerformClick()
+        list.Close()
+        Dim rec As String = Mid(IO.File.ReadAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, System.Text.Encoding.GetEncoding(1252)), 434, 433)
+        Assert.Equal({"0", "10", "", "", "", "", ""}, Enumerable.Range(0, 7).Select(Function(b) Routines.WipeOut(Mid(rec, b * 30 + 3, 30)).Trim).ToArray)
+    End Sub
+
+    <Fact>
     Public Sub RunCountsAnEntryWhoseBreaksTheEditorKeptAtTheFront()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim d As String = Chr(1) & Chr(13)
