@@ -255,6 +255,26 @@ Public Class Net471Tests
     End Sub
 
     <Fact>
+    Public Sub PrintPreviewShowsTheListWithoutPrintingIt()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            Dim printed As New PageCounter
+            list.PrintDocument1.PrintController = printed
+            list.ListBox1.SelectedIndex = -1
+            Using a As New Answerer(Press("Yes"), Function(f)
+                                                      If TypeOf f IsNot PrintPreviewDialog Then Return False
+                                                      f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                                      Return True
+                                                  End Function)
+                list.PrintPreviewToolStripMenuItem.PerformClick()
+                Assert.Equal(2, a.Texts.Count)
+            End Using
+            Assert.Equal(0, printed.Pages)
+            list.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RunRefusesATableIndexAnotherStationHoldsAndLeavesItsLock()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         FileOpen(9, uv.z_data_path & "U471NX70.USR", OpenMode.Binary)
