@@ -479,13 +479,13 @@ Public Class Form1
         Try
 
             univers_item_file_id_original = Mid(ListBox1.SelectedItem.ToString, 2, 3)
+            univers_data_file_name = "U812N" & univers_item_file_id_original
+            ' File.Copy without overwrite throws if the target file already exists, which lands in
+            ' the Catch below before any index entry is added.
+            File.Copy(data_path & univers_data_file_name, data_path & "U812N" & ultext)
             tblIdx.addEntry(ultext, descr)
             Populate_List_Box()
             ListBox1.SelectedIndex = tblIdx.ptr(ultext)
-            univers_data_file_name = "U812N" & univers_item_file_id_original
-            ' File.Copy without overwrite throws if the target file already exists, which lands in
-            ' the Catch below.
-            File.Copy(data_path & univers_data_file_name, data_path & "U812N" & ultext)
             showEditor()
         Catch ex As Exception
             MsgBox("Process_Copy_Table rtn failed: " & ex.ToString)
