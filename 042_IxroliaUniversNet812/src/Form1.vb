@@ -758,6 +758,18 @@ Public Class Form1
         End Try
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each job, including one started from the preview window, starts from the first row and page.
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+        If which_to_print = "s" Then
+            ul = 1
+        ElseIf which_to_print = "d" Then
+            printForm.ud = 1
+        End If
+    End Sub
+
     ''' <summary>
     ''' One table's lines, from the printForm.ud cursor on, which carries across pages; the list
     ''' ends at the first empty slot. With a page range, pages before FromPage are laid out undrawn.
