@@ -926,6 +926,14 @@ Public Class Form1
 
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each job, including one started from the preview window, starts from the first row and page.
+        ul = 1
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+    End Sub
+
     Public Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
     End Sub
 
