@@ -1286,7 +1286,7 @@ Public Class Form1
                 '/////////////////////////////////////////////////////////////////////////////////
                 '/////////////////Footer chunk for Printing Meat//////////////////////////////////
                 '/////////////////////////////////////////////////////////////////////////////////
-                count = 80
+                count = Math.Max(80, count)
 
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
@@ -1437,7 +1437,7 @@ Public Class Form1
                 '////////////////////////////   Page Footer Chunk   //////////////////////////////////////
                 '////////////////////////////////////////////////////////////////////////////////////////
 
-                count = 80
+                count = Math.Max(80, count)
 
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
