@@ -813,7 +813,7 @@ Public Class Form1
 
                 ' Decided before the footer: line is Nothing once the table has ended.
                 e.HasMorePages = line IsNot Nothing
-                count = 80
+                count = Math.Max(80, count)
                 Print_Rule(e, count, leftMargin, topMargin, blackPen)
                 Print_Row(e, count, leftMargin, topMargin, "  " & Format(ul, "000") & "  -  " & LSet(Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)), 40) & _
                     Space(75) & "Page " & Format(print_page_count, "##0"))
@@ -859,7 +859,7 @@ Public Class Form1
                 End While
 
                 e.HasMorePages = line IsNot Nothing
-                count = 80
+                count = Math.Max(80, count)
                 Print_Rule(e, count, leftMargin, topMargin, blackPen)
                 Print_Row(e, count, leftMargin, topMargin, "DATA EXPORT SUMMARY         " & Space(83) & "Page " & Format(print_page_count, "##"))
                 If Not Next_Page(e) Then Exit Do
