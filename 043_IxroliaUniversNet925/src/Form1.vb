@@ -1046,9 +1046,9 @@ nxt_pg:
                 e.HasMorePages = False
             End If
 
-            ' The footer rule and page number always sit at rows 80 and 81, whatever the page
-            ' height.
-            count = 80
+            ' The footer rule and page number sit at rows 80 and 81, or right below the rows on a
+            ' taller page.
+            count = Math.Max(80, count)
 
             yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
