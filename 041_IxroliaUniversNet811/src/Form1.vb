@@ -1325,6 +1325,9 @@ Public Class Form1
                     If PrintDialog1.PrinterSettings.ToPage < print_page_count Then
                         e.HasMorePages = False
                         Exit Do
+                    ElseIf e.HasMorePages = False Then
+                        ' The rows ended before FromPage was reached.
+                        Exit Do
                     Else
                         ' When a page range is set, pages before FromPage are laid out inside this
                         ' same PrintPage call with drawing suppressed, and the call returns once
