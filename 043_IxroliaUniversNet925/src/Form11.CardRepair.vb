@@ -272,12 +272,12 @@ CMC_Error:
                     print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(which_card)
                     print_msg = print_msg & " (PPN =" & Str(Parcel) & ")"
                 Case 103
-                    print_msg = "Unexpected data type" & Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & " for MAX SUB CARD"
+                    print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for MAX SUB CARD"
                 Case 104
                     print_msg = "Invalid value (" & LTrim(Str(MaxSubCard)) & ") for MAX SUB CARD"
                     print_msg = print_msg & " (PPN =" & Str(Parcel) & ")"
                 Case 105
-                    print_msg = "Unexpected data type" & Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & " for LCI"
+                    print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for LCI"
                 Case 106
                     print_msg = "MAX SUB CARD item number not found in system initialization file"
                 Case 107
@@ -580,12 +580,12 @@ Dg_Error:
                     print_msg = "Btrieve error" & Str(form1.rtn.BStat) & " in operation" & Str(op_code) & " for card" & Str(CardNum)
                     print_msg = print_msg & " (PPN =" & Str(PPN_Delete(1)) & ")"
                 Case 103
-                    print_msg = "Unexpected data type" & Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & " for MAX SUB CARD"
+                    print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for MAX SUB CARD"
                 Case 104
                     print_msg = "Invalid value (" & LTrim(Str(MaxSubCard)) & ") for MAX SUB CARD"
                     print_msg = print_msg & " (PPN =" & Str(PPN_Delete(1)) & ")"
                 Case 105
-                    print_msg = "Unexpected data type" & Str(Asc(CStr(form1.nf_type(which_card - 1, which_factor - 1)))) & " for LCI"
+                    print_msg = "Unexpected data type" & Str(form1.nf_type(which_card - 1, which_factor - 1)) & " for LCI"
                 Case 106
                     print_msg = "MAX SUB CARD item number not found in system initialization file"
                 Case 107
