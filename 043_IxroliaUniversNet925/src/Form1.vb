@@ -540,6 +540,8 @@ Public Class Form1
             FileClose(2)
 
         Catch ex As Exception
+            FileClose(1)
+            FileClose(2)
             MsgBox("error in Process_Factor_Names rtn " & ex.ToString)
         End Try
     End Sub
@@ -582,6 +584,7 @@ Public Class Form1
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
             MsgBox("error in Process_Factor_Formats rtn " & ex.ToString)
         End Try
 
