@@ -285,6 +285,7 @@ Public Class Form1
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
             MsgBox("error in Process_Factor_Formats rtn " & ex.ToString)
         End Try
 
