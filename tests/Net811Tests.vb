@@ -89,6 +89,28 @@ Public Class Net811Tests
     End Sub
 
     <Fact>
+    Public Sub PrintingATableWhileItsEditorIsOpenKeepsTheEditorsUnsavedLines()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As New Form1(uv, Nothing)
+            list.Show()
+            AddTable(list, "007", "Values")
+            Dim editor As Form2 = CType(list.OwnedForms.Single(), Form2)
+            editor.Button_Insert.PerformClick()
+            editor.Button_Done.PerformClick()
+            list.PrintDocument1.PrintController = New PageCounter
+            list.ListBox1.SelectedIndex = 0
+            Using New Answerer("Yes", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+            End Using
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Assert.Equal(36 * 3, IO.File.ReadAllText(uv.z_data_path & "U811N007", Text.Encoding.GetEncoding(1252)).Length)
+    End Sub
+
+    <Fact>
     Public Sub SummaryListsEveryTableFromTheFirst()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As New Form1(uv, Nothing)
