@@ -263,6 +263,29 @@ Public Class Net925Tests
     End Sub
 
     <Fact>
+    Public Sub AStepStoppedByAFatalErrorLetsTheNextStepRun()
+        Dim uv As Routines = SignedOn()
+        Dim ini As String = uv.z_exe_path.TrimEnd("\"c) & "/SYSTEM.INI"
+        ' MAX_SUB_CARD pointed at the LCI item, a text item (type 1).
+        IO.File.WriteAllText(ini, IO.File.ReadAllText(ini).Replace("MAX_SUB_CARD=21", "MAX_SUB_CARD=117"))
+        Using answer As New Answer, f As Form1 = Admin(uv)
+            f.DbCheckFlag = True
+            Using db As New Form7(f, Nothing)
+                db.Show()
+                Using repair As New Form11(f)
+                    repair.Show()
+                    repair.Button_Do2.PerformClick()
+                    repair.Button_Do3.PerformClick()
+                    repair.Close()
+                End Using
+            End Using
+        End Using
+        Dim log As String = IO.File.ReadAllText(uv.z_data_path & "DBCHECK.TXT")
+        Assert.Contains("Unexpected data type 1 for MAX SUB CARD", log)
+        Assert.Contains("===Create Missing Cards", log)
+    End Sub
+
+    <Fact>
     Public Sub RepairDoesNotStartWithoutTheItemNumbersItReads()
         Dim uv As Routines = SignedOn()
         Dim ini As String = uv.z_exe_path.TrimEnd("\"c) & "/SYSTEM.INI"
