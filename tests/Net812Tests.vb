@@ -229,6 +229,23 @@ Public Class Net812Tests
     End Sub
 
     <Fact>
+    Public Sub ExportIntoAMissingFolderIsNotReportedCompleted()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "001", "Land values")
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 0
+            list.Button_Execute.PerformClick()
+            Dim run As Form3 = list.runForm
+            run.txt_export_pathfile.Text = IO.Path.Combine(TestData.NewFolder(), "missing", "OUT.TXT")
+            Using a As New Answerer(Enumerable.Repeat("OK", 12).ToArray())
+                run.Button_Start.PerformClick()
+                Assert.DoesNotContain(a.Texts, Function(t) t.Contains("Export Completed"))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportRefusesATableAnotherStationIsEditing()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)
