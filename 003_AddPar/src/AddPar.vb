@@ -276,7 +276,7 @@ Module AddPar
                                 FileGet(3, NDX1Buf, 64 + KeyItemNum, True)
                                 FacRec = Convert_String_to_Integer(NDX1Buf)
                                 FileGet(4, NDX2Buf, FacRec, True)
-                                If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Error 109
+                                If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1109)
                                 FactorPosition = Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
                                 Dim KeySize As Integer = Asc(Mid(KeyLen, I, 1))
                                 ' Short key values are padded with nulls to the key size. The Mid
@@ -292,7 +292,7 @@ Module AddPar
                         FileGet(3, NDX1Buf, 64 + PPN2Item(1), True)           '  PPN number in Pre Gen Info card
                         FacRec = Convert_String_to_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, FacRec, True)
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 9 Then Error 126
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 9 Then Err.Raise(vbObjectError + 1126)
                         FactorPosition = Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
                         ' The PPN is also stored inside the record as a 4-byte integer, and the
                         ' item must have type 9.
@@ -317,7 +317,7 @@ Module AddPar
                         FileGet(3, NDX1Buf, 64 + LCIItem, True)
                         FacRec = Convert_String_to_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, FacRec, True)
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Error 105
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1105)
                         FactorPosition = Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
                         Mid(RecBuf, FactorPosition, 1) = LCI
 
