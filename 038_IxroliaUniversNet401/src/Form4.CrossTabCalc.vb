@@ -95,9 +95,9 @@ Partial Public Class Form4
     Private Sub Populate_lb_selfil_access_key()
         Try
 
-            ' This is the character code at position 43. Codes from 9 upward all show the same
+            ' The key number is the two bytes at 43, low byte first. Codes from 9 upward all show the same
             ' text.
-            selfil_access_key = Asc(Mid$(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid$(temp_selfil_line, 43, 1)) + Asc(Mid$(temp_selfil_line, 44, 1)) * 256
 
             Select Case selfil_access_key
                 Case 0

@@ -561,7 +561,7 @@ Partial Public Class SalesRatioRuntime
 
     Sub Populate_lb_selfil_access_key()
         Try
-            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) + Asc(Mid(temp_selfil_line, 44, 1)) * 256
             Select Case selfil_access_key
                 Case 0
                     txt_selfil_access_key.Text = "0=Unknown"

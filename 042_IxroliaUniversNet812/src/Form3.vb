@@ -852,9 +852,9 @@ Public Class Form3
     Public Sub Populate_lb_selfil_access_key()
 
         Try
-            ' Only the low byte (43) of the two-byte key number is shown. Values 9 and up all show
+            ' The key number is the two bytes at 43, low byte first. Values 9 and up all show
             ' as static.
-            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) + Asc(Mid(temp_selfil_line, 44, 1)) * 256
             Select Case selfil_access_key
                 Case 0
                     txt_selfil_access_key.Text = "0=Unknown"

@@ -522,7 +522,7 @@ LastLine:
 
             count += 1
             ' Access keys 1 to 8 have names; any other value is printed as a static index number.
-            selfil_access_key = Asc(Mid(selfil_line(sl), 43, 1))
+            selfil_access_key = Asc(Mid(selfil_line(sl), 43, 1)) + Asc(Mid(selfil_line(sl), 44, 1)) * 256
             Select Case selfil_access_key
                 Case 1
                     disp_selfil_access_key = "1 - P.P.N."

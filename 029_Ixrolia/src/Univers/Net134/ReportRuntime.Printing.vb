@@ -47,7 +47,7 @@ Partial Public Class ReportRuntime
     Sub Populate_lb_selfil_access_key()
 
         Try
-            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1))
+            selfil_access_key = Asc(Mid(temp_selfil_line, 43, 1)) + Asc(Mid(temp_selfil_line, 44, 1)) * 256
 
             Select Case selfil_access_key
                 Case 0
