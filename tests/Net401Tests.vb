@@ -44,6 +44,38 @@ Public Class Net401Tests
         Assert.Matches("Total_Value +158000\.00 +1860000\.00", text)
     End Sub
 
+    <Fact>
+    Public Sub PrintsEveryPageOfTheChosenRange()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        IO.File.WriteAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, Definition() & Definition() & String.Concat(Enumerable.Repeat(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), 13)), System.Text.Encoding.GetEncoding(1252))
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.sel.SetSelection("001")
+        Dim printed As New PageCounter
+        Using run As New Form4(list, list.sel.selfil_mods)
+            run.Show()
+            run.CheckBoxPreview.Checked = False
+            run.PrintDocument1.PrintController = printed
+            ' the print dialog asks for pages 1-2: both entries, one page each
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = "Print")
+                                   If dlg Is Nothing Then Exit Sub
+                                   t.Stop()
+                                   Dim range As GroupBox = dlg.Controls.OfType(Of GroupBox).First(Function(g) g.Text = "Print range")
+                                   range.Controls.OfType(Of RadioButton).First(Function(r) r.Text = "Pa&ges").Checked = True
+                                   range.Controls.OfType(Of TextBox).First().Text = "1"
+                                   range.Controls.OfType(Of TextBox).Last().Text = "2"
+                                   dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                               End Sub
+            t.Start()
+            run.Button_Start.PerformClick()
+            t.Dispose()
+        End Using
+        list.Close()
+        Assert.Equal(2, printed.Pages)
+    End Sub
+
     ''' <summary>Types into a box the way a user does: focus, text, then on to the next box (Leave keeps it).</summary>
     Private Shared Sub Type(ByVal box As Control, ByVal value As String, ByVal nextBox As Control)
         box.Focus() : Application.DoEvents()
@@ -96,6 +128,34 @@ Public Class Net401Tests
         Assert.Equal(" 2     " & Chr(1) & Chr(18), Mid(rec, 425, 9))
         Assert.Equal(StrDup(424, Chr(0)) & "1      " & Chr(0) & Chr(0), Mid(data, 867, 433))
     End Sub
+    <Fact>
+    Public Sub BreakZeroIsSortedWithTheOtherBreaks()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim list As New Form1(uv, New Ixrolia.Univers.MainMenu(New Windows.Forms.Form, uv, Nothing))
+        list.Show()
+        list.DataGridView1.CurrentCell = list.DataGridView1.Rows(1).Cells(1)
+        list.DataGridView1.CurrentCell.Value = "LAND USE BY NBHD"
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim ed As Form2 = Application.OpenForms.OfType(Of Form2).FirstOrDefault
+                                   If ed Is Nothing OrElse Not ed.Visible Then Exit Sub
+                                   timer.Stop()
+                                   Choose(ed.cbo_srch_item_nr1, 13)
+                                   Choose(ed.cbo_srch_item_nr2, 12)
+                                   Choose(ed.cbo_srch_item_nr3, 18)
+                                   Type(ed.txt_vertical_break1, "10", ed.txt_vertical_break2)
+                                   Type(ed.txt_vertical_break2, "0", ed.ButtonOK)
+                                   ed.ButtonOK.PerformClick()
+                               End Sub
+        timer.Start()
+        list.ModifyMenuItem.PerformClick()
+        timer.Dispose()
+        list.SaveToolStripMenuItem.PerformClick()
+        list.Close()
+        Dim rec As String = Mid(IO.File.ReadAllText(uv.z_data_path & "U401NX" & uv.z_ver & uv.z_user, System.Text.Encoding.GetEncoding(1252)), 434, 433)
+        Assert.Equal({"0", "10", "", "", "", "", ""}, Enumerable.Range(0, 7).Select(Function(b) Routines.WipeOut(Mid(rec, b * 30 + 3, 30)).Trim).ToArray)
+    End Sub
+
     <Fact>
     Public Sub RunCountsAnEntryWhoseBreaksTheEditorKeptAtTheFront()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())

@@ -186,7 +186,7 @@ Module Update
             uv.GetCrd(Secur, KeyItm, KeyLen, KeyAtr, TotTyp, CrdTyp, SecErr)
 
 42:
-            For I As Integer = 1 To TotTyp
+            For I = 1 To TotTyp
                 ' Mid(Str(I), 2) drops the leading sign space that Str adds, so 5 becomes "5" and
                 ' the section is CARD_5.
                 TMP = uv.GetIniFileParm(SysIni, "CARD_" & Mid(Str(I), 2), "PPN_2")
@@ -200,7 +200,7 @@ Module Update
 43:
             ' Card 1 has no SERIES_CARD item. ExtractData only looks for one on cards after 1.
             SeriesCardItem(1) = 0
-            For I As Integer = 2 To TotTyp
+            For I = 2 To TotTyp
                 TMP = uv.GetIniFileParm(SysIni, "CARD_" & Mid(Str(I), 2), "SERIES_CARD")
                 If TMP = vbNullString Then
                     Err.Raise(vbObjectError + 1116)
@@ -336,9 +336,8 @@ Module Update
                         FileGet(3, NDX1Buf, 64 + PPNItem, True) 'Get the pointer to the U020NF record
                         ErrCode = Convert_String_To_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, ErrCode, True) 'Get the U020NF record
-                        ' The PPN item must have type 0. Any other type raises runtime error 110,
-                        ' which the handler reports through its generic branch.
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Error 110
+                        ' The PPN item must have type 0.
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 0 Then Err.Raise(vbObjectError + 1110)
                         FactorPosition = Convert_String_To_Integer(Mid(NDX2Buf, 5, 2))
                         'Extract the ppn data from the base record
                         PPN = Mid$(RecBuf, FactorPosition, 3)
@@ -374,9 +373,8 @@ Module Update
                         FileGet(3, NDX1Buf, 64 + LCIItem, True) 'Get the pointer to the U020NF record
                         ErrCode = Convert_String_To_Integer(NDX1Buf)
                         FileGet(4, NDX2Buf, ErrCode, True) 'Get the U020NF record
-                        ' The LCI item must have type 1. Any other type raises runtime error 105,
-                        ' which is reported through the generic branch.
-                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Error 105
+                        ' The LCI item must have type 1.
+                        If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1105)
                         FactorPosition = Convert_String_To_Integer(Mid(NDX2Buf, 5, 2))
                         LCI = UCase(Mid(RecBuf, FactorPosition, 1))  'Get the conversation indicator. Force uppercase
 

@@ -123,7 +123,7 @@ Sort_out_page_number:
 
                 '----------------------  this points to the bottom of the page
                 '   add the page number.
-                LineCount = 80
+                LineCount = CInt(Int(LinesPerPage))
 
                 yPos = topMargin + (LineCount * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
@@ -180,6 +180,8 @@ Sort_out_page_number:
 
             MsgBox("Print_Categoricals rtn failed: " & ex.ToString)
 
+        Finally
+            If drawPen IsNot Nothing Then drawPen.Dispose()
         End Try
     End Sub
 

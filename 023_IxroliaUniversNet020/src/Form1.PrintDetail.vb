@@ -179,7 +179,7 @@ Partial Public Class Form1
                     e.HasMorePages = False
                 End If
 next_card:
-                detail_line_nbr = 80
+                detail_line_nbr = CInt(Int(total_pages))
                 detail_Y = tp_line_y + (detail_line_nbr * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
                 If do_i_print_this_page = True Then
@@ -223,6 +223,10 @@ next_card:
         Catch oops As Exception
             ' Any failure shows the exception text, and this page ends where it stopped.
             MsgBox("Print_Detail rtn failed: " & oops.ToString)
+        Finally
+            If tp_pen IsNot Nothing Then
+                tp_pen.Dispose()
+            End If
         End Try
 
     End Sub

@@ -238,6 +238,7 @@ Partial Public Class Form1
             Process_Factor_Formats()
             Process_Level_Names()
         Catch oerr As Exception
+            FileClose(1)
             MsgBox("Load_Table rtn failed: " & oerr.ToString)
         End Try
     End Sub
@@ -296,11 +297,11 @@ Partial Public Class Form1
                 '--
             Loop
             '--------------------
-            FileClose(1)
-            FileClose(2)
-
         Catch oerr As Exception
             MsgBox("error in Process_Factor_Names rtn " & oerr.ToString)
+        Finally
+            FileClose(1)
+            FileClose(2)
         End Try
     End Sub
 #End Region

@@ -798,6 +798,7 @@ Public Class ParametersDialog
     Private Sub cbo_parcel_id_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_parcel_id_card_type.SelectedValueChanged
 
         ' An index of -1 (no selection) gives 0, the "not set" code.
+        If cbo_parcel_id_card_type.SelectedIndex + 1 <> ud_parm_parcel_id_card_type Then ud_parm_parcel_id_item_nr = 0
         ud_parm_parcel_id_card_type = cbo_parcel_id_card_type.SelectedIndex + 1
         Call Populate_cbo_parcel_id_item_nr()
         ' Reselects the stored item number on the newly built list. 0 gives -1, which clears the
@@ -808,6 +809,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_sales_price_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_sales_price_card_type.SelectedValueChanged
 
+        If cbo_sales_price_card_type.SelectedIndex + 1 <> ud_parm_sales_price_card_type Then ud_parm_sales_price_item_nr = 0
         ud_parm_sales_price_card_type = cbo_sales_price_card_type.SelectedIndex + 1
         Call Populate_cbo_sales_price_item_nr()
         cbo_sales_price_item_nr.SelectedIndex = ud_parm_sales_price_item_nr - 1
@@ -815,6 +817,7 @@ Public Class ParametersDialog
     End Sub
     Private Sub cbo_mra_value_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_mra_value_card_type.SelectedValueChanged
 
+        If cbo_mra_value_card_type.SelectedIndex + 1 <> ud_parm_mra_value_card_type Then ud_parm_mra_value_item_nr = 0
         ud_parm_mra_value_card_type = cbo_mra_value_card_type.SelectedIndex + 1
         Call Populate_cbo_mra_value_item_nr()
         cbo_mra_value_item_nr.SelectedIndex = ud_parm_mra_value_item_nr - 1
@@ -823,6 +826,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_nbhd_group_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_nbhd_group_card_type.SelectedValueChanged
 
+        If cbo_nbhd_group_card_type.SelectedIndex + 1 <> ud_parm_nbhd_group_card_type Then ud_parm_nbhd_group_item_nr = 0
         ud_parm_nbhd_group_card_type = cbo_nbhd_group_card_type.SelectedIndex + 1
         Call Populate_cbo_nbhd_group_item_nr()
         cbo_nbhd_group_item_nr.SelectedIndex = ud_parm_nbhd_group_item_nr - 1
@@ -831,6 +835,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_market_estimate_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_market_estimate_card_type.SelectedValueChanged
 
+        If cbo_market_estimate_card_type.SelectedIndex + 1 <> ud_parm_market_estimate_card_type Then ud_parm_market_estimate_item_nr = 0
         ud_parm_market_estimate_card_type = cbo_market_estimate_card_type.SelectedIndex + 1
         Call Populate_cbo_market_estimate_item_nr()
         cbo_market_estimate_item_nr.SelectedIndex = ud_parm_market_estimate_item_nr - 1
@@ -839,6 +844,7 @@ Public Class ParametersDialog
 
     Private Sub cbo_weighted_estimate_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_weighted_estimate_card_type.SelectedValueChanged
 
+        If cbo_weighted_estimate_card_type.SelectedIndex + 1 <> ud_parm_weighted_estimate_card_type Then ud_parm_weighted_estimate_item_nr = 0
         ud_parm_weighted_estimate_card_type = cbo_weighted_estimate_card_type.SelectedIndex + 1
         Call Populate_cbo_weighted_estimate_item_nr()
         cbo_weighted_estimate_item_nr.SelectedIndex = ud_parm_weighted_estimate_item_nr - 1
@@ -846,6 +852,7 @@ Public Class ParametersDialog
     End Sub
     Private Sub cbo_lvd_frame_nr_card_type_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo_lvd_frame_nr_card_type.SelectedValueChanged
 
+        If cbo_lvd_frame_nr_card_type.SelectedIndex + 1 <> ud_parm_lvd_frame_nr_card_type Then ud_parm_lvd_frame_nr_item_nr = 0
         ud_parm_lvd_frame_nr_card_type = cbo_lvd_frame_nr_card_type.SelectedIndex + 1
         Call Populate_cbo_lvd_frame_nr_item_nr()
         cbo_lvd_frame_nr_item_nr.SelectedIndex = ud_parm_lvd_frame_nr_item_nr - 1
@@ -1289,7 +1296,7 @@ Public Class ParametersDialog
 
         ' Decimal text keeps one decimal place, so three characters cover "d.d". Example: 1.5 ->
         ' "1.5".
-        ud_parm_minkowski = Mid(num_minkowski.Value.ToString, 1, 3)
+        ud_parm_minkowski = Mid(num_minkowski.Value.ToString("0.0"), 1, 3)
         ' A leading zero is blanked so values below 1 still fit three characters: 0.3 -> " .3".
         If Mid(ud_parm_minkowski, 1, 1) = "0" Then
             Mid(ud_parm_minkowski, 1, 1) = " " ' was 0.5, changed to ' .5'

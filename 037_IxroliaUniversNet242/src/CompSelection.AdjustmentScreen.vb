@@ -193,7 +193,7 @@ Partial Class CompSelection
 
                                 TOT_ADJ(J) = TOT_ADJ(J) + ADJUSTMENT
                                 If S_DIST(J) <= MaxDist And J <= NO_COMP And ItemsProcessed < MaxItems And ScrnFac(I) Then
-                                    display_string = display_string & LSet(Format(Asc(C_FAC(J, I)), "#0") & "-" & Mid(C_FAC(J, I), 4, 9), 12) & "  "
+                                    display_string = display_string & LSet(If(Len(C_FAC(J, I)) > 0, Format(Asc(C_FAC(J, I)), "#0") & "-" & Mid(C_FAC(J, I), 4, 9), ""), 12) & "  "
                                 End If
                             Next J
 
@@ -448,10 +448,9 @@ Partial Class CompSelection
         TotAdjSaleSq = 0.0#
         NumSales = 0
         For K As Integer = 1 To 5
-            ' Strictly below MaxDist here, while the display uses less-or-equal, so a comp at
-            ' exactly MaxDist is shown but not counted. Comps whose adjusted price was held at
-            ' zero are left out.
-            If ADJ_SALE(K) > 0.0! And S_DIST(K) < MaxDist Then
+            ' The comps shown: within MaxDist and among the first NO_COMP. Comps whose adjusted
+            ' price was held at zero are left out.
+            If ADJ_SALE(K) > 0.0! And S_DIST(K) <= MaxDist And K <= NO_COMP Then
                 TotAdjSale = TotAdjSale + ADJ_SALE(K)
                 TotAdjSaleSq = TotAdjSaleSq + ADJ_SALE(K) ^ 2
                 NumSales = NumSales + 1

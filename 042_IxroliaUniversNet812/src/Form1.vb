@@ -479,13 +479,13 @@ Public Class Form1
         Try
 
             univers_item_file_id_original = Mid(ListBox1.SelectedItem.ToString, 2, 3)
+            univers_data_file_name = "U812N" & univers_item_file_id_original
+            ' File.Copy without overwrite throws if the target file already exists, which lands in
+            ' the Catch below before any index entry is added.
+            File.Copy(data_path & univers_data_file_name, data_path & "U812N" & ultext)
             tblIdx.addEntry(ultext, descr)
             Populate_List_Box()
             ListBox1.SelectedIndex = tblIdx.ptr(ultext)
-            univers_data_file_name = "U812N" & univers_item_file_id_original
-            ' File.Copy without overwrite throws if the target file already exists, which lands in
-            ' the Catch below.
-            File.Copy(data_path & univers_data_file_name, data_path & "U812N" & ultext)
             showEditor()
         Catch ex As Exception
             MsgBox("Process_Copy_Table rtn failed: " & ex.ToString)
@@ -758,6 +758,18 @@ Public Class Form1
         End Try
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each job, including one started from the preview window, starts from the first row and page.
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+        If which_to_print = "s" Then
+            ul = 1
+        ElseIf which_to_print = "d" Then
+            printForm.ud = 1
+        End If
+    End Sub
+
     ''' <summary>
     ''' One table's lines, from the printForm.ud cursor on, which carries across pages; the list
     ''' ends at the first empty slot. With a page range, pages before FromPage are laid out undrawn.
@@ -801,7 +813,7 @@ Public Class Form1
 
                 ' Decided before the footer: line is Nothing once the table has ended.
                 e.HasMorePages = line IsNot Nothing
-                count = 80
+                count = Math.Max(80, count)
                 Print_Rule(e, count, leftMargin, topMargin, blackPen)
                 Print_Row(e, count, leftMargin, topMargin, "  " & Format(ul, "000") & "  -  " & LSet(Routines.WipeOut(Mid(tblIdx.indexRec(ul), 5, 40)), 40) & _
                     Space(75) & "Page " & Format(print_page_count, "##0"))
@@ -847,7 +859,7 @@ Public Class Form1
                 End While
 
                 e.HasMorePages = line IsNot Nothing
-                count = 80
+                count = Math.Max(80, count)
                 Print_Rule(e, count, leftMargin, topMargin, blackPen)
                 Print_Row(e, count, leftMargin, topMargin, "DATA EXPORT SUMMARY         " & Space(83) & "Page " & Format(print_page_count, "##"))
                 If Not Next_Page(e) Then Exit Do

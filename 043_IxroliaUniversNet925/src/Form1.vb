@@ -540,6 +540,8 @@ Public Class Form1
             FileClose(2)
 
         Catch ex As Exception
+            FileClose(1)
+            FileClose(2)
             MsgBox("error in Process_Factor_Names rtn " & ex.ToString)
         End Try
     End Sub
@@ -582,6 +584,7 @@ Public Class Form1
             FileClose(1)
 
         Catch ex As Exception
+            FileClose(1)
             MsgBox("error in Process_Factor_Formats rtn " & ex.ToString)
         End Try
 
@@ -926,6 +929,14 @@ Public Class Form1
 
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each job, including one started from the preview window, starts from the first row and page.
+        ul = 1
+        print_page_count = 1
+        what_page_am_i_on = 1
+        do_i_print_this_page = True
+    End Sub
+
     Public Sub Print_Detail(ByRef sender As Object, ByRef e As Object)
     End Sub
 
@@ -1038,9 +1049,9 @@ nxt_pg:
                 e.HasMorePages = False
             End If
 
-            ' The footer rule and page number always sit at rows 80 and 81, whatever the page
-            ' height.
-            count = 80
+            ' The footer rule and page number sit at rows 80 and 81, or right below the rows on a
+            ' taller page.
+            count = Math.Max(80, count)
 
             yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 

@@ -365,6 +365,7 @@ Public Class Form1
                 If response = MsgBoxResult.Yes Then
                     ' Both PrintPage handlers draw with printFont, so it must be set before Print
                     ' is called. Courier New keeps the columns aligned.
+                    If printFont IsNot Nothing Then printFont.Dispose()
                     printFont = New Font("Courier New", 7)
                     ' sl is a form field that carries the next table number from one PrintPage
                     ' call to the next, so it must be reset to 1 before each print.
@@ -375,6 +376,7 @@ Public Class Form1
             End If
             response = MsgBox("You have selected Selfil number " & Mid(ListBox1.SelectedItem.ToString, 2, 3) & " to be printed?", msgbxstyle, "Print Selection")
             If response = MsgBoxResult.Yes Then
+                If printFont IsNot Nothing Then printFont.Dispose()
                 printFont = New Font("Courier New", 7)
                 sl = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
                 PrintDocument2.Print()
@@ -471,6 +473,8 @@ LastLine:
             End If
         Catch ex As Exception
             MsgBox("PrintDocument1_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            printPen.Dispose()
         End Try
     End Sub
 
@@ -518,7 +522,7 @@ LastLine:
 
             count += 1
             ' Access keys 1 to 8 have names; any other value is printed as a static index number.
-            selfil_access_key = Asc(Mid(selfil_line(sl), 43, 1))
+            selfil_access_key = Asc(Mid(selfil_line(sl), 43, 1)) + Asc(Mid(selfil_line(sl), 44, 1)) * 256
             Select Case selfil_access_key
                 Case 1
                     disp_selfil_access_key = "1 - P.P.N."
@@ -551,7 +555,7 @@ LastLine:
             If Mid(selfil_low_value, 1, 1) = Chr(0) Then
                 disp_selfil_low_value = "Low Value"
             Else
-                disp_selfil_low_value = Strings.Left(selfil_low_value, InStr(selfil_low_value, Chr(0)) - 1)
+                disp_selfil_low_value = Strings.Left(selfil_low_value, InStr(selfil_low_value & Chr(0), Chr(0)) - 1)
             End If
 
             line = "Start search with   : " & disp_selfil_low_value
@@ -565,7 +569,7 @@ LastLine:
             If Mid(selfil_high_value, 1, 1) = Chr(255) Then
                 disp_selfil_high_value = "High Value"
             Else
-                disp_selfil_high_value = Strings.Left(selfil_high_value, InStr(selfil_high_value, Chr(0)) - 1)
+                disp_selfil_high_value = Strings.Left(selfil_high_value, InStr(selfil_high_value & Chr(0), Chr(0)) - 1)
             End If
 
             line = "End   search with   : " & disp_selfil_high_value
@@ -760,6 +764,8 @@ LastLine:
 
         Catch ex As Exception
             MsgBox("PrintDocument2_PrintPage rtn failed: " & ex.ToString)
+        Finally
+            printPen.Dispose()
         End Try
     End Sub
 

@@ -85,7 +85,7 @@ Public Class FormF
 
                 Call Populate_cbo_srch_item_nr(1)
 
-                If cbo_srch_item_nr1.Items.Count <> 0 Then
+                If cbo_srch_item_nr1.Items.Count > 1 Then
                     ' This fires cbo_srch_item_nr1_SelectedValueChanged, which already records
                     ' item 2 and its name. The next lines set the same values again.
                     cbo_srch_item_nr1.SelectedIndex = 1 'set to second item in list
@@ -226,6 +226,7 @@ Public Class FormF
             ' 0-based, so the row is ud - 1.
             curr_row = form2.ud
             Call chk_for_unchecked_srch_fields()
+            If form2.flash_error = True Then Exit Sub
             ' "00" and "000" pad to the widths FormF_Load reads back. Type 3, item 12 and name
             ' WEIGHT give "C-Type 03 Item 012 WEIGHT".
             Dim temp_ud_data As String = "C-Type " & Format(ud_data_card_type, "00") & _
@@ -329,6 +330,7 @@ Public Class FormF
             If rb_change_type_yes.Checked = True Then
                 Dim formt = New FormType(form2)
                 Call formt.ShowDialog()
+                formt.Dispose()
 
                 ' When FormType leaves which_type as "F", this dialog stays open. Any other value
                 ' closes it.

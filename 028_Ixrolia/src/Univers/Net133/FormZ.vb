@@ -28,7 +28,7 @@ Public Class FormZ
             cbo_zero.BackColor = Color.White
             ' The mode is the item text before its first space, e.g. "Off " gives "Off". An item
             ' with no space gives a length of -1, which makes Mid throw.
-            If Not Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1) = ud_data_zero Then
+            If Not Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1) = RTrim(ud_data_zero) Then
                 ud_data_zero = Mid(cbo_zero.SelectedItem.ToString, 1, InStr(cbo_zero.SelectedItem.ToString, " ") - 1)
                 frm2.something_changed = True
             End If
@@ -124,6 +124,7 @@ Public Class FormZ
                 Dim dlg_type As New FormType(frm2)
 
                 dlg_type.ShowDialog()
+                dlg_type.Dispose()
 
                 If frm2.which_type = "Z" Then 'Disc user selected but it did not go thru so reset the CheckBox
 
