@@ -5,7 +5,7 @@ Module Load
     Private ErrCode As Int32 = 0
     '------------------------------------------------------------------------------------------------------------
     Sub Main()
-        Dim case_varible = ""
+        Dim LCI = ""
         Dim DistrictValue As String = ""
         Dim SystemIni As String
         Try
@@ -128,10 +128,10 @@ Module Load
                 ' Cards 3 and 4 load only for LCI "R", and cards 5 and 6 only for LCI "C". The LCI
                 ' comes from card 1, so card 1 must stay first in this loop.
                 If CardNum = 3 Or CardNum = 4 Then
-                    If case_varible <> "R" Then Proceed = False
+                    If LCI <> "R" Then Proceed = False
                 End If
                 If CardNum = 5 Or CardNum = 6 Then
-                    If case_varible <> "C" Then Proceed = False
+                    If LCI <> "C" Then Proceed = False
                 End If
                 ' Exclude any skip cards specified 
                 If SkipOption = 0 Then GoTo Processthiscard
@@ -232,7 +232,7 @@ proceed_with_load:
                         ' uppercased, is kept.
                         If Asc(Mid(NDX2Buf, 3, 1)) <> 1 Then Err.Raise(vbObjectError + 1105, , , , )
                         FactorPosition = Convert_String_to_Integer(Mid(NDX2Buf, 5, 2))
-                        case_varible = UCase(Mid(RecBuf, FactorPosition, 1))
+                        LCI = UCase(Mid(RecBuf, FactorPosition, 1))
 
                     End If
 
