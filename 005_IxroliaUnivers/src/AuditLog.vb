@@ -174,7 +174,7 @@ Top:
         Dim s, svar2 As String
         Dim logindex As Short
         Dim dt As Date
-        Dim uniquestuff As String = StrDup(34, Chr(0))
+        Dim ModuleFlags As String = StrDup(34, Chr(0))
 
         'close audit record
         FileOpen(1, uv.SysParName, OpenMode.Binary, OpenAccess.Read, OpenShare.Shared)
@@ -182,7 +182,7 @@ Top:
         ' record lsn*50+51, the pointer saved at sign-on; for lsn 2, byte 602.
         FileGet(1, logindex, ((uv.lsn * 50) + 50) * 4 + 2)
         ' 34 module flag bytes starting at record lsn*50+91, one per entry in ModuleList.
-        FileGet(1, uniquestuff, ((uv.lsn * 50) + 50) * 4 + 161, False)
+        FileGet(1, ModuleFlags, ((uv.lsn * 50) + 50) * 4 + 161, False)
         ' Record 1 is the header and 0 is no record, so a value below 2 means no entry was
         ' assigned.
         If logindex < 2 Then
@@ -198,7 +198,7 @@ Top:
         s = Space(58)
         FileGet(3, s, logindex, True)
         Mid(s, 7, 6) = svar2 'mark the signoff time
-        Mid(s, 19, 34) = uniquestuff
+        Mid(s, 19, 34) = ModuleFlags
         FilePut(3, s, logindex, True)
 
         FileClose()  'Close the Audit and SysParameter files
