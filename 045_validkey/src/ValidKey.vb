@@ -173,7 +173,7 @@ Module ValidKey
         BKeyNbr = ParcelKeyNum - 1
         BStat = VstBKey.BtrvCall(BOper, tmpRecBuf, BRecLen, BKey, BKeyNbr)
         If BStat Then
-            Dim CloseStat As Integer = VstBKey.Close
+            VstBKey.Close()
             Exit Sub
         End If
         RecBuf = tmpRecBuf
