@@ -43,16 +43,16 @@ Module ValidKey
             ' the sub-card field.
             If Asc(Mid(KeyAtr, ParcelKeyNum, 1)) And 1 Then UniqueKey = False Else UniqueKey = True    'Duplicate attribute meaning only 1 item, unique key meaning no item - item MAX SUB CARD
             FileOpen(1, uv.z_data_path & "U011NS" & uv.z_ver & uv.z_user, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 4)
-            Dim Cd1 As String, Tm2 As Integer
+            Dim U11Buf As String, recpos As Integer
             'Open U011NS as either MULTIUSER.TPS or CFILE.TPS as referenced in old Treasurer System code, but it is an NDX2 record so both the
             'length difference is taken into account generic code for all data bases.
-            Cd1 = Space(4)
-            Tm2 = 16    'NDX2 record length in MKS file will be at position 16
-            FileGet(1, Cd1, Tm2, True)
+            U11Buf = Space(4)
+            recpos = 16    'NDX2 record length in MKS file will be at position 16
+            FileGet(1, U11Buf, recpos, True)
             ' The first byte of the four read at byte 16 holds the record length less 13. For
             ' example, a byte value of 50 gives FacRecLen 63, and file 4 is opened with records of
             ' that length.
-            FacRecLen = Asc(Left(Cd1, 1)) + 1 + 12  'length after a+13, length in facrec field
+            FacRecLen = Asc(Left(U11Buf, 1)) + 1 + 12  'length after a+13, length in facrec field
             FileClose(1)
             FileOpen(3, uv.z_data_path & "U020NA" & uv.z_ver & uv.z_user, OpenMode.Random, OpenAccess.Read, OpenShare.Shared, 2)
             NDX1Buf = Space(2)
