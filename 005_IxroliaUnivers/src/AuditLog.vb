@@ -71,7 +71,7 @@ Public Class AuditLog
         ''reset audit logging by deleting all existing records and flagging
         'the sys record with a zero for the next available record number.
         Dim s, svar As String
-        Dim bol As Boolean
+        Dim Conflict As Boolean
 
         s = Space(4)
         ' The sys parameter file must be open as file 1 because GetSys and PutSys use file 1.
@@ -84,15 +84,15 @@ Public Class AuditLog
 
         FileOpen(1, dataset, OpenMode.Random, OpenAccess.ReadWrite, OpenShare.Shared, 4)
 
-        bol = False
+        Conflict = False
         ' Zero the two-byte pointer in sys record 15; PutSys returns True when another station
         ' changed it meanwhile, so read and try again.
         Do
             GetSys(15, s)
             svar = s
             Mid(s, 1, 2) = StrDup(2, Chr(0))
-            bol = PutSys(15, svar, s, uv.lsn)
-        Loop While bol = True
+            Conflict = PutSys(15, svar, s, uv.lsn)
+        Loop While Conflict = True
 
         FileClose(1)
     End Sub
