@@ -40,17 +40,17 @@ Module PutAndGetSys
     ' disk contents of this record were not merged into the disk record during PutSys
 
     Dim g As Integer, h As Integer
-    Dim PersonalizedMask_Renamed As String, LocalBuf_Renamed As String, i As Integer
+    Dim PersonalizedMask As String, LocalBuf As String, i As Integer
     Dim BufOverlayedByAnotherProcess As Boolean
 
         BufOverlayedByAnotherProcess = False
-        LocalBuf_Renamed = Buf
+        LocalBuf = Buf
         ' if the files are the same it is a GSB - do not PutSys
-        If OldBuf = LocalBuf_Renamed Then PutSys = False : Exit Function
-        PersonalizedMask_Renamed = StrDup(4, Chr(0))
+        If OldBuf = LocalBuf Then PutSys = False : Exit Function
+        PersonalizedMask = StrDup(4, Chr(0))
         For i = 1 To 4
             ' Chr(255) marks each of the four fields this user changed.
-            If Mid(OldBuf, i, 1) <> Mid(LocalBuf_Renamed, i, 1) Then Mid(PersonalizedMask_Renamed, i, 1) = Chr(255)
+            If Mid(OldBuf, i, 1) <> Mid(LocalBuf, i, 1) Then Mid(PersonalizedMask, i, 1) = Chr(255)
         Next i
         g = ((Rcrd - 1) \ 4) + 81
         h = ((Rcrd - 1) Mod 4) + 1
@@ -79,19 +79,19 @@ SleepNow:
         For i = 1 To 4
             ' A field changed here and also changed on disk since OldBuf was read is a conflict,
             ' and the save is refused.
-            If Asc(Mid(PersonalizedMask_Renamed, i, 1)) = 255 And Mid(OldBuf, i, 1) <> Mid(Buf, i, 1) Then
+            If Asc(Mid(PersonalizedMask, i, 1)) = 255 And Mid(OldBuf, i, 1) <> Mid(Buf, i, 1) Then
                 BufOverlayedByAnotherProcess = True
                 OldBuf = Buf
             End If
         Next i
         ' use disk data for s$(Rcrd) if no other job has changed one of the suppressed records
-        OldBuf = LocalBuf_Renamed
+        OldBuf = LocalBuf
         For i = 1 To 4
             ' Only this user's changed fields overwrite the disk record, keeping other users'
             ' changes.
-            If Asc(Mid(PersonalizedMask_Renamed, i, 1)) = 255 Then Mid(Buf, i, 1) = Mid(LocalBuf_Renamed, i, 1)
+            If Asc(Mid(PersonalizedMask, i, 1)) = 255 Then Mid(Buf, i, 1) = Mid(LocalBuf, i, 1)
         Next i
-        LocalBuf_Renamed = Buf
+        LocalBuf = Buf
         If BufOverlayedByAnotherProcess Then GoTo LeaveOwner Else FilePut(1, Buf, Rcrd, True)
     ' write and unlock the Rcrd
 LeaveOwner:
@@ -102,7 +102,7 @@ LeaveOwner:
         FilePut(1, Buf, g, True)
         Unlock(1, g)
         PutSys = BufOverlayedByAnotherProcess
-        Buf = LocalBuf_Renamed
+        Buf = LocalBuf
     End Function
 
 End Module
