@@ -337,7 +337,7 @@ Public Class Security
         OpnSecPar()
         LckSecur()
         If (PasswordMerge) Then
-            Dim AUX As String = GetCurrentPwsds()
+            Dim mergePsWd As String = GetCurrentPwsds()
             Dim CheckFlag As String = StrDup(Len(Initial) \ 2, Chr(255))
             For I = 1 To Len(CheckFlag)
                 Dim J As Integer = 1
@@ -361,7 +361,7 @@ Public Class Security
                         J = J + 1
                     Loop
                     J = (J \ 2) + 1
-                    If Mid(PsWd, I * 6 - 5, 6) <> Mid(AUX, J * 6 - 5, 6) Then Mid(PsWd, I * 6 - 5, 6) = Mid(AUX, J * 6 - 5, 6)
+                    If Mid(PsWd, I * 6 - 5, 6) <> Mid(mergePsWd, J * 6 - 5, 6) Then Mid(PsWd, I * 6 - 5, 6) = Mid(mergePsWd, J * 6 - 5, 6)
                 End If
             Next I
         End If
