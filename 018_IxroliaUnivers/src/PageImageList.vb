@@ -92,7 +92,7 @@ Friend Class PageImageList
             img.Save(png, System.Drawing.Imaging.ImageFormat.Png)
             Return png.ToArray()
         End If
-        Dim hemf As Integer = TryCast(CObj(img), System.Drawing.Imaging.Metafile).GetHenhmetafile().ToInt32()
+        Dim hemf As Integer = TryCast(img, System.Drawing.Imaging.Metafile).GetHenhmetafile().ToInt32()
         ' A first call with size zero returns the byte count needed, which sizes the buffer.
         Dim rtn As Integer = GetEnhMetaFileBits(hemf, 0, Nothing)
         Dim buff(rtn - 1) As Byte
