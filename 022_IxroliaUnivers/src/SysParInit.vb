@@ -170,7 +170,7 @@ Module SysParInit
                 'decrement new on-line station number
                 If cur_user_num > Byte.MinValue Then
                     cur_user_num -= CByte(1)
-                    FilePut(sys_filenumber, CByte(cur_user_num), 49)
+                    FilePut(sys_filenumber, cur_user_num, 49)
                 End If
             End If
 
