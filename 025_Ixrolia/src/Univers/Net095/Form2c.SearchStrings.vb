@@ -4,7 +4,7 @@ Partial Public Class Form2c
 
     Private Sub txt_srch_string1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_string1.Leave
         txt_srch_string1.BackColor = Color.White
-        Dim old_value, temp_value, fp As String
+        Dim temp_filename, temp_value, fp As String
         ' The stored value is padded with Chr(0), so only the part before the first null is
         ' compared with the box text. For example, "ABC" followed by 26 nulls compares as "ABC".
         If InStr(form1.selfil_srch_string(0), Chr(0)) <> 0 Then
@@ -22,8 +22,8 @@ Partial Public Class Form2c
         temp_value = Routines.Pad_With_Nulls(txt_srch_string1.Text, 29)
         form1.selfil_srch_string(0) = temp_value
         ' The temporary name ends in lsn as three digits, so lsn 7 gives "UVBT095.007".
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         ' Binary mode does not truncate an existing file, so deleting first keeps bytes from an
         ' older file out of the read-back.
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
@@ -45,7 +45,7 @@ Partial Public Class Form2c
 
     Private Sub txt_srch_string2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_string2.Leave
         txt_srch_string2.BackColor = Color.White
-        Dim old_value, temp_value, fp As String
+        Dim temp_filename, temp_value, fp As String
         If InStr(form1.selfil_srch_string(1), Chr(0)) <> 0 Then
             temp_value = Mid(form1.selfil_srch_string(1), 1, InStr(form1.selfil_srch_string(1), Chr(0)) - 1)
         Else
@@ -55,8 +55,8 @@ Partial Public Class Form2c
         something_changed = True
         temp_value = Routines.Pad_With_Nulls(txt_srch_string2.Text, 29)
         form1.selfil_srch_string(1) = temp_value
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 172))
@@ -70,7 +70,7 @@ Partial Public Class Form2c
 
     Private Sub txt_srch_string3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_string3.Leave
         txt_srch_string3.BackColor = Color.White
-        Dim old_value, temp_value, fp As String
+        Dim temp_filename, temp_value, fp As String
         If InStr(form1.selfil_srch_string(2), Chr(0)) <> 0 Then
             temp_value = Mid(form1.selfil_srch_string(2), 1, InStr(form1.selfil_srch_string(2), Chr(0)) - 1)
         Else
@@ -80,8 +80,8 @@ Partial Public Class Form2c
         something_changed = True
         temp_value = Routines.Pad_With_Nulls(txt_srch_string3.Text, 29)
         form1.selfil_srch_string(2) = temp_value
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 205))
@@ -95,7 +95,7 @@ Partial Public Class Form2c
 
     Private Sub txt_srch_string4_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_string4.Leave
         txt_srch_string4.BackColor = Color.White
-        Dim old_value, temp_value, fp As String
+        Dim temp_filename, temp_value, fp As String
         If InStr(form1.selfil_srch_string(3), Chr(0)) <> 0 Then
             temp_value = Mid(form1.selfil_srch_string(3), 1, InStr(form1.selfil_srch_string(3), Chr(0)) - 1)
         Else
@@ -105,8 +105,8 @@ Partial Public Class Form2c
         something_changed = True
         temp_value = Routines.Pad_With_Nulls(txt_srch_string4.Text, 29)
         form1.selfil_srch_string(3) = temp_value
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 238))
@@ -120,7 +120,7 @@ Partial Public Class Form2c
 
     Private Sub txt_srch_string5_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_srch_string5.Leave
         txt_srch_string5.BackColor = Color.White
-        Dim old_value, temp_value, fp As String
+        Dim temp_filename, temp_value, fp As String
         If InStr(form1.selfil_srch_string(4), Chr(0)) <> 0 Then
             temp_value = Mid(form1.selfil_srch_string(4), 1, InStr(form1.selfil_srch_string(4), Chr(0)) - 1)
         Else
@@ -130,8 +130,8 @@ Partial Public Class Form2c
         something_changed = True
         temp_value = Routines.Pad_With_Nulls(txt_srch_string5.Text, 29)
         form1.selfil_srch_string(4) = temp_value
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 271))
@@ -148,7 +148,7 @@ Partial Public Class Form2c
     ''' </summary>
     Private Sub cbo_srch_line1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         something_changed = True
-        Dim old_value, fp As String
+        Dim temp_filename, fp As String
         cbo_srch_line1.BackColor = Color.White
         ' Bit &H8 is kept as a flag beside the relation in the low bits. Index 0 keeps only that
         ' bit, index 1 sets relation 1 and index 2 or above sets relation 2, each keeping the
@@ -173,8 +173,8 @@ Partial Public Class Form2c
                 End If
             End If
         End If
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 138))
@@ -190,7 +190,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_line2_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         something_changed = True
-        Dim old_value, fp As String
+        Dim temp_filename, fp As String
         cbo_srch_line2.BackColor = Color.White
         If cbo_srch_line2.SelectedIndex = 0 Then
             form1.selfil_srch_relation(1) = form1.selfil_srch_relation(1) And &H8
@@ -209,8 +209,8 @@ Partial Public Class Form2c
                 End If
             End If
         End If
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 171))
@@ -224,7 +224,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_line3_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         something_changed = True
-        Dim old_value, fp As String
+        Dim temp_filename, fp As String
         cbo_srch_line3.BackColor = Color.White
         If cbo_srch_line3.SelectedIndex = 0 Then
             form1.selfil_srch_relation(2) = form1.selfil_srch_relation(2) And &H8
@@ -243,8 +243,8 @@ Partial Public Class Form2c
                 End If
             End If
         End If
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 204))
@@ -258,7 +258,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_line4_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         something_changed = True
-        Dim old_value, fp As String
+        Dim temp_filename, fp As String
         cbo_srch_line4.BackColor = Color.White
         If cbo_srch_line4.SelectedIndex = 0 Then
             form1.selfil_srch_relation(3) = form1.selfil_srch_relation(3) And &H8
@@ -277,8 +277,8 @@ Partial Public Class Form2c
                 End If
             End If
         End If
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 237))
@@ -292,7 +292,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_line5_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         something_changed = True
-        Dim old_value, fp As String
+        Dim temp_filename, fp As String
         cbo_srch_line5.BackColor = Color.White
         If cbo_srch_line5.SelectedIndex = 0 Then
             form1.selfil_srch_relation(4) = form1.selfil_srch_relation(4) And &H8
@@ -311,8 +311,8 @@ Partial Public Class Form2c
                 End If
             End If
         End If
-        old_value = "UVBT095." & Format(form1.lsn, "000")
-        fp = form1.MyPath & "\" & old_value
+        temp_filename = "UVBT095." & Format(form1.lsn, "000")
+        fp = form1.MyPath & "\" & temp_filename
         If IO.File.Exists(fp) Then IO.File.Delete(fp)
         FileOpen(2, fp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
         FilePut(2, Mid(temp_selfil_line, 1, 270))
