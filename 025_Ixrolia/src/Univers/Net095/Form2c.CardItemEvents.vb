@@ -5,7 +5,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_card_type4_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_srch_card_type4.SelectedValueChanged
         Dim temp_filename As String
-        Dim offset As Byte
+        Dim new_card_type As Byte
         Dim x As Object
 
         ' One work file per lsn, e.g. lsn 7 gives "UVBT095.007".
@@ -34,8 +34,8 @@ Partial Public Class Form2c
                 FilePut(2, Mid(temp_selfil_line, 1, 234))
                 ' Stored as one raw byte, so picking "3 ..." writes byte 3, not the character "3".
                 ' The Asc comparisons below read it the same way.
-                offset = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
-                FilePut(2, offset)
+                new_card_type = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
+                FilePut(2, new_card_type)
                 FilePut(2, Mid(empty_srch_line, 1, 32))
                 FilePut(2, empty_srch_line)
                 ' The last 5 bytes, 301-305, follow the five 33-byte lines that end at 300.
@@ -75,8 +75,8 @@ Partial Public Class Form2c
             End If
             FileOpen(2, form1.MyPath & "\" & temp_filename, OpenMode.Binary)
             FilePut(2, Mid(temp_selfil_line, 1, 234))
-            offset = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
-            FilePut(2, offset)
+            new_card_type = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
+            FilePut(2, new_card_type)
             FilePut(2, Mid(empty_srch_line, 1, 32))
             FilePut(2, Mid(temp_selfil_line, 268, 38))
             Seek(2, 1)
@@ -100,8 +100,8 @@ Partial Public Class Form2c
             End If
             FileOpen(2, form1.MyPath & "\" & temp_filename, OpenMode.Binary)
             FilePut(2, Mid(temp_selfil_line, 1, 234))
-            offset = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
-            FilePut(2, offset)
+            new_card_type = Mid(cbo_srch_card_type4.SelectedItem.ToString, 1, 1)
+            FilePut(2, new_card_type)
             FilePut(2, Mid(empty_srch_line, 1, 32))
             FilePut(2, Mid(temp_selfil_line, 268, 38))
             Seek(2, 1)
@@ -113,7 +113,7 @@ Partial Public Class Form2c
 
     Private Sub cbo_srch_card_type5_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_srch_card_type5.SelectedValueChanged
         Dim temp_filename As String
-        Dim offset As Byte
+        Dim new_card_type As Byte
         Dim x As Object
 
         temp_filename = "UVBT095." & Format(form1.lsn, "000")
@@ -130,8 +130,8 @@ Partial Public Class Form2c
             End If
             FileOpen(2, form1.MyPath & "\" & temp_filename, OpenMode.Binary)
             FilePut(2, Mid(temp_selfil_line, 1, 267))
-            offset = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
-            FilePut(2, offset)
+            new_card_type = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
+            FilePut(2, new_card_type)
             FilePut(2, Mid(empty_srch_line, 1, 32))
             FilePut(2, Mid(temp_selfil_line, 301, 5))
             Seek(2, 1)
@@ -160,8 +160,8 @@ Partial Public Class Form2c
             End If
             FileOpen(2, form1.MyPath & "\" & temp_filename, OpenMode.Binary)
             FilePut(2, Mid(temp_selfil_line, 1, 267))
-            offset = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
-            FilePut(2, offset)
+            new_card_type = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
+            FilePut(2, new_card_type)
             FilePut(2, Mid(empty_srch_line, 1, 32))
             FilePut(2, Mid(temp_selfil_line, 301, 5))
             Seek(2, 1)
@@ -185,8 +185,8 @@ Partial Public Class Form2c
             End If
             FileOpen(2, form1.MyPath & "\" & temp_filename, OpenMode.Binary)
             FilePut(2, Mid(temp_selfil_line, 1, 267))
-            offset = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
-            FilePut(2, offset)
+            new_card_type = Mid(cbo_srch_card_type5.SelectedItem.ToString, 1, 1)
+            FilePut(2, new_card_type)
             FilePut(2, Mid(empty_srch_line, 1, 32))
             FilePut(2, Mid(temp_selfil_line, 301, 5))
             Seek(2, 1)
