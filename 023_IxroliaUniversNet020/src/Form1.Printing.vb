@@ -75,7 +75,7 @@ Partial Public Class Form1
         End Try
     End Sub
     Public Sub Unload_Table()
-        Dim i As Integer = 1, foo As Integer = 0
+        Dim i As Integer = 1
         Try
             FileOpen(1, nc_pathfile, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
             ' FileGet reads as many characters as the buffer holds, so this 48-space buffer moves
