@@ -13,7 +13,7 @@ Partial Public Class Form1
 	''' </summary>
 	Sub Print_Calculations(ByRef sender As Object, ByRef e As Object)
 
-		Dim penWhite As Pen = Nothing
+		Dim blackPen As Pen = Nothing
 
 		Try
 
@@ -32,7 +32,7 @@ Partial Public Class Form1
             count = 0
             leftMargin = 10
             topMargin = 50
-            penWhite = New Pen(Color.Black, 1)
+            blackPen = New Pen(Color.Black, 1)
 
             Do
                 ' Cleared on every pass, so a pass that ends early stops the job unless a later
@@ -42,7 +42,7 @@ Partial Public Class Form1
                 ' Calculate the number of lines per page.
                 linesPerPage = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
 
-                Print_Top_Header_Detail(e, yPos, count, leftMargin, topMargin, penWhite)
+                Print_Top_Header_Detail(e, yPos, count, leftMargin, topMargin, blackPen)
 
                 ' Right header y+4 or so.
                 line = Space(1) & "Line" & Space(2) & "Calc#" & Space(2) & "Description" & Space(2) & "Format" & Space(9) _
@@ -60,13 +60,13 @@ Partial Public Class Form1
                 End If
                 count = count + 1
 
-                ' white line y+6 or so.
+                ' rule y+6 or so.
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
                 what_page_to_print()
 
                 If do_i_print_this_page Then
-                    e.Graphics.DrawLine(penWhite, leftMargin, yPos, _
+                    e.Graphics.DrawLine(blackPen, leftMargin, yPos, _
                         leftMargin + 775, yPos)
                 End If
                 count = count + 1
@@ -171,14 +171,14 @@ Partial Public Class Form1
                     which_to_print = "o" ' no more data, print blank page to print odd page which has data
                 End If
 
-                ' white line at bottom.
+                ' rule at bottom.
                 count = linesPerPage - 1
                 yPos = topMargin + (count * printFont.GetHeight(e.Graphics))
 
                 what_page_to_print()
 
                 If do_i_print_this_page Then
-                    e.Graphics.DrawLine(penWhite, leftMargin, yPos, _
+                    e.Graphics.DrawLine(blackPen, leftMargin, yPos, _
                         leftMargin + 775, yPos)
                 End If
                 count = count + 1
@@ -227,7 +227,7 @@ Partial Public Class Form1
 			' error occurred.
 			MsgBox("Print_Calculations rtn failed: " & ex.ToString)
 		Finally
-			If penWhite IsNot Nothing Then penWhite.Dispose()
+			If blackPen IsNot Nothing Then blackPen.Dispose()
 		End Try
 	End Sub
 
