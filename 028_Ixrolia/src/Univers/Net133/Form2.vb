@@ -198,7 +198,7 @@ Public Class Form2
     ''' </summary>
     Friend Sub Unload_Table()
         Dim ident As Integer = 1
-        Dim nada As String
+        Dim index_rec As String
         Try
             table_save_failed = False
             If table_load_failed Then Throw New IOException("The table file was not read completely, so it was not saved.")
@@ -232,10 +232,10 @@ Public Class Form2
             univers_calc_data_max_tables = ident - 1
             FileClose(1)
             ' ***** Update totals in table-index 
-            nada = form1.tblIdx.indexRec(form1.ul)
-            Mid(nada, 79, 2) = Convert_Integer_to_String(univers_data_max_tables)
-            Mid(nada, 81, 2) = Convert_Integer_to_String(univers_calc_data_max_tables)
-            form1.tblIdx.indexRec(form1.ul) = nada
+            index_rec = form1.tblIdx.indexRec(form1.ul)
+            Mid(index_rec, 79, 2) = Convert_Integer_to_String(univers_data_max_tables)
+            Mid(index_rec, 81, 2) = Convert_Integer_to_String(univers_calc_data_max_tables)
+            form1.tblIdx.indexRec(form1.ul) = index_rec
 
         Catch ex As Exception
             FileClose(1)
