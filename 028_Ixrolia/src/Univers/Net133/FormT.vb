@@ -87,10 +87,10 @@ Public Class FormT
             ud_save = form2.ud
             chk_for_unchecked_srch_fields()
             If form2.flash_error = True Then Exit Sub
-            Dim pretend As String
+            Dim calc_line As String
             ' The first three characters of the item are its code.
-            pretend = "T-Calc " & Mid$(cbo_calculation.SelectedItem, 1, 3)
-            form2.ud_data = pretend
+            calc_line = "T-Calc " & Mid$(cbo_calculation.SelectedItem, 1, 3)
+            form2.ud_data = calc_line
             form2.Process_Done_Logic()
 
             ' ud is restored after Process_Done_Logic so that the list selection and insert use
@@ -109,9 +109,9 @@ Public Class FormT
         Try
             chk_for_unchecked_srch_fields()
             If form2.flash_error = True Then Exit Sub
-            Dim pretend As String
-            pretend = "T-Calc " & Mid$(cbo_calculation.SelectedItem, 1, 3)
-            form2.ud_data = pretend
+            Dim calc_line As String
+            calc_line = "T-Calc " & Mid$(cbo_calculation.SelectedItem, 1, 3)
+            form2.ud_data = calc_line
             form2.Process_Done_Logic()
             Me.Close()
 
