@@ -78,13 +78,13 @@ Public Class FormE
     End Sub
 
     Private Sub rb_change_type_yes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_change_type_yes.CheckedChanged
-        Dim temp_insert As FormType
+        Dim type_dialog As FormType
         Try
 
             If Me.rb_change_type_yes.Checked = True Then
-                temp_insert = New FormType(form2)
-                temp_insert.ShowDialog()
-                temp_insert.Dispose()
+                type_dialog = New FormType(form2)
+                type_dialog.ShowDialog()
+                type_dialog.Dispose()
 
                 If form2.which_type = "E" Then
                     ' Unchecking re-enters this handler, which skips because Checked is now False,
