@@ -58,13 +58,13 @@ Partial Public Class Form1
                 i += 1
 
                 ' ul is kept between calls, so each page carries on where the last one stopped.
-                Dim nmbrOfExpanded As String() = tblIdx.indexList
+                Dim index_list As String() = tblIdx.indexList
                 While i < line_max - 3
 
                     ' Empty entries are skipped without using a row.
-                    If nmbrOfExpanded(ul) <> Nothing Then
+                    If index_list(ul) <> Nothing Then
 
-                        line = nmbrOfExpanded(ul)
+                        line = index_list(ul)
 
                         ptr = line_margin_y + (i * printFont.GetHeight(e.Graphics))
 
@@ -77,7 +77,7 @@ Partial Public Class Form1
 
                     ul += 1
 
-                    If ul > nmbrOfExpanded.GetUpperBound(0) Then
+                    If ul > index_list.GetUpperBound(0) Then
                         ' Clearing line marks the end of the list, and the HasMorePages test below
                         ' depends on it.
                         line = Nothing
