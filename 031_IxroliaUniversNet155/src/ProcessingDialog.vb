@@ -71,13 +71,13 @@ Public Class ProcessingDialog
                 Pos = ReadCount
                 PID = sel.getTextField(1, 2)
                 Dim PSTR As String = Strings.Left(sel.DBuf(1), 3)
-                Dim devfield As Object = New System.Text.StringBuilder
+                Dim devfield As New System.Text.StringBuilder
                 Dim fixed As String = ""
                 For i As Integer = 0 To 4 Step 1
                     ' A card type of 0 ends the key, so at most five fields are used and any after
                     ' the first zero are ignored.
                     If editorForm.ud_data(i).ud_card_type = 0 Then Exit For
-                    Dim frmt As Object = RTrim(Mid(sel.nr_format(CInt(editorForm.ud_data(i).ud_factor_format)), 1, 21))
+                    Dim frmt As String = RTrim(Mid(sel.nr_format(CInt(editorForm.ud_data(i).ud_factor_format)), 1, 21))
                     Select Case editorForm.ud_data(i).ud_factor_type
                         Case 1
                             fixed = sel.getTextField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr).Trim
@@ -93,22 +93,22 @@ Public Class ProcessingDialog
                         Case 2
                             ' Numbers are right-justified with spaces, so a shorter value sorts
                             ' before a longer one, e.g. "  9" before " 10".
-                            fixed = RSet(Format(sel.getIntField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getIntField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                         Case 3
-                            fixed = RSet(Format(sel.getSingleField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getSingleField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                         Case 4
-                            fixed = RSet(Format(sel.getDoubleField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getDoubleField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                         Case 5
-                            fixed = RSet(Format(sel.getByteField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getByteField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                         Case 7
-                            fixed = RSet(Format(sel.getByteField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getByteField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                         Case 9
-                            fixed = RSet(Format(sel.getLongField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), CStr(frmt)), _
+                            fixed = RSet(Format(sel.getLongField(editorForm.ud_data(i).ud_card_type, editorForm.ud_data(i).ud_item_nr), frmt), _
                             editorForm.ud_data(i).ud_format_places)
                     End Select
                     devfield.Append(fixed)
