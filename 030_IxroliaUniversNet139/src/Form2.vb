@@ -112,8 +112,6 @@ Public Class Form2
         Me.Close()
     End Sub
     Private Sub Button_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Save.Click
-        Dim line_nr As Integer = 1
-
         Try
 
             Update_UD_Items_To_Table()
@@ -132,8 +130,6 @@ Public Class Form2
 
     End Sub
     Sub Load_Table()
-
-        Dim line_nr As Integer = 1
 
         Try
 
@@ -161,8 +157,6 @@ Public Class Form2
 
     End Sub
     Sub Unload_Table()
-
-        Dim line_nr As Integer = 1
 
         Try
             ' Open file by overwriting it. 
