@@ -601,7 +601,6 @@ Public Class Form2
 
 #Region " Process Button_Save"
     Private Sub Button_Save_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Save.Click
-        Dim x As Integer = 1
         Try
             Unload_Table()
             MsgBox("Value Procedure Table Data Saved", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Table Saved")
