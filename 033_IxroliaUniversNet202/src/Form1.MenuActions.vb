@@ -233,7 +233,7 @@ Partial Public Class Form1
 
     Sub Process_Copy_Table(ByVal descr As String)
 
-        Dim envnt_base As String
+        Dim source_table As String
         ' 1 after the index entry is added, 2 after the table file is copied, 3 after both copies.
         Dim copy_stage As Integer = 0
 
@@ -242,20 +242,19 @@ Partial Public Class Form1
         Try
             ' The source table number is read before the list is refilled, because selecting the
             ' new entry below moves SelectedItem away from the table being copied.
-            envnt_base = Mid(ListBox1.SelectedItem.ToString, 2, 3)
+            source_table = Mid(ListBox1.SelectedItem.ToString, 2, 3)
             tblIdx.addEntry(ultext, descr)
             copy_stage = 1
             Populate_List_Box()
             ListBox1.SelectedIndex = tblIdx.ptr(ultext)
 
-            Dim table_path_pathfile As String = "U202N" & envnt_base
-            Dim xtable As String = data_path & table_path_pathfile
+            Dim source_file As String = data_path & "U202N" & source_table
             ' Both the table file and its .USR companion are copied to the new number, padded to
             ' three digits, so 7 becomes U202N007.
-            File.Copy(xtable, data_path & "U202N" & Format(ul, "000"))
+            File.Copy(source_file, data_path & "U202N" & Format(ul, "000"))
             copy_stage = 2
-            xtable = xtable & ".USR"
-            File.Copy(xtable, data_path & "U202N" & Format(ul, "000") & ".USR")
+            source_file = source_file & ".USR"
+            File.Copy(source_file, data_path & "U202N" & Format(ul, "000") & ".USR")
             copy_stage = 3
             showEditor()
 
