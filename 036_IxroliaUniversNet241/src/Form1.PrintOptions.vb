@@ -19,7 +19,7 @@ Partial Public Class Form1
 
 #Region " Print Option(s) "
     Public Sub Print_Options(ByRef sender As Object, ByRef e As Object)
-        Dim theBkg As Pen = New Pen(Color.Black, 1)
+        Dim blackPen As Pen = New Pen(Color.Black, 1)
         Try
             Dim LinesPerPage As Single = 0.0
             Dim yPos As Single = 0.0
@@ -30,7 +30,7 @@ Partial Public Class Form1
             ' Set first so an exception still ends the print job.
             e.HasMorePages = False
             LinesPerPage = ((e.MarginBounds.Height / printFont.GetHeight(e.Graphics)))
-            Print_Top_Header_Detail(e, yPos, Count, LeftMargin, TopMargin, theBkg)
+            Print_Top_Header_Detail(e, yPos, Count, LeftMargin, TopMargin, blackPen)
 
             line = Space(1)
             ' Each row's position is TopMargin plus Count rows. Count 2 with a 15-unit font gives
@@ -49,7 +49,7 @@ Partial Public Class Form1
             yPos = TopMargin + (Count * printFont.GetHeight(e.Graphics))
             what_page_to_print()
             If do_i_print_this_page Then
-                e.Graphics.DrawLine(theBkg, LeftMargin, yPos, _
+                e.Graphics.DrawLine(blackPen, LeftMargin, yPos, _
                                 LeftMargin + 775.0F, yPos)
             End If
             Count += 1
@@ -86,7 +86,7 @@ Partial Public Class Form1
             yPos = TopMargin + (Count * printFont.GetHeight(e.Graphics))
             what_page_to_print()
             If do_i_print_this_page Then
-                e.Graphics.DrawLine(theBkg, LeftMargin, yPos, _
+                e.Graphics.DrawLine(blackPen, LeftMargin, yPos, _
                             LeftMargin + 775.0F, yPos)
             End If
             Count += 1
@@ -117,7 +117,7 @@ Partial Public Class Form1
         Catch ex As Exception
             MsgBox("Print_Options rtn failed: " & ex.ToString)
         Finally
-            theBkg.Dispose()
+            blackPen.Dispose()
         End Try
     End Sub
 
