@@ -187,11 +187,9 @@ Public Class Form2
         Dim ui As Integer
         Dim ai, bi, zi As Integer
         Dim bool_no_more_elements, not_found_yet As Boolean
-        Dim row_row_i, col_col_i, ele_ele_i As Integer
+        Dim ele_ele_i As Integer
         Try
             If ListBox1.Items.Count = 0 Then
-                row_row_i = cm_row1 + cm_rb_row - 2
-                col_col_i = cm_col1 + cm_rb_col - 2
                 ele_ele_i = 0
                 ud_cell_element_type(ele_ele_i) = 1
                 ud_cell_element_desc(ele_ele_i) = "0"
