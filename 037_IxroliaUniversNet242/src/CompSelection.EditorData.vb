@@ -198,23 +198,22 @@ Friend Class EditorData
         End Try
     End Sub
     Friend Function Replace_Zero_Until_Period(ByVal arg_str As String)
-        Dim rzu As Integer
-        Dim rzu_str As String
+        Dim position As Integer
+        Dim result As String
 
         Try
-            rzu_str = arg_str
-            rzu = 1
-            For rzu = 1 To 8
+            result = arg_str
+            For position = 1 To 8
                 ' Blanks leading zeros within the first 8 characters. "00012.50" becomes "
                 ' 12.50". Only a "." or a character comparing above "0" ends the scan.
-                If Mid(rzu_str, rzu, 1) = "0" Then
-                    Mid(rzu_str, rzu, 1) = " "
+                If Mid(result, position, 1) = "0" Then
+                    Mid(result, position, 1) = " "
                 End If
-                If Mid(rzu_str, rzu, 1) = "." Or Mid(rzu_str, rzu, 1) > "0" Then
+                If Mid(result, position, 1) = "." Or Mid(result, position, 1) > "0" Then
                     Exit For
                 End If
-            Next rzu
-            Return rzu_str
+            Next position
+            Return result
         Catch errExcept As Exception
             MsgBox("Replace_Zero_Until_Period rtn failed: " & errExcept.ToString)
             ' On any error the input is returned unchanged.
