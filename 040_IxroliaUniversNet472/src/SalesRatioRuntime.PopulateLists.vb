@@ -593,7 +593,7 @@ Partial Public Class SalesRatioRuntime
     End Sub
     Sub Populate_selfil_srch_info()
 
-        Dim icrel As Byte
+        Dim relation As Byte
         Dim i As Integer
         Dim string_to_display As String
         Try
@@ -634,8 +634,8 @@ Partial Public Class SalesRatioRuntime
                 string_to_display = string_to_display & Routines.WipeOut(selfil_srch_string(i)) & " "
                 ' Only the low three bits of the relation count. Values other than 0, 1 and 2 add
                 ' no text.
-                icrel = selfil_srch_relation(i) And 7
-                Select Case icrel
+                relation = selfil_srch_relation(i) And 7
+                Select Case relation
                     Case 0
                         string_to_display = string_to_display & "End"
                     Case 1
