@@ -501,7 +501,7 @@ Print_Counter:
         Dim numeric_item As String
         Dim formatted_numeric_item As String
         Dim non_numeric_size As Integer
-        Dim sc30 As Single
+        Dim single_value As Single
         Dim binary_item As String
         Dim packed_item As String
         Dim assessed_work As String
@@ -630,10 +630,10 @@ Print_Counter:
                             packed_item = Mid(sel.DBuf(srd_card_type),
                                          sel.nf_pos(srd_card_type - 1, srd_item_nr - 1),
                                          sel.nf_size(srd_card_type - 1, srd_item_nr - 1))
-                            sc30 = Routines.Convert_String_to_Single(packed_item)
+                            single_value = Routines.Convert_String_to_Single(packed_item)
 
                             formatted_numeric_item = Prep_Format(srd_data_format)
-                            numeric_item = Format(sc30, formatted_numeric_item)
+                            numeric_item = Format(single_value, formatted_numeric_item)
                             line = line & Prep_Size(numeric_item, srd_data_field_size) & " "
                             '-------------------------------------------------------------
 #End Region
