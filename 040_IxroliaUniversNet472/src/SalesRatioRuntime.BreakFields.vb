@@ -29,42 +29,42 @@ Partial Public Class SalesRatioRuntime
                     Continue For
                 End If
                 ' An unknown type leaves a single blank, which is still padded to 30.
-                Dim t_s As String = " "
+                Dim field_text As String = " "
                 ' The nf_ tables are zero-based, so file and item are reduced by one, while DBuf
                 ' is indexed by file directly.
                 Select Case sel.nf_type(file - 1, item - 1)
                     Case 1
                         'Format Comments
-                        t_s = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
+                        field_text = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
 
                     Case 2
                         'Format Integer
-                        Dim t_st As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
-                        Dim tmp_int As Short = rtn.Convert_String_to_Integer(t_st)
-                        Dim t_r As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        t_s = Format(tmp_int, t_r)
+                        Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
+                        Dim value As Short = rtn.Convert_String_to_Integer(packed_field)
+                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
+                        field_text = Format(value, number_format)
 
                     Case 3
                         'Format Currency & Accounting
-                        Dim t_st As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
-                        Dim t_si As Single = rtn.Convert_String_to_Single(t_st)
-                        Dim t_r As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        t_s = Format(t_si, t_r)
+                        Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
+                        Dim value As Single = rtn.Convert_String_to_Single(packed_field)
+                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
+                        field_text = Format(value, number_format)
 
                     Case 4
                         'Format Double
-                        Dim t_st As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
-                        Dim tmp_dbl As Double = rtn.Convert_String_to_Double(t_st)
+                        Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
+                        Dim value As Double = rtn.Convert_String_to_Double(packed_field)
 
-                        Dim t_r As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        t_s = Format(tmp_dbl, t_r)
+                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
+                        field_text = Format(value, number_format)
 
                     Case 5
                         'Format Boolean
-                        Dim t_B As Byte = Asc(Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1)))
-                        t_s = CStr(t_B)
+                        Dim value As Byte = Asc(Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1)))
+                        field_text = CStr(value)
                 End Select
-                temp_sr_break_fields(srt) = rtn.Pad_With_Nulls(t_s, 30)
+                temp_sr_break_fields(srt) = rtn.Pad_With_Nulls(field_text, 30)
             Next srt
         Catch ex As Exception
             MsgBox("Format_Break_Fields rtn failed: " & ex.ToString)
