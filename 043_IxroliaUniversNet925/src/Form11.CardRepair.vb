@@ -106,7 +106,7 @@ Partial Public Class Form11
                     '           search the cards in series
                     '           ==========================
                     k = 100
-                    For Serieswhich_card = 1 To LastSeriesCard
+                    For SeriesCardNr = 1 To LastSeriesCard
                         ' -1 is True and 0 turns the card off. The If below treats any nonzero
                         ' value as true.
                         ProcessCard = -1
@@ -135,7 +135,7 @@ Partial Public Class Form11
                                 ParcelKeyValue = Chr(CInt(SetNbr)) & PPN & Chr(1) & Chr(which_card)
                             Else
                                 ParcelKeyNum = 1
-                                ParcelKeyValue = Chr(CInt(SetNbr)) & PPN & Chr(Serieswhich_card) & Chr(which_card)
+                                ParcelKeyValue = Chr(CInt(SetNbr)) & PPN & Chr(SeriesCardNr) & Chr(which_card)
                             End If
                             '                   check if record is there
                             '                   ========================
@@ -230,7 +230,7 @@ Partial Public Class Form11
                         '               read next subsequent series card with same ppn
                         '               ==============================================
                         k = 900
-                    Next Serieswhich_card
+                    Next SeriesCardNr
                     If ExitParcelFlag Then Exit For
 
                 Next which_card

@@ -374,7 +374,7 @@ Err100:
 				' Card 1 has no series card column. On that path Space(11) equals the 4 + 3 + 4
 				' characters of spacing and series card here, so print_msg starts at the same
 				' column on both paths.
-				sw.WriteLine(Space(indent) & RSet(Format(Parcel, "#######0"), 8) & Space(3) & RSet(Format(which_card, "#0"), 2) & Space(4) & RSet(Format(Serieswhich_card, "##0"), 3) & Space(4) & print_msg)
+				sw.WriteLine(Space(indent) & RSet(Format(Parcel, "#######0"), 8) & Space(3) & RSet(Format(which_card, "#0"), 2) & Space(4) & RSet(Format(SeriesCardNr, "##0"), 3) & Space(4) & print_msg)
 			End If
 		Catch ex As Exception
 			MsgBox("DG_PrintLine rtn failed: " & ex.ToString())
@@ -399,7 +399,7 @@ Err100:
 	Public Sub CMC_PrintLine()
 		
 		Try
-			sw.WriteLine(Space(indent) & RSet(Format(Parcel, "#######0"), 8) & Space(3) & LCI & Space(3) & RSet(Format(which_card, "#0"), 2) & Space(4) & RSet(Format(Serieswhich_card, "##0"), 3) & Space(4))
+			sw.WriteLine(Space(indent) & RSet(Format(Parcel, "#######0"), 8) & Space(3) & LCI & Space(3) & RSet(Format(which_card, "#0"), 2) & Space(4) & RSet(Format(SeriesCardNr, "##0"), 3) & Space(4))
 		Catch ex As Exception
 			MsgBox("CMC_PrintLine rtn failed: " & ex.ToString())
 		End Try
@@ -425,7 +425,7 @@ Err100:
 	
 	
 	Public Sub ReadBRecord()
-		num_series_card = Serieswhich_card
+		num_series_card = SeriesCardNr
 		b_which_card = which_card
 		u011_low_value = ParcelKeyValue
 		op_code = 5
@@ -440,7 +440,7 @@ Err100:
 	End Sub
 	
 	Public Sub WriteBRecord()
-		num_series_card = Serieswhich_card
+		num_series_card = SeriesCardNr
 		b_which_card = which_card
 		u011_low_value = ParcelKeyValue
 		op_code = 5

@@ -212,7 +212,7 @@ Partial Public Class Form11
 			EOFile = 0
 			temp_selfil_line = StrDup(305, Chr(0))
 			b_series_card_present = False
-			form1.rtn.Btrieve_Special_Insert(Abort, EOFile, u011_key_nr, u011_low_value, temp_selfil_line, Serieswhich_card, b_series_card_present, which_card, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, PPN)
+			form1.rtn.Btrieve_Special_Insert(Abort, EOFile, u011_key_nr, u011_low_value, temp_selfil_line, SeriesCardNr, b_series_card_present, which_card, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, Parcel, PPN)
 			If Abort Then
 				MsgBox("Btrieve Abort")
 				Exit Sub

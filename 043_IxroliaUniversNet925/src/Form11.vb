@@ -127,7 +127,7 @@ Partial Public Class Form11
     Private MaxComObyCard As Integer
     Private CardxPPN As Long
     Private ProcessCard As Integer
-    Private Serieswhich_card As Integer
+    Private SeriesCardNr As Integer
     Private LCI As String
     Private ExitParcelFlag As Integer
     Private PPN As String

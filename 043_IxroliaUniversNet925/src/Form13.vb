@@ -52,7 +52,7 @@ Public Class Form13
     Dim CardxPPN
     Dim CardxPPN_Double As Double
     Dim ProcessCard As Integer
-    Dim Serieswhich_card As Integer
+    Dim SeriesCardNr As Integer
     Dim LCI As String
     Dim ExitParcelFlag As Integer
     Dim PPN As String
@@ -480,7 +480,7 @@ print_bottom_error:
     Public Sub ReadBRecord()
 
         Try
-            num_series_card = Serieswhich_card
+            num_series_card = SeriesCardNr
             b_which_card = which_card
             u011_low_value = ParcelKeyValue
             op_code = 5        '8=get_first, 13=get_last, 5=get_equal
