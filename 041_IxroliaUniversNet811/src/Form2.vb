@@ -664,10 +664,8 @@ Public Class Form2
                 lb_srch_item_nr1.EndUpdate()
                 If ud_card_type > 0 And ud_card_type < 10 Then
                     Dim z As Integer 'array sub
-                    Dim zz As Integer 'nc_max_card_factors
                     lb_srch_item_nr1.BeginUpdate()
-                    zz = main_form.nc_max_card_factors(ud_card_type - 1) 'max card factors for selected card
-                    For z = 1 To zz
+                    For z = 1 To main_form.nc_max_card_factors(ud_card_type - 1) 'max card factors for selected card
                         ' Entry z - 1 is item z, which the SetSelected below relies on.
                         lb_srch_item_nr1.Items.Add(Format(z, "##0") & " " & main_form.nf_name(ud_card_type - 1, z - 1))
                     Next
