@@ -402,22 +402,22 @@ Public Class Form1
     End Sub
 
     Private Sub DeleteRequest()
-        Dim request As MsgBoxResult
-        Dim response As MsgBoxStyle
-        Dim current_pgm_owner As Byte
+        Dim answer As MsgBoxResult
+        Dim style As MsgBoxStyle
+        Dim lock_station As Byte
         Dim univers_data_file_name As String
 
         ultext = Mid(ListBox1.SelectedItem.ToString, 2, 3)
         ul = CInt(ultext)
 
         ' DefaultButton2 makes No the default, so pressing Enter does not delete.
-        response = MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2
-        request = MsgBox("OK to Delete Export Specification number " & ultext & "?", response, "Delete Confirmation")
-        If request = MsgBoxResult.Yes Then
-            ' lockCheck gives the session holding this table. Deletion goes ahead only when that
-            ' is 0 or this session's lsn.
-            current_pgm_owner = tblIdx.lockCheck(ultext)
-            If current_pgm_owner = 0 Or current_pgm_owner = lsn Then
+        style = MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2
+        answer = MsgBox("OK to Delete Export Specification number " & ultext & "?", style, "Delete Confirmation")
+        If answer = MsgBoxResult.Yes Then
+            ' lockCheck gives the station holding this table. Deletion goes ahead only when that
+            ' is 0 or this station's lsn.
+            lock_station = tblIdx.lockCheck(ultext)
+            If lock_station = 0 Or lock_station = lsn Then
                 If tblIdx.lockIndex Then
                     tblIdx.deleteEntry(ultext)
                     ' The item is removed directly rather than by repopulating the list.
