@@ -104,7 +104,7 @@ Public Class Form2
         End If
         form1.Activate()        'Fix refreshing of form1 after form 2 is closed
         ' The lock is released only once the close goes ahead.
-        form1.tblIdx.unlockEntry(form1.ultext)
+        form1.tblIdx.unlockEntry(Mid(univers_data_file_id, 6))
         form1.Populate_List_Box()
     End Sub
 
@@ -232,10 +232,10 @@ Public Class Form2
             univers_calc_data_max_tables = ident - 1
             FileClose(1)
             ' ***** Update totals in table-index 
-            index_rec = form1.tblIdx.indexRec(form1.ul)
+            index_rec = form1.tblIdx.indexRec(Mid(univers_data_file_id, 6))
             Mid(index_rec, 79, 2) = Convert_Integer_to_String(univers_data_max_tables)
             Mid(index_rec, 81, 2) = Convert_Integer_to_String(univers_calc_data_max_tables)
-            form1.tblIdx.indexRec(form1.ul) = index_rec
+            form1.tblIdx.indexRec(Mid(univers_data_file_id, 6)) = index_rec
 
         Catch ex As Exception
             FileClose(1)

@@ -51,7 +51,7 @@ Public Class Form3
                 Exit Sub
             End If
         End If
-        If editor IsNot Nothing Then form1.tblIdx.unlockEntry(form1.ultext)
+        If editor IsNot Nothing Then form1.tblIdx.unlockEntry(Mid(editor.univers_data_file_id, 6))
     End Sub
 
     Private Sub Populate_List_Box()
