@@ -314,6 +314,64 @@ Public Class Net133Tests
     End Sub
 
     <Fact>
+    Public Sub CommandsOnAnotherReportLeaveTheOpenEditorsReportAlone()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            AddReport(list, "001", "First")
+            AddReport(list, "002", "Second")
+            Dim second As String = ReportFile(uv, "U133N002")
+            ' A cancelled rename of 002 while the editor, then the calculations, are open on 001.
+            For Each open As ToolStripMenuItem In {list.ModifyMenuItem, list.CalculationsMenuItem}
+                list.ListBox1.SelectedIndex = 0
+                open.PerformClick()
+                list.ListBox1.SelectedIndex = 1
+                Using New Driver("Cancel")
+                    list.RenameMenuItem.PerformClick()
+                End Using
+                list.OwnedForms.Last.Close()
+                Assert.Equal(0, CInt(list.tblIdx.lockCheck("001")))
+            Next
+            ' Export, print and import of 002, each while the editor holds an unsaved line in 001.
+            list.PrintDocument1.PrintController = New PageCounter
+            Dim commands As Action() = {
+                Sub()
+                    Using New Driver("Yes", "OK")
+                        list.ExportMenuItem.PerformClick()
+                    End Using
+                End Sub,
+                Sub()
+                    Using New Driver("Yes", "OK")
+                        list.PrintToolStripMenuItem.PerformClick()
+                    End Using
+                End Sub,
+                Sub()
+                    Using New Driver(OpenFile(uv.z_data_path.Replace("\", "/") & "U133N002.EXT"), "Yes", "OK")
+                        list.ImportMenuItem.PerformClick()
+                    End Using
+                End Sub}
+            For Each command As Action In commands
+                list.ListBox1.SelectedIndex = 0
+                list.ModifyMenuItem.PerformClick()
+                Dim editor As Form2 = Owned(Of Form2)(list)
+                editor.univers_data(2) = StrDup(48, Chr(0))
+                editor.ud = 2 : editor.ud_start_row = 2 : editor.ud_start_col = 1 : editor.ud_item_type = "C" : editor.ud_data = "NOT SAVED YET"
+                editor.Process_Done_Logic()
+                list.ListBox1.SelectedIndex = 1
+                command()
+                Assert.Equal(second, ReportFile(uv, "U133N002"))
+                Assert.EndsWith("U133N001", editor.univers_data_pathfile)
+                Using New Driver("OK")
+                    editor.Button_Save.PerformClick()
+                End Using
+                editor.Close()
+                Assert.Contains("NOT SAVED YET", ReportFile(uv, "U133N001"))
+                Assert.Equal(Chr(2) & Chr(0) & Chr(0) & Chr(0), Mid(list.tblIdx.indexRec("001"), 79, 4))
+                Assert.Equal(Chr(1) & Chr(0) & Chr(0) & Chr(0), Mid(list.tblIdx.indexRec("002"), 79, 4))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheSummaryAndOneReportsDefinition()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

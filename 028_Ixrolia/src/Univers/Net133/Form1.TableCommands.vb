@@ -43,7 +43,7 @@ Partial Public Class Form1
         Else
             ' The editor that is already open is brought forward; the new selection is not loaded
             ' into it.
-            editorForm.Activate()
+            OwnedForms.First(Function(f) CStr(f.Tag) = "Form2").Activate()
         End If
     End Sub
     Private Sub MenuMinimizeStateChanged(ByVal mdiParentState As FormWindowState) Handles UniversMenu.MinimizeStateChange
@@ -350,11 +350,9 @@ Partial Public Class Form1
                 MsgBox("Export Canceled")
                 Exit Sub
             End If
-            ' An editor already open is reused, so Load_Table below loads the selected entry into
-            ' that same instance.
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
-            End If
+            ' A new hidden editor takes the selected entry, so an open editor keeps its own table
+            ' and unsaved edits.
+            editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
             ul = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
             univers_index_max_data_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 79, 2))
             univers_index_max_calc_rcds = Routines.Convert_String_to_Integer(Mid(tblIdx.indexRec(ul), 81, 2))
@@ -417,9 +415,7 @@ Partial Public Class Form1
         Dim input As New OpenFileDialog
 
         Try
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
-            End If
+            editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
             univers_import_external_pathfile = data_path
             If univers_import_external_pathfile = Nothing Then
                 input.InitialDirectory = Me.InitialDirectory
@@ -550,10 +546,8 @@ Partial Public Class Form1
         Dim doprint As DialogResult
         Try
             ' Hidden instances are created when not open so page printing has forms to draw from.
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
-
-            End If
+            ' The editor is always a new one, so an open editor keeps its own table and edits.
+            editorForm = New Form2(Me, False) 'MUST be in this order - Me MUST BE BEFORE FALSE
             If formNotOpen("Form3") Then
                 calcsForm = New Form3(Me)
             End If
