@@ -6,8 +6,8 @@ Partial Public Class Form3
 
     ''' <summary>
     ''' Reads the compiled script into univers_data and collects label lines ("L") and include lines
-    ''' ("(") into their own lists. The three counts are set only after the whole file has been
-    ''' read.
+    ''' ("(") into their own lists. The three counts are set once reading stops, also when a limit
+    ''' or an error ends it early.
     ''' </summary>
     Public Sub Load_Data_Table()
 
@@ -86,8 +86,9 @@ Partial Public Class Form3
         Catch exc As Exception
             MsgBox("Load_Data_Table rtn failed: " & exc.ToString)
         Finally
-            ' u was incremented once per record read, so this is the record count. A file holding
-            ' only the header gives 0 lines, 0 labels and 0 includes.
+            ' u was incremented once per record read, so this is the record count, less a record that
+            ' hit the label or include limit. A file holding only the header gives 0 lines, 0 labels
+            ' and 0 includes.
             univers_data_max_tables = u - 1
             udl_max = _universDataLabelIndex - 1
             udi_max = udi - 1
