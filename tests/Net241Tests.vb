@@ -268,4 +268,40 @@ Public Class Net241Tests
             Assert.Equal(1, detail.Pages)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PrintFromThePreviewPrintsTheSummaryAgain()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            Dim printed As New PageCounter, passes As Integer = 0, sent As Boolean, boxes As New List(Of String)
+            AddHandler list.PrintDocument1.EndPrint, Sub() passes += 1
+            list.ListBox1.SelectedIndex = -1
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   If passes = 0 Then Exit Sub
+                                   ' a box the print from the preview raises: keep its text and close it
+                                   For Each f As Form In Application.OpenForms
+                                       Dim msg = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If msg IsNot Nothing Then boxes.Add(CStr(msg.GetValue(f))) : f.Close() : Exit Sub
+                                   Next
+                                   Dim p As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog).FirstOrDefault
+                                   If p Is Nothing OrElse sent Then Exit Sub
+                                   sent = True
+                                   ' the dialog's Print button prints the document again
+                                   p.BeginInvoke(New MethodInvoker(Sub()
+                                                                       p.Document.PrintController = printed
+                                                                       p.Document.Print()
+                                                                       p.Close()
+                                                                   End Sub))
+                               End Sub
+            t.Start()
+            Using New Answerer("Yes")
+                list.PrintPreviewToolStripMenuItem.PerformClick()
+            End Using
+            t.Dispose()
+            Assert.Equal(2, passes)
+            Assert.Empty(boxes)
+            Assert.Equal(1, printed.Pages)
+        End Using
+    End Sub
 End Class

@@ -53,6 +53,15 @@ Partial Public Class Form1
         End Try
     End Sub '(end of Update_UD_Parm_Items_From_Table_2)
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, _
+       ByVal e As System.Drawing.Printing.PrintEventArgs) _
+       Handles PrintDocument1.BeginPrint
+        ' Every pass, the preview's and a print from the preview, starts at page 1 and the first table.
+        If which_to_print = "s" Then ul = 0
+        print_page_count = 1
+        what_page_am_i_on = 1
+    End Sub
+
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, _
        ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
        Handles PrintDocument1.PrintPage
