@@ -296,6 +296,19 @@ Public Class Net471Tests
         Assert.Equal(5, AscW(DataFile(uv, "U471NX70.USR")(0)))
     End Sub
     <Fact>
+    Public Sub RunHandsTheIndexLockBackToTheListWhenTheReportCloses()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            OpenRun(list).Button_Quit.PerformClick()
+            ' the list still holds the index, so another station is kept out while it stays open
+            Assert.Equal(CInt(uv.z_lsn), AscW(DataFile(uv, "U471NX70.USR")(0)))
+            ' closing the list with the report still open frees the index
+            OpenRun(list)
+            list.Close()
+        End Using
+        Assert.Equal(0, AscW(DataFile(uv, "U471NX70.USR")(0)))
+    End Sub
+    <Fact>
     Public Sub RunDerivesTheBreakPointsFromTheSalesWhenTheBreakIsAll()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         ' break on LCI (text), All = Yes: the ranges come from the sorted values of the sales

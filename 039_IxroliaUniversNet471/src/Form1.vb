@@ -340,9 +340,6 @@ Public Class Form1
             ' Characters 2–4 of a list item are the three-digit table number. Every handler that
             ' reads the selection depends on this layout.
             srl = CInt(Mid(ListBox1.SelectedItem.ToString, 2, 3))
-            ' The index lock is released before the report runs. From here on this station no
-            ' longer holds it.
-            Call Unlock_Sales_Ratio_Index()
             FileOpen(3, rtn.SysParName, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.Shared)
             ' Each station has its own slot in the system parameter file, 200 bytes apart. For lsn
             ' 3 the slot starts at (3 * 50 + 50) * 4 + 1 = 801. The slot gets a flag byte of 1,
@@ -354,7 +351,11 @@ Public Class Form1
             ' The report window is found among owned forms by its Tag "Net472". If it is already
             ' open it is only activated and is not given the new srl.
             If (formNotOpen("Net472")) Then
+                ' The index lock is released before the report runs, so the report can take it;
+                ' Run_Report_Closed takes it back when the report closes.
+                Call Unlock_Sales_Ratio_Index()
                 runForm = New Ixrolia.Univers.Net472.SalesRatioRuntime(rtn, srl, sel.selfil_mods)
+                AddHandler runForm.FormClosed, AddressOf Run_Report_Closed
                 Me.AddOwnedForm(runForm)
                 runForm.Show()
             Else
@@ -362,6 +363,14 @@ Public Class Form1
             End If
         Else
             MsgBox("No Selfil has been selected.", MsgBoxStyle.Exclamation, "No Selfil Selection")
+        End If
+    End Sub
+    Private Sub Run_Report_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+        ' The report frees the index lock as it closes. While this form stays open it takes the
+        ' lock back, and closes if another station got it first.
+        If e.CloseReason = CloseReason.UserClosing Then
+            Call Load_Table()
+            If sales_ratio_in_use_flag Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         End If
     End Sub
     Private Sub Button_Run_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Run.Click
