@@ -196,7 +196,7 @@ Partial Public Class SalesRatioRuntime
         '-------------------------------------------------------
 
         '  Mandatory Portion of Query
-        srl = 1
+        srl = u011_sales_ratio_report
 
         'the rest of these may be optional - used in most generic runtime systems
         TotalAssessedValue = 0          'total assessed value reported on report
@@ -443,7 +443,7 @@ Print_Counter:
                 End If
                 linesPrinted += 1
                 ' The footer shows the table number srl as three digits and the first 40
-                ' characters of its title. srl is set to 1 in BeginPrint.
+                ' characters of its title. srl is set to the run's table in BeginPrint.
                 line = "  " & Format(srl, "000") & "  -  " & Routines.WipeOut(Mid(sales_ratio_line(srl), 1, 40)) & Space(61) & "Page " & Format(print_page_count, "##")
                 yPos = yPosOfDetailItem + (linesPrinted * printFont.GetHeight(e.Graphics))
                 what_page_to_print()
