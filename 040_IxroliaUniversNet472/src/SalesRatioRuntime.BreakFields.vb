@@ -32,6 +32,8 @@ Partial Public Class SalesRatioRuntime
                 Dim field_text As String = " "
                 ' The nf_ tables are zero-based, so file and item are reduced by one, while DBuf
                 ' is indexed by file directly.
+                ' Numbers are kept plain, without their display format, because the break ranges
+                ' read them back through Val, which stops at a thousands separator.
                 Select Case sel.nf_type(file - 1, item - 1)
                     Case 1
                         'Format Comments
@@ -42,14 +44,14 @@ Partial Public Class SalesRatioRuntime
                         Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
                         Dim value As Short = rtn.Convert_String_to_Integer(packed_field)
                         Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        field_text = Format(value, number_format)
+                        field_text = Str(value)
 
                     Case 3
                         'Format Currency & Accounting
                         Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
                         Dim value As Single = rtn.Convert_String_to_Single(packed_field)
                         Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        field_text = Format(value, number_format)
+                        field_text = Str(value)
 
                     Case 4
                         'Format Double
@@ -57,7 +59,7 @@ Partial Public Class SalesRatioRuntime
                         Dim value As Double = rtn.Convert_String_to_Double(packed_field)
 
                         Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
-                        field_text = Format(value, number_format)
+                        field_text = Str(value)
 
                     Case 5
                         'Format Boolean
