@@ -81,14 +81,14 @@ Partial Public Class SalesRatioRuntime
                 Select Case SalesInStudy
                     Case 1 To 25
                         mean05 = "B"
-                        Call RatiosAboutMean()
+                        Call RatiosAboutMean(FirstRecord)
                         Dim Mean05Upper10 As String = " "
                         Call DirectNormalityLookup(SalesInStudy, RatiosLTMean, RatiosGTMean, Mean05Upper10)
                         med05 = Mean05Upper10
 
                     Case 26 To 99
                         mean05 = "B"
-                        Call RatiosAboutMean()
+                        Call RatiosAboutMean(FirstRecord)
                         If RatiosLTMean < RatiosGTMean Then
                             NumSmallerRatios2 = RatiosLTMean + RatiosEQMean * 0.5
                         Else
@@ -127,12 +127,12 @@ Partial Public Class SalesRatioRuntime
         End Try
     End Sub
 	'used for breaks of 1-99
-	Sub RatiosAboutMean()
+	Sub RatiosAboutMean(Optional ByVal FirstRecord As Integer = 1)
 		' The counters are only incremented here, so they must be zero before the call.
 		Dim xx As Integer
 		Try
 			Dim RatioInFile As Single
-			For xx = 1 To SalesInStudy
+			For xx = FirstRecord To FirstRecord + SalesInStudy - 1
 				' The xx-th ratio sits at byte 1, 6, 11 and so on in file 16, which must already
 				' be open.
 				Seek(16, (((xx - 1) * 5) + 1))
