@@ -111,6 +111,29 @@ Public Class Net811Tests
     End Sub
 
     <Fact>
+    Public Sub ATableOfOnlyItsHeaderKeepsTheHeaderWhenSavedAgain()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As New Form1(uv, Nothing)
+            list.Show()
+            AddTable(list, "007", "Values")
+            Dim editor As Form2 = CType(list.OwnedForms.Single(), Form2)
+            Using New Answerer("Yes", "OK")
+                editor.Button_Delete.PerformClick()
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+            list.ModifyMenuItem.PerformClick()
+            editor = CType(list.OwnedForms.Single(), Form2)
+            Using New Answerer("OK")
+                editor.Button_Save.PerformClick()
+            End Using
+            editor.Close()
+        End Using
+        Assert.Equal(uv.z_ver & uv.z_user & Chr(0) & Chr(0) & "  UNIVERS -- (c) 1986 --" & Space(4), _
+                     IO.File.ReadAllText(uv.z_data_path & "U811N007", Text.Encoding.GetEncoding(1252)))
+    End Sub
+
+    <Fact>
     Public Sub SummaryListsEveryTableFromTheFirst()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As New Form1(uv, Nothing)

@@ -245,6 +245,10 @@ Public Class Form2
                 End While
                 univers_data_max_tables = next_input_ud - 1
             Else
+                If LOF(1) = 36 Then
+                    univers_data_first_buffer = Space(36)
+                    FileGet(1, univers_data_first_buffer)
+                End If
                 univers_data_max_tables = 0
             End If
         Catch ex As Exception
