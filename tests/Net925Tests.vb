@@ -237,6 +237,21 @@ Public Class Net925Tests
     End Sub
 
     <Fact>
+    Public Sub MunisFtpSampleButtonShowsItsUsage()
+        Dim out As New IO.StringWriter
+        Dim was As IO.TextWriter = Console.Out
+        Console.SetOut(out)
+        Try
+            Using munis As New Form12(Nothing)
+                GetType(Form12).GetMethod("Button1_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(munis, {Nothing, EventArgs.Empty})
+            End Using
+        Finally
+            Console.SetOut(was)
+        End Try
+        Assert.StartsWith("USAGE:", out.ToString())
+    End Sub
+
+    <Fact>
     Public Sub ClosingLeavesALockHeldByAnotherStation()
         Dim uv As Routines = SignedOn()
         Dim sys As Byte() = IO.File.ReadAllBytes(uv.SysParName)

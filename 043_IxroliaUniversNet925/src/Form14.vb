@@ -420,7 +420,7 @@ Public Class Form12
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs)
-        Dim Args(1) As String
+        Dim Args() As String = {}
         Main(Args)
     End Sub
 
