@@ -15,6 +15,14 @@ Public Class Net243Tests
         Using extract As New Ixrolia.Univers.Net232.ProcessingDialog(uv, mx, sel)
             extract.Extract(uv.z_data_path & "mdsada.dat")
         End Using
+        ' The card files this process holds open, as the fd links show them.
+        Dim held = Function()
+                       Dim ls As Process = Process.Start(New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                       Dim links As String = ls.StandardOutput.ReadToEnd()
+                       ls.WaitForExit()
+                       Return links.Split(vbLf).Count(Function(l) l.Contains(uv.z_data_path.TrimEnd("\"c) & "/U020NB"))
+                   End Function
+        Dim heldBefore As Integer = held()
         Using valuation As New MarketValuation(uv)
             valuation.Show()
             valuation.TextBoxParcel.Text = "0101-001"
@@ -23,6 +31,7 @@ Public Class Net243Tests
             valuation.CheckBoxPost.Checked = True
             valuation.OK_Button.PerformClick()
             Assert.Contains("<COMP_PARCEL_ID_1>", valuation.TextBox1.Text)
+            Assert.Equal(heldBefore, held())
         End Using
         Dim answer As New Xml.XmlDocument
         Dim abort, eof, maxRecs, notFound, present As Object

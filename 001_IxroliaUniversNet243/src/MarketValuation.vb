@@ -281,6 +281,10 @@ Public Class MarketValuation
         Next
         updateBaseCard(baseRec, subjBASE)
         updateOtherCard(valuRec, subjVALU, VALU)
+        subjBASE.Close()
+        subjVALU.Close()
+        compsBASE.Close()
+        compsRBLD.Close()
     End Sub
 
 
