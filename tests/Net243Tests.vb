@@ -35,12 +35,19 @@ Public Class Net243Tests
         End Using
         Dim answer As New Xml.XmlDocument
         Dim abort, eof, maxRecs, notFound, present As Object
-        uv.card_type(0) = 1 : uv.card_type(1) = 9
+        uv.card_type(0) = 1 : uv.card_type(1) = 9 : uv.card_type(2) = 3
         uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0101-001", 30), maxRecs, notFound, 1, present)
         Dim market As Double = Routines.Convert_String_to_Double(Mid(uv.DBuf(1), 460, 8))
         Assert.True(market > 0)
         Dim comp1 As String = Routines.WipeOut(Mid(uv.DBuf(9), 1 + 6, 30)).Trim
         Assert.NotEqual("", comp1)
         Assert.NotEqual("0101-001", comp1)
+        ' Each comparable's living area comes from its own building card, and is 0 when it has none.
+        Dim comps As String = uv.DBuf(9)
+        For n As Integer = 0 To 4
+            uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls(Routines.WipeOut(Mid(comps, 7 + 30 * n, 30)).Trim, 30), maxRecs, notFound, 1, present)
+            Assert.False(CBool(notFound))
+            Assert.Equal(If(uv.DBuf(3) Is Nothing, StrDup(2, Chr(0)), Mid(uv.DBuf(3), 764, 2)), Mid(comps, 387 + 4 * n, 2))
+        Next
     End Sub
 End Class

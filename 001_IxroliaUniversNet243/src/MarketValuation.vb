@@ -261,7 +261,7 @@ Public Class MarketValuation
         For ndx As Integer = 0 To 4
             Dim ckey As String = Mrkt.getField("COMP_PARCEL_ID_" & ndx + 1)
             If readBaseCard(ckey, compKey, compsBASE) = True Then
-                readOtherCard(cardKey(compKey, RBLD), rbldRec, compsRBLD, RBLD)
+                If readOtherCard(cardKey(compKey, RBLD), rbldRec, compsRBLD, RBLD) = False Then rbldRec = Nothing
                 Dim spIn As Double = Val(Mrkt.getField("COMP_ADJ_SP_" & ndx + 1))
                 ' Dashes are removed so that a yyyy-mm-dd date becomes an eight-digit number.
                 Dim sdate As Double = Val(Mrkt.getField("COMP_SALE_DATE_" & ndx + 1).Replace("-", ""))
