@@ -22,7 +22,15 @@ Public Class Net243Tests
                        ls.WaitForExit()
                        Return links.Split(vbLf).Count(Function(l) l.Contains(uv.z_data_path.TrimEnd("\"c) & "/U020NB"))
                    End Function
+        ' A longer comparable ID left on card 9 by an earlier posting.
+        Dim valu As New Btrv(uv.z_data_path & "U020NB09.MKD")
+        Dim valuRec As String = Space(597)
+        valu.BtrvCall(5, valuRec, 597, Chr(1) & Chr(0) & Chr(0) & Chr(1) & Chr(1) & Chr(9), 0)
+        Mid(valuRec, 7, 30) = "0101-001-0001-0001-0001"
+        Assert.Equal(0, valu.BtrvCall(3, valuRec, 597, "", 0))
+        valu.Close()
         Dim heldBefore As Integer = held()
+        Dim posted As String
         Using valuation As New MarketValuation(uv)
             valuation.Show()
             valuation.TextBoxParcel.Text = "0101-001"
@@ -31,9 +39,11 @@ Public Class Net243Tests
             valuation.CheckBoxPost.Checked = True
             valuation.OK_Button.PerformClick()
             Assert.Contains("<COMP_PARCEL_ID_1>", valuation.TextBox1.Text)
+            posted = valuation.TextBox1.Text
             Assert.Equal(heldBefore, held())
         End Using
         Dim answer As New Xml.XmlDocument
+        answer.LoadXml(posted)
         Dim abort, eof, maxRecs, notFound, present As Object
         uv.card_type(0) = 1 : uv.card_type(1) = 9 : uv.card_type(2) = 3
         uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0101-001", 30), maxRecs, notFound, 1, present)
@@ -42,6 +52,7 @@ Public Class Net243Tests
         Dim comp1 As String = Routines.WipeOut(Mid(uv.DBuf(9), 1 + 6, 30)).Trim
         Assert.NotEqual("", comp1)
         Assert.NotEqual("0101-001", comp1)
+        Assert.Equal(answer.SelectSingleNode("//COMP_PARCEL_ID_1").InnerText, comp1)
         ' Each comparable's living area comes from its own building card, and is 0 when it has none.
         Dim comps As String = uv.DBuf(9)
         For n As Integer = 0 To 4

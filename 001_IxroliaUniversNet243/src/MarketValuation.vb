@@ -265,7 +265,7 @@ Public Class MarketValuation
                 Dim spIn As Double = Val(Mrkt.getField("COMP_ADJ_SP_" & ndx + 1))
                 ' Dashes are removed so that a yyyy-mm-dd date becomes an eight-digit number.
                 Dim sdate As Double = Val(Mrkt.getField("COMP_SALE_DATE_" & ndx + 1).Replace("-", ""))
-                buffPut(valuRec, ckey, VALU, compParcel + ndx)
+                buffPut(valuRec, Routines.Pad_With_Nulls(ckey, 30), VALU, compParcel + ndx)
                 buffPut(valuRec, Routines.Convert_Double_to_String(spIn), VALU, compPrice + ndx)
                 buffPut(valuRec, Routines.Convert_Double_to_String(sdate), VALU, compDate + ndx)
                 buffPut(valuRec, buffCopy(compKey, BASE, PropLocation), VALU, compLocation + ndx)
