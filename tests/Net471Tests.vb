@@ -326,4 +326,73 @@ Public Class Net471Tests
         Assert.Matches("R \+ +5 +\$1,149,000 +\$1,170,500", report)
         Assert.Contains("Mann-Whitney", report)
     End Sub
+    <Fact>
+    Public Sub RunFooterNamesTheTableRun()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using list As Form1 = OpenList(uv)
+            AddTable(list, "004", "Ratios by area")
+            list.SelfilComboBox.ComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = 1
+            list.Button_Run.PerformClick()
+            Dim run = CType(list.OwnedForms.First(Function(f) CStr(f.Tag) = "Net472"), Ixrolia.Univers.Net472.SalesRatioRuntime)
+            run.lb_srch_item_nr1.SelectedIndex = 105
+            run.lb_srch_item_nr2.SelectedIndex = 11
+            run.CheckBoxPreview.Checked = False
+            ' large paper, so the footer below line 80 is on the printed page
+            run.PrintDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Large", 1700, 2200)
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+        End Using
+        Dim report As String = PrintedReport(started, "NO BREAKS SPECIFIED")
+        Assert.Matches("004 +- +Ratios by area +Page 1", report)
+        Assert.DoesNotMatch("001 +- ", report)
+    End Sub
+    <Fact>
+    Public Sub RunGroupsANumericBreakByItsValue()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        ' break on SALE_AMOUNT (a Double shown as ###,###,###) at 0 and 500000
+        IO.File.WriteAllText(uv.z_data_path & "U471T001", "07012" & LSet("0", 30) & LSet("500000", 30) & StrDup(270, Chr(0)) & LSet("NO", 30), Text.Encoding.GetEncoding(1252))
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using list As Form1 = OpenList(uv)
+            Dim run = OpenRun(list)
+            run.CheckBoxPreview.Checked = False
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+        End Using
+        Dim report As String = PrintedReport(started, "0 - 500000")
+        Assert.Matches("0 - 500000 +5 +\$1,149,000 +\$1,170,500", report)
+        Assert.Matches("500000 \+ +4 +\$5,325,000 +\$5,490,000", report)
+    End Sub
+    <Fact>
+    Public Sub RunTestsEachBreakGroupOnItsOwnSales()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        ' 0202-003 (sold for 640,000) assessed at 1,920,000: its ratio 3.00 lifts its group's mean
+        ' above the group's other seven ratios
+        Dim sel As New Selfil(uv)
+        sel.SetSelection(0)
+        Dim done, max As Integer
+        Do Until sel.Read(done, max)
+            If sel.getDoubleField(7, 12) = 640000 Then sel.putDoubleField(1920000, 1, 106) : sel.Update()
+        Loop
+        sel.Close()
+        ' break on SALE_AMOUNT at 0 and 200000: one sale below, eight above
+        IO.File.WriteAllText(uv.z_data_path & "U471T001", "07012" & LSet("0", 30) & LSet("200000", 30) & StrDup(270, Chr(0)) & LSet("NO", 30), Text.Encoding.GetEncoding(1252))
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Using list As Form1 = OpenList(uv)
+            Dim run = OpenRun(list)
+            run.CheckBoxPreview.Checked = False
+            ' wide paper, so the normality flag at the end of the line is on the printed page
+            run.PrintDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Wide", 1700, 1100)
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+        End Using
+        Dim report As String = PrintedReport(started, "0 - 200000")
+        ' seven of the eight ratios lie below the group's mean and one above: normal at 8 sales
+        Dim line As String = report.Split(ChrW(10)).Single(Function(l) l.StartsWith("200000 +"))
+        Assert.Matches("^200000 \+ +8 +\$7,640,000 +\$6,471,000 .* 59\.00$", line.TrimEnd)
+    End Sub
 End Class
