@@ -142,6 +142,9 @@ Public Class SelfilTests
         Dim p As Selfil.SelfilParms = Parms(uv, "001")
         p.KeyNumb = 12
         Assert.Equal(New Integer() {9, 3, 5}, Run(New Selfil(uv, p)))
+        ' PPNs the index names but the card file no longer holds are passed over.
+        Put(uv.z_data_path & "U155N012", Routines.GetPPNStr(42) & Chr(1) & Routines.GetPPNStr(9) & Chr(1) & Routines.GetPPNStr(43) & Chr(1) & Routines.GetPPNStr(5) & Chr(1))
+        Assert.Equal(New Integer() {9, 5}, Run(New Selfil(uv, p)))
     End Sub
 
     <Fact>

@@ -314,6 +314,11 @@ read_next_record:
                 Btrieve_Close()
                 Return EndOfFile
             End If
+            ' A static index entry whose parcel is no longer in the file is skipped.
+            If BStat = 4 And staticIndex <> 0 Then
+                process_series_card = False
+                GoTo read_next_record
+            End If
             ' Counts base records read, including ones the criteria later reject. It does not
             ' count series-card passes.
             b_processed_count += 1
