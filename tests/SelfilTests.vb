@@ -6,7 +6,7 @@ Public Class SelfilTests
 
     ''' <summary>
     ''' Ten parcels, PPN 1-10: card 1 (key 1 PPN, key 2 parcel id P-000n, LCI R for odd PPNs, ZONE =
-    ''' PPN mod 3, PPN_2) and card 2 (LAND_SIZE = PPN*100). Selections: 001 all, 002 ZONE = 2,
+    ''' PPN mod 3, PPN_2, byte GRADE = 125 + PPN) and card 2 (LAND_SIZE = PPN*100). Selections: 001 all, 002 ZONE = 2,
     ''' 003 LCI = R, 004 LAND_SIZE > 500.
     ''' </summary>
     Private Shared Function MakeData() As Routines
@@ -20,7 +20,7 @@ Public Class SelfilTests
         Next
         Put(dir & "U020NC70.USR", nc)
         Dim fields(,) As Object = {{1, 1, 0, 3, 1, "PPN"}, {1, 2, 1, 30, 4, "PARCEL_ID"}, {1, 3, 1, 1, 34, "LCI"}, {1, 4, 2, 2, 35, "ZONE"},
-                                   {1, 5, 9, 4, 37, "PPN_2"}, {2, 1, 0, 6, 1, "KEY"}, {2, 2, 2, 2, 7, "SERIES_CARD"}, {2, 3, 2, 2, 9, "LAND_SIZE"}}
+                                   {1, 5, 9, 4, 37, "PPN_2"}, {1, 6, 5, 1, 41, "GRADE"}, {2, 1, 0, 6, 1, "KEY"}, {2, 2, 2, 2, 7, "SERIES_CARD"}, {2, 3, 2, 2, 9, "LAND_SIZE"}}
         Dim na(9 * 256 - 1) As String, nf As String = LSet("70.USR", 33)
         For i As Integer = 0 To na.Length - 1 : na(i) = S2(0) : Next
         For f As Integer = 0 To fields.GetLength(0) - 1
@@ -34,7 +34,7 @@ Public Class SelfilTests
         Dim card1 As String = "W3BTRV7 60 512 2" & vbLf & "1 3 0" & vbLf & "4 30 3" & vbLf
         Dim card2 As String = "W3BTRV7 20 512 1" & vbLf & "1 6 0" & vbLf
         For ppn As Integer = 1 To 10
-            card1 &= Chr(1) & Pad(Routines.GetPPNStr(ppn) & Pad("P-" & ppn.ToString("0000"), 30) & If(ppn Mod 2 = 1, "R", "C") & S2(ppn Mod 3) & S2(ppn) & S2(0), 60)
+            card1 &= Chr(1) & Pad(Routines.GetPPNStr(ppn) & Pad("P-" & ppn.ToString("0000"), 30) & If(ppn Mod 2 = 1, "R", "C") & S2(ppn Mod 3) & S2(ppn) & S2(0) & Chr(125 + ppn), 60)
             card2 &= Chr(1) & Pad(Chr(1) & Routines.GetPPNStr(ppn) & Chr(1) & Chr(2) & S2(1) & S2(ppn * 100), 20)
         Next
         Put(dir & "U020NB01.MKD", card1)
@@ -97,6 +97,11 @@ Public Class SelfilTests
         Dim sel As New Selfil(uv)
         sel.SetSelection("002")
         Assert.Equal(New Integer() {2, 5, 8}, Run(sel))
+        ' A byte field compares its byte value, also above 127.
+        Put(uv.z_data_path & "U095NX70.USR", Pad(vbNullChar & S2(1), 309) & Entry("001", "Grade over 130", Chr(1), Line(1, 6, 3, "130")))
+        sel = New Selfil(uv)
+        sel.SetSelection("001")
+        Assert.Equal(New Integer() {6, 7, 8, 9, 10}, Run(sel))
     End Sub
 
     <Fact>

@@ -709,7 +709,7 @@ selfil_satisfied:
                             ' Compares the character code of the field's first character with the
                             ' value read as a number. For example, "65" matches a field starting
                             ' with "A".
-                            temp_byte = AscW(cmp_string2)
+                            temp_byte = Asc(cmp_string2)
                             ' The compare char in the selfil record is a straight
                             ' comparison to the string.
                             If temp_byte = temp_byte2 Then
