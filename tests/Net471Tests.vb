@@ -350,23 +350,6 @@ Public Class Net471Tests
         Assert.DoesNotMatch("001 +- ", report)
     End Sub
     <Fact>
-    Public Sub RunGroupsANumericBreakByItsValue()
-        Dim uv As Routines = TestData.Workstation(TestData.Sample())
-        ' break on SALE_AMOUNT (a Double shown as ###,###,###) at 0 and 500000
-        IO.File.WriteAllText(uv.z_data_path & "U471T001", "07012" & LSet("0", 30) & LSet("500000", 30) & StrDup(270, Chr(0)) & LSet("NO", 30), Text.Encoding.GetEncoding(1252))
-        Dim started As Date = Date.Now.AddSeconds(-1)
-        Using list As Form1 = OpenList(uv)
-            Dim run = OpenRun(list)
-            run.CheckBoxPreview.Checked = False
-            Using New Answerer(Press("OK"))
-                run.Button_Start.PerformClick()
-            End Using
-        End Using
-        Dim report As String = PrintedReport(started, "0 - 500000")
-        Assert.Matches("0 - 500000 +5 +\$1,149,000 +\$1,170,500", report)
-        Assert.Matches("500000 \+ +4 +\$5,325,000 +\$5,490,000", report)
-    End Sub
-    <Fact>
     Public Sub RunTestsEachBreakGroupOnItsOwnSales()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         ' 0202-003 (sold for 640,000) assessed at 1,920,000: its ratio 3.00 lifts its group's mean
@@ -378,7 +361,8 @@ Public Class Net471Tests
             If sel.getDoubleField(7, 12) = 640000 Then sel.putDoubleField(1920000, 1, 106) : sel.Update()
         Loop
         sel.Close()
-        ' break on SALE_AMOUNT at 0 and 200000: one sale below, eight above
+        ' break on SALE_AMOUNT (a Double shown as ###,###,###) at 0 and 200000: one sale below,
+        ' eight above
         IO.File.WriteAllText(uv.z_data_path & "U471T001", "07012" & LSet("0", 30) & LSet("200000", 30) & StrDup(270, Chr(0)) & LSet("NO", 30), Text.Encoding.GetEncoding(1252))
         Dim started As Date = Date.Now.AddSeconds(-1)
         Using list As Form1 = OpenList(uv)
