@@ -43,14 +43,12 @@ Partial Public Class SalesRatioRuntime
                         'Format Integer
                         Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
                         Dim value As Short = rtn.Convert_String_to_Integer(packed_field)
-                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
                         field_text = Str(value)
 
                     Case 3
                         'Format Currency & Accounting
                         Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
                         Dim value As Single = rtn.Convert_String_to_Single(packed_field)
-                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
                         field_text = Str(value)
 
                     Case 4
@@ -58,7 +56,6 @@ Partial Public Class SalesRatioRuntime
                         Dim packed_field As String = Mid(sel.DBuf(file), sel.nf_pos(file - 1, item - 1), sel.nf_size(file - 1, item - 1))
                         Dim value As Double = rtn.Convert_String_to_Double(packed_field)
 
-                        Dim number_format As String = RTrim(sel.nr_format(sel.nf_format(file - 1, item - 1)))
                         field_text = Str(value)
 
                     Case 5
