@@ -61,4 +61,19 @@ Public Class Net243Tests
             Assert.Equal(If(uv.DBuf(3) Is Nothing, StrDup(2, Chr(0)), Mid(uv.DBuf(3), 764, 2)), Mid(comps, 387 + 4 * n, 2))
         Next
     End Sub
+
+    <Fact>
+    Public Sub ValuationOfAnUnknownParcelSaysItWasNotFound()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)))
+        Using valuation As New MarketValuation(uv), answer As New Answerer("OK")
+            valuation.Show()
+            valuation.TextBoxParcel.Text = "0101-999"
+            valuation.ComboBoxSelfil.SelectedIndex = 0
+            valuation.ComboBoxMX.SelectedIndex = 0
+            valuation.CheckBoxPost.Checked = True
+            valuation.OK_Button.PerformClick()
+            Assert.Equal("", valuation.TextBox1.Text)
+            Assert.Contains("""0101-999"" was not found.", Assert.Single(answer.Texts))
+        End Using
+    End Sub
 End Class

@@ -76,6 +76,7 @@ Public Class MarketValuation
 
     Private Sub OK_Routine()
         Dim ppn As String = Parcel2PPN(TextBoxParcel.Text)
+        If ppn = "" Then MsgBox("""" & TextBoxParcel.Text & """ was not found.", MsgBoxStyle.Exclamation) : Exit Sub
         ' The first three characters of the selfil entry are its code, and characters 2 to 4 of
         ' the extract entry are its number.
         sel = New Univers.Selfil(uv, Strings.Left(ComboBoxSelfil.Items(ComboBoxSelfil.SelectedIndex), 3), ppn)
@@ -376,10 +377,10 @@ Public Class MarketValuation
 
         subjBASE = openDB(BASE)
         Dim baseBuf As String = Space(sel.rec_lengths(0))
-        ' If the read fails, the buffer stays as spaces and three spaces are passed on as the
-        ' code.
-        readBaseCard(parcelid, baseBuf, subjBASE)
+        ' If the read fails, no PPN is returned.
+        Dim found As Boolean = readBaseCard(parcelid, baseBuf, subjBASE)
         subjBASE.Close()
+        If Not found Then Return ""
         Dim gtaCode As String = Strings.Left(baseBuf, 3)
         Return CStr(Routines.GetPPNbr(gtaCode))
 
