@@ -379,4 +379,32 @@ Public Class Net471Tests
         Dim line As String = report.Split(ChrW(10)).Single(Function(l) l.StartsWith("200000 +"))
         Assert.Matches("^200000 \+ +8 +\$7,640,000 +\$6,471,000 .* 59\.00$", line.TrimEnd)
     End Sub
+    ''' <summary>A printer that fails as the job starts, as a missing or stopped one does.</summary>
+    Private Class FailingPrinter
+        Inherits Drawing.Printing.PrintController
+        Public Overrides Sub OnStartPrint(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintEventArgs)
+            Throw New Drawing.Printing.InvalidPrinterException(document.PrinterSettings)
+        End Sub
+    End Class
+    <Fact>
+    Public Sub RunThatFailsToPrintClosesItsWorkFilesSoTheNextRunPrints()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            Dim run = OpenRun(list)
+            run.CheckBoxPreview.Checked = False
+            run.PrintDocument1.PrintController = New FailingPrinter
+            Using a As New Answerer(Press("OK"), Press("OK"))
+                run.Button_Start.PerformClick()
+                Assert.Contains("Process_Start_Button rtn failed", a.Texts.Last)
+            End Using
+            Assert.False(IO.File.Exists(uv.z_start_in_path & "\UV472TMP.001"))
+            Dim printed As New PageCounter
+            run.PrintDocument1.PrintController = printed
+            Using New Answerer(Press("OK"))
+                run.Button_Start.PerformClick()
+            End Using
+            Assert.Equal(3, printed.Pages)
+            Assert.True(run.IsDisposed)
+        End Using
+    End Sub
 End Class
