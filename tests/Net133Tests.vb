@@ -303,6 +303,17 @@ Public Class Net133Tests
             Using New Driver("Yes")
                 list.DeleteMenuItem.PerformClick()
             End Using
+            ' while station 9 holds the index, the import adds nothing and says so
+            Dim station9 As New TableIndex(uv.z_data_path & "U133NX70.USR", 82, 9)
+            station9.lockIndex()
+            Dim index As String = ReportFile(uv, "U133NX70.USR")
+            Using d As New Driver(OpenFile(uv.z_data_path.Replace("\", "/") & "U133N001.EXT"), "OK")
+                list.ImportMenuItem.PerformClick()
+                Assert.EndsWith("Table index is locked by another user, please try again.", d.Texts.Last)
+            End Using
+            Assert.Equal(index, ReportFile(uv, "U133NX70.USR"))
+            Assert.Empty(list.ListBox1.Items)
+            station9.unlockIndex()
             Using d As New Driver(OpenFile(uv.z_data_path.Replace("\", "/") & "U133N001.EXT"), "OK")
                 list.ImportMenuItem.PerformClick()
                 Assert.EndsWith("Import completed successfully.", d.Texts.Last)
