@@ -132,6 +132,28 @@ Public Class RecapTests
     End Sub
 
     <Fact>
+    Public Sub QuitWhileTheRecapRunsStopsItWithNothingSavedOrLeftOpen()
+        ' The Quit handler and the run's abort branch each show the message; Quit while sorting by name has no branch.
+        For Each stage As String In {"Collecting Data", "Merge Dups", "Sorting by Code", "Sorting by Name"}
+            Dim ws As String = TestData.Sample()
+            messages.Clear()
+            Using p As Panel = Open(ws)
+                Dim quitAt As String = stage
+                ' Quit is clicked while the label shows the stage, so the run's next DoEvents handles it.
+                AddHandler p.Label2.TextChanged, Sub() If p.Label2.Text = quitAt Then p.BeginInvoke(New Action(AddressOf p.Button_Quit.PerformClick))
+                listAnswer = Sub(l) l.Button_Quit.PerformClick()
+                p.Button_Start_Recap.PerformClick()
+                p.Button_Start_Recap.PerformClick()
+                Assert.Equal(Enumerable.Repeat("Recap processing aborted", If(stage = "Sorting by Name", 1, 2)), messages)
+                Assert.Empty(IO.Directory.GetFiles(ws, "UVRECAP.S*"))
+                For Each f As String In IO.Directory.GetFiles(ws, "UVRECAP.*")
+                    IO.File.Open(f, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None).Close()
+                Next
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ViewDetailPreviewsOnePagePerClassWithItsSubtotal()
         Using p As Panel = Open(TestData.Sample())
             Fill(p, Classes)

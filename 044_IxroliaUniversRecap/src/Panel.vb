@@ -1188,6 +1188,9 @@ write_data:
                 If processed_quit Then
                     MsgBox("Recap processing aborted", MsgBoxStyle.Critical, "Univers Recap")
                     Me.Close()
+                    ' A Quit handled before the first record finds the writer not yet open.
+                    If export_recap_opened Then sw.Close()
+                    Exit Sub
                 Else
                     ' The writer must be closed before Process_Data_Collection reopens UVRECAP.00
                     ' for reading.
@@ -1203,6 +1206,9 @@ write_data:
                 If processed_quit Then
                     MsgBox("Recap processing aborted", MsgBoxStyle.Critical, "Univers Recap")
                     Me.Close()
+                    ' A Quit handled before Process_Data_Collection finds the reader not yet open.
+                    If data_collection_opened Then sr.Close()
+                    Exit Sub
                 Else
                     sr.Close()
                     data_collection_opened = False
@@ -1225,6 +1231,7 @@ write_data:
                 If processed_quit Then
                     MsgBox("Recap processing aborted", MsgBoxStyle.Critical, "Univers Recap")
                     Me.Close()
+                    Exit Sub
                 End If
 
                 Label2.Text = "Sorting by Name"
@@ -1232,6 +1239,7 @@ write_data:
                 ProgressBar1.Maximum = 1000
                 Application.DoEvents()
                 Call Process_Sort_Name()
+                If processed_quit Then Exit Sub
                 ' Clearing this makes Process_Output_Sorted_File pick a new file name.
                 sorted_recap_opened = False
 
