@@ -154,6 +154,22 @@ Public Class RecapTests
     End Sub
 
     <Fact>
+    Public Sub CancelWhenAllHundredSortedRecapsExistAbortsTheRun()
+        Dim ws As String = TestData.Sample()
+        For i As Integer = 0 To 99
+            IO.File.WriteAllText(IO.Path.Combine(ws, "UVRECAP.S" & i.ToString("00")), "")
+        Next
+        Using p As Panel = Open(ws)
+            listAnswer = Sub(l) l.Button_Quit.PerformClick()
+            p.Button_Start_Recap.PerformClick()
+            p.Button_Start_Recap.PerformClick()
+            ' The timer closes the question unanswered, which is Cancel.
+            Assert.Equal({"You have 100 sorted recaps.", "Recap processing aborted"}, messages.Select(Function(m) Split(m, "  ")(0)))
+            Assert.False(p.Button_View_Summary.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ViewDetailPreviewsOnePagePerClassWithItsSubtotal()
         Using p As Panel = Open(TestData.Sample())
             Fill(p, Classes)

@@ -1247,6 +1247,7 @@ write_data:
                 If cancel_request Then
                     MsgBox("Recap processing aborted", MsgBoxStyle.Critical, "Univers Recap")
                     Me.Close()
+                    Exit Sub
                 End If
 
                 If processed_quit Then
