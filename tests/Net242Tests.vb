@@ -166,6 +166,28 @@ Public Class Net242Tests
     End Sub
 
     <Fact>
+    Public Sub SecondScreenFormatWritesNoFactorRowOverTheDistanceAndSaleLines()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim f As Form1 = Start(uv, MakeTable(uv, 1), False)
+        Dim cs As CompSelection = Run()
+        Dim shown As New List(Of String)
+        For Each n As String In {"txt_line_10", "txt_line_11"}
+            Dim line As Windows.Forms.Control = cs.Controls.Find(n, True)(0)
+            AddHandler line.TextChanged, Sub() shown.Add(line.Text)
+        Next
+        cs.Button_Step.PerformClick()
+        ' screen format 2 (COMP2): five factor rows (rows 5-9), then the distance and sale price lines;
+        ' the sixth and seventh factors (Sale_Date, Sale_Price) get no row
+        Dim lines() As String = Split(Screen(cs), vbLf)
+        Assert.StartsWith("Property_Lo", lines(8))
+        Assert.StartsWith("Comp. Distance:", lines(9))
+        Assert.StartsWith("Sale Price:", lines(10))
+        Assert.DoesNotContain(shown, Function(t) t.StartsWith("Sale_"))
+        cs.Close()
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub RunWritesTheEstimatesAndComparablesToTheSubjectsCards()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Dim f As Form1 = Start(uv, MakeTable(uv, 0), False)

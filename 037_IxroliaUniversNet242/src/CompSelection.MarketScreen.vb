@@ -226,7 +226,7 @@ Partial Public Class CompSelection
             ''''''''''''''''''''''''''''''''''''
 103:
             CRTLine = 5
-            MaxItems = 7
+            MaxItems = 5
             ' When PARM(7) and PARM(14) are positive, row 5 holds the LVD frame. Factor rows then
             ' start at 6 with one fewer slot.
             If Val(PARM(7)) > 0 And Val(PARM(14)) > 0 Then
@@ -242,7 +242,7 @@ Partial Public Class CompSelection
                     '''''''''''''''''''''''''''''''''''
                 Next I
                 CRTLine = 6
-                MaxItems = 6
+                MaxItems = 4
             End If
             ''''''''''''''''''
             'START ADJ ITEMS
