@@ -248,6 +248,28 @@ Public Class Net242Tests
         Assert.Matches("Sale_Price +245,000 +189,500 +262,000 +262,000 +212,000", report)
         Assert.Matches("Market Estim +223,400", report)
     End Sub
+
+    <Fact>
+    Public Sub SaveAsTextToAFileInUseSaysItFailed()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim file As String = IO.Path.Combine(TestData.NewFolder(), "comps.txt")
+        Dim shown As String = Nothing
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim box As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(w) w.GetType.Name = "MessageBoxForm")
+                               If box Is Nothing Then Return
+                               t.Stop()
+                               shown = CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                               box.Close()
+                           End Sub
+        t.Start()
+        ' the file is held open, unshared, as another program would hold it
+        Using held As New IO.FileStream(file, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+            Preview(uv, 5, file)
+        End Using
+        t.Dispose()
+        Assert.Contains("txtFileGenerate rtn failed", shown)
+    End Sub
     ''' <summary>The pages of the PDF the CUPS PDF printer (the default printer) writes to ~/PDF after started.</summary>
     Private Shared Function PdfPages(ByVal started As Date, Optional ByRef pdf As String = Nothing) As Integer
         Dim pdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")

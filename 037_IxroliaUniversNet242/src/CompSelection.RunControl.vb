@@ -382,7 +382,7 @@ jump0104:
         Catch tae As ThreadAbortException
             Exit Sub
         Catch ex As Exception
-
+            previewDlg.Invoke(New Action(Sub() MsgBox("txtFileGenerate rtn failed: " & ex.ToString)))
         Finally
             ' the report's next printing goes to the printer again
             printToText = False
