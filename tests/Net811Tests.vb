@@ -134,6 +134,29 @@ Public Class Net811Tests
     End Sub
 
     <Fact>
+    Public Sub InsertOnATableWithNoLinesMakesItsFirstLine()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As New Form1(uv, Nothing)
+            list.Show()
+            AddTable(list, "007", "Values")
+            Dim editor As Form2 = CType(list.OwnedForms.Single(), Form2)
+            Using a As New Answerer("Yes", "OK", "OK", "OK", "OK")
+                editor.Button_Delete.PerformClick()
+                editor.Button_Insert.PerformClick()
+                editor.Button_Done.PerformClick()
+                editor.Button_Save.PerformClick()
+                ' Only the delete confirmation and the Save box; the spare answers close error boxes.
+                Assert.Equal(2, a.Texts.Count)
+            End Using
+            editor.Close()
+        End Using
+        ' The header, then the PARCEL ID line at column 1 for 20, with the Low/High Value limits.
+        Dim table As String = IO.File.ReadAllText(uv.z_data_path & "U811N007", Text.Encoding.GetEncoding(1252))
+        Assert.Equal(36 * 2, table.Length)
+        Assert.Equal(Chr(1) & Chr(0) & Chr(20) & Chr(0) & Chr(1) & Chr(2) & StrDup(10, Chr(0)) & StrDup(10, Chr(255)) & StrDup(10, Chr(0)), Mid(table, 37))
+    End Sub
+
+    <Fact>
     Public Sub SummaryListsEveryTableFromTheFirst()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As New Form1(uv, Nothing)

@@ -384,7 +384,7 @@ Public Class Form2
     Private Sub Button_Insert_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_Insert.Click
         If ListBox1.SelectedItem = Nothing Then
             ' With nothing selected, the last line is duplicated and its lower copy edited, which
-            ' appends a line.
+            ' appends a line. An empty table gets its first line instead.
             Process_Insert_Logic(ListBox1.Items.Count - 1)
         Else
             Process_Insert_Logic(ListBox1.SelectedIndex)
@@ -410,6 +410,18 @@ Public Class Form2
         Try
             ud = idx + 1
             z = ListBox1.Items.Count
+            ' An empty table has no line to copy. Slot ud, here the dummy slot 0, is given the first
+            ' line Form1.Process_Add_Table gives a new table, with the item's default limits, and
+            ' the shift below copies it to slot 1.
+            If z = 0 Then
+                ud_card_type = 1
+                ud_item_nr = 2
+                ud_data_format = 0
+                ud_data_field_size = 20
+                ud_data_starting_pos = 1
+                Process_Default_Limits(ud_card_type, ud_item_nr)
+                Update_ud_Items_To_Table()
+            End If
             stop_shifting = False
             ' Records ud..Count move up one slot, working from the top down so nothing is
             ' overwritten. univers_data(ud) keeps its old value, which leaves two identical lines.
