@@ -157,6 +157,32 @@ Public Class Net811Tests
     End Sub
 
     <Fact>
+    Public Sub DeletingATableWhoseFileIsInUseReleasesTheIndexLock()
+        Dim ws As String = TestData.Sample()
+        Dim uv As Routines = TestData.Workstation(ws)
+        Dim file As String = IO.Path.Combine(ws, "..", "data", "U811N007")
+        Using list As New Form1(uv, Nothing)
+            list.Show()
+            AddTable(list, "007", "Values")
+            list.OwnedForms.Single().Close()
+            ' Immutable, as root here deletes a read-only file.
+            Diagnostics.Process.Start("chattr", "+i " & file).WaitForExit()
+            Try
+                Using a As New Answerer("Yes", "OK")
+                    list.DeleteMenuItem.PerformClick()
+                    Assert.Contains("DeleteRequest rtn failed", a.Texts(1))
+                End Using
+            Finally
+                Diagnostics.Process.Start("chattr", "-i " & file).WaitForExit()
+            End Try
+            ' Another station can take the index lock again.
+            Dim other As New TableIndex(uv.z_data_path & "U811NX" & uv.z_ver & uv.z_user, 46, CByte(uv.z_lsn) + 1)
+            Assert.True(other.lockIndex())
+            other.unlockIndex()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SummaryListsEveryTableFromTheFirst()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As New Form1(uv, Nothing)

@@ -708,6 +708,7 @@ Public Class Form1
                 ' The confirmation above runs without the index lock; the lock is taken only for
                 ' the delete itself.
                 If tblIdx.lockIndex Then
+                    Try
                     tblIdx.deleteEntry(ultext)
                     ' Only the selected row is removed, so the list is not rebuilt.
                     ListBox1.Items.Remove(ListBox1.SelectedItem)
@@ -716,7 +717,11 @@ Public Class Form1
                     If File.Exists(pathFile) Then
                         File.Delete(pathFile)
                     End If
-                    tblIdx.unlockIndex()
+                    Catch ex As Exception
+                        MsgBox("DeleteRequest rtn failed: " & ex.ToString)
+                    Finally
+                        tblIdx.unlockIndex()
+                    End Try
                 Else
                     MsgBox("Table index is locked by another user, please try again.", MsgBoxStyle.Exclamation, "Table Locked")
                 End If
