@@ -112,6 +112,28 @@ Public Class Net202Tests
     End Sub
 
     <Fact>
+    Public Sub DeletingATableWhoseFileIsInUseReleasesTheIndexLock()
+        Dim ws As String = TestData.Sample()
+        Using list As Form1 = OpenList(ws)
+            list.ListBox1.SelectedIndex = 0
+            ' Immutable, as root here deletes a read-only file.
+            Diagnostics.Process.Start("chattr", "+i " & Data(ws) & "U202N001").WaitForExit()
+            Try
+                Using a As New Answerer("Yes", "OK")
+                    list.DeleteMenuItem.PerformClick()
+                    Assert.Contains("DeleteRequest rtn failed", a.Texts(1))
+                End Using
+            Finally
+                Diagnostics.Process.Start("chattr", "-i " & Data(ws) & "U202N001").WaitForExit()
+            End Try
+            ' Another station can take the index lock again.
+            Dim other As New TableIndex(Data(ws) & "U202NX" & list.rtn.z_ver & list.rtn.z_user, 78, CByte(list.rtn.z_lsn) + 1)
+            Assert.True(other.lockIndex())
+            other.unlockIndex()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IndexEditorAddsRowsAndTheElementEditorsWindowMovesDownToEditOne()
         Dim ws As String = TestData.Sample()
         Using list As Form1 = OpenList(ws)
