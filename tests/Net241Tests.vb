@@ -246,6 +246,17 @@ Public Class Net241Tests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickWithNoTableSelectedRunsNothing()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            list.SelfilComboBox.SelectedIndex = 0
+            list.ListBox1.SelectedIndex = -1
+            GetType(ListBox).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list.ListBox1, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+            Assert.Empty(list.OwnedForms)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheSummaryOfAllTablesAndTheDetailOfOne()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

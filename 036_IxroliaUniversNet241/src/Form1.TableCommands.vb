@@ -199,7 +199,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ListBox1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles ListBox1.MouseDoubleClick
-        Run_Report()
+        If ListBox1.SelectedIndex > -1 Then
+            Run_Report()
+        End If
     End Sub
 
     ''' <summary>
