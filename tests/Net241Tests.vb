@@ -179,6 +179,24 @@ Public Class Net241Tests
     End Sub
 
     <Fact>
+    Public Sub AddAndCopyLeaveTheOpenEditorOnItsTable()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Using list As Form1 = OpenList(uv)
+            Generate(list)
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = CType(Owned(list, "Form2"), Form2)
+            For Each command As ToolStripMenuItem In {list.AddMenuItem, list.CopyMenuItem}
+                list.ListBox1.SelectedIndex = 0
+                Using New Answerer("add_table_number=" & list.ListBox1.Items.Count + 1 & "|add_table_description=Other|OK", "OK")
+                    command.PerformClick()
+                End Using
+                Assert.StartsWith("Table : 001", editor.Label2.Text)
+            Next
+            editor.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GenerateWritesASaleForEachSoldParcelGroupedByNeighbourhood()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

@@ -397,9 +397,11 @@ Partial Public Class Form1
         ' Selecting the new entry must come before showEditor, which reads the table number from
         ' the selected item.
         Me.ListBox1.SelectedIndex = tblIdx.ptr(ultext)
+        ' An editor already open for another table is only brought forward; its label stays.
+        Dim newEditor As Boolean = formNotOpen("Form2")
         showEditor(True)
 
-        editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ultext), 5, 40))
+        If newEditor Then editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ultext), 5, 40))
 
     End Sub
     Private Sub CopyRequest()
@@ -462,8 +464,9 @@ Partial Public Class Form1
             univers_data_pathfile = data_path & univers_data_file_id
             System.IO.File.Copy(universe_source_pathfile, univers_data_pathfile)
 
+            Dim newEditor As Boolean = formNotOpen("Form2")
             showEditor()
-            editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
+            If newEditor Then editorForm.Label2.Text = "Table : " & ultext & "   " & Routines.WipeOut(Microsoft.VisualBasic.Mid$(tblIdx.indexRec(ul), 5, 40))
         Catch ex As Exception
             MsgBox("Process_Copy_Table rtn failed: " & ex.ToString)
         End Try
