@@ -354,7 +354,7 @@ Partial Public Class Form1
                 runForm.Tag = formName
                 runForm.Show()
             Else
-                runForm.Activate()
+                OwnedForms.First(Function(f) CStr(f.Tag) = formName).Activate()
             End If
         Else
             MsgBox("No Selfil has been selected.", vbExclamation, "No Selfil Selection")
