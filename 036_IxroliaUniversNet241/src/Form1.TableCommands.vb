@@ -238,7 +238,7 @@ Partial Public Class Form1
             AddOwnedForm(editorForm)
             editorForm.Show()
         Else
-            editorForm.Activate()
+            OwnedForms.First(Function(f) CStr(f.Tag) = "Form2").Activate()
         End If
     End Sub
 
@@ -547,10 +547,9 @@ Partial Public Class Form1
         Dim result As MsgBoxResult
         Dim result2 As DialogResult
         Try
-            ' An editor instance is needed for Load_Table even when none is shown.
-            If formNotOpen("Form2") Then
-                editorForm = New Form2(Me, False)
-            End If
+            ' A new hidden editor takes the printed table, so an open editor keeps its own table
+            ' and unsaved edits.
+            editorForm = New Form2(Me, False)
             parmsDialog = New ParametersDialog(Me)
 
             ' No selection prints every table listing starting from the first entry; a selection
