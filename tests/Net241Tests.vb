@@ -197,6 +197,36 @@ Public Class Net241Tests
     End Sub
 
     <Fact>
+    Public Sub PrintingAnotherTableLeavesTheOpenEditorOnItsTable()
+        Dim uv As Routines = TestData.Workstation(TestData.Sample())
+        Dim second As Byte()
+        Using list As Form1 = OpenList(uv)
+            AddTable(list)
+            second = Bytes(uv.z_data_path & "U241N002.USR")
+            list.ListBox1.SelectedIndex = 0
+            list.ModifyMenuItem.PerformClick()
+            Dim editor As Form2 = CType(Owned(list, "Form2"), Form2)
+            editor.ListBox1.SelectedIndex = 5
+            editor.cbo_card_type.SelectedIndex = 9
+            editor.txt_remark.Text = "NOT SAVED YET"
+            editor.Button_Update.PerformClick()
+            list.ListBox1.SelectedIndex = 1
+            list.PrintDocument1.PrintController = New PageCounter
+            Using New Answerer("Yes", "OK", "OK")
+                list.PrintToolStripMenuItem.PerformClick()
+            End Using
+            ' the editor's Parameters saves its lines first, then shows its own table's parameters
+            Using New Answerer("OK")
+                editor.Button_Parameters.PerformClick()
+            End Using
+            Assert.EndsWith("U241N001.USR", editor.univers_data_pathfile)
+            editor.Close()
+        End Using
+        Assert.Contains("NOT SAVED YET", Text.Encoding.ASCII.GetString(Bytes(uv.z_data_path & "U241N001.USR")))
+        Assert.Equal(second, Bytes(uv.z_data_path & "U241N002.USR"))
+    End Sub
+
+    <Fact>
     Public Sub GenerateWritesASaleForEachSoldParcelGroupedByNeighbourhood()
         Dim uv As Routines = TestData.Workstation(TestData.Sample())
         Using list As Form1 = OpenList(uv)

@@ -69,13 +69,14 @@ Public Class Form2
     End Sub
 
     ''' <summary>
-    ''' Reads U241Nnnn.USR of form1.ul; a table without one gets a header and empty records 2-17.
+    ''' Reads U241Nnnn.USR of the editor's own table (form1.ul for one never shown); a table
+    ''' without one gets a header and empty records 2-17.
     ''' </summary>
     Public Sub Load_Table()
         Dim udln As Integer = 1
         Dim TempField As String
         Try
-            univers_data_file_id = "U241N" & Format(form1.ul, "000") & ".USR"
+            univers_data_file_id = "U241N" & If(table_nr, Format(form1.ul, "000")) & ".USR"
             univers_data_pathfile = form1.data_path & univers_data_file_id
             Array.Clear(univers_data, 0, univers_data.Length)
             If File.Exists(univers_data_pathfile) Then
