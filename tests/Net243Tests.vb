@@ -63,9 +63,22 @@ Public Class Net243Tests
     End Sub
 
     <Fact>
-    Public Sub ValuationOfAnUnknownParcelSaysItWasNotFound()
+    Public Sub ValuationOfAnUnknownParcelOrOneOutsideTheSelectionSaysItWasNotFound()
         Dim uv As Routines = TestData.Workstation(TestData.Sample(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)))
-        Using valuation As New MarketValuation(uv), answer As New Answerer("OK")
+        ' Selfil 002 "Residential": ALL PARCELS with the search line LCI (card 1 item 117) = R.
+        Dim index As String = IO.File.ReadAllText(uv.z_data_path & "U095NX70.USR", Text.Encoding.GetEncoding(1252))
+        Dim entry As String = Mid(index, 310, 309)
+        Mid(entry, 2, 3) = "002"
+        Mid(entry, 140, 5) = Chr(1) & Chr(117) & Chr(1) & Chr(0) & "R"
+        Mid(index, 2, 2) = Chr(2) & Chr(0)
+        IO.File.WriteAllText(uv.z_data_path & "U095NX70.USR", index & entry, Text.Encoding.GetEncoding(1252))
+        Dim sel As New Selfil(uv, "001")
+        Dim mx As New Ixrolia.Univers.Net232.MarketExtract(uv, sel)
+        mx.Load("001")
+        Using extract As New Ixrolia.Univers.Net232.ProcessingDialog(uv, mx, sel)
+            extract.Extract(uv.z_data_path & "mdsada.dat")
+        End Using
+        Using valuation As New MarketValuation(uv), answer As New Answerer("OK", "OK")
             valuation.Show()
             valuation.TextBoxParcel.Text = "0101-999"
             valuation.ComboBoxSelfil.SelectedIndex = 0
@@ -74,6 +87,18 @@ Public Class Net243Tests
             valuation.OK_Button.PerformClick()
             Assert.Equal("", valuation.TextBox1.Text)
             Assert.Contains("""0101-999"" was not found.", Assert.Single(answer.Texts))
+            ' The commercial 0201-010 after 0101-001: the earlier parcel's work file is not valued
+            ' and posted under it.
+            valuation.TextBoxParcel.Text = "0101-001"
+            valuation.OK_Button.PerformClick()
+            valuation.TextBoxParcel.Text = "0201-010"
+            valuation.ComboBoxSelfil.SelectedIndex = 1
+            valuation.OK_Button.PerformClick()
+            Assert.Contains("""0201-010"" was not found.", answer.Texts.Last)
         End Using
+        Dim abort, eof, maxRecs, notFound, present As Object
+        uv.card_type(0) = 1
+        uv.Btrieve_Normal_Read(5, abort, eof, 2, Routines.Pad_With_Nulls("0201-010", 30), maxRecs, notFound, 1, present)
+        Assert.Equal(0.0, Routines.Convert_String_to_Double(Mid(uv.DBuf(1), 460, 8)))
     End Sub
 End Class

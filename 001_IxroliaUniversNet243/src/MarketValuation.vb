@@ -85,7 +85,11 @@ Public Class MarketValuation
         ' The file name includes the format number and station, so each station writes its own
         ' work file.
         Dim workfile As String = CurDir() & "\U232N" & mx.FormatNumber & uv.NetStation
+        ' A parcel that the selection leaves out writes no work file, so an earlier one is removed
+        ' first and is not valued under this parcel.
+        If IO.File.Exists(workfile) Then IO.File.Delete(workfile)
         extractSingle(workfile)
+        If Not IO.File.Exists(workfile) Then MsgBox("""" & TextBoxParcel.Text & """ was not found.", MsgBoxStyle.Exclamation) : sel.Close() : Exit Sub
         Dim myProcess As Process = New Process()
         myProcess.StartInfo.FileName = uv.z_exe_path & "masp76.exe"
         ' Quotes are stripped from the parcel key so it cannot close its quoted argument early.

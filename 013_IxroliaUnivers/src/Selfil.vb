@@ -63,12 +63,13 @@ Public Class Selfil
         readSelfilTable()
         getDatabaseSetup()
         SetSelection(SelFilNum)
-        ' With a PPN the key becomes key 1 with a single find on that value, and this write
-        ' replaces the one setRunparms just made. HighKeyVal stays as the selection set it.
+        ' With a PPN the key becomes key 1 with a single find on that value alone, and this
+        ' write replaces the one setRunparms just made.
         If Len(PPN) > 0 Then
             runparms.KeyNumb = 1
             runparms.NumbFinds = 1
             runparms.LowKeyVal = PPN
+            runparms.HighKeyVal = PPN
             Me.WriteSetup()
         End If
 
